@@ -13,7 +13,7 @@ Public Class MFDecoder
     Private m_Subtype As Guid
     Private m_Device As VCDevice
     Private m_DefaultInterval As Long
-    Private m_OutQueue As New Queue(Of VCFrame)
+    Private m_OutQueue As New VCFrameQueue(MAX_QUEUE_COUNT)
 
     Public Sub New(subtype As Guid, dev As VCDevice, defFrameRate As Integer)
         m_Subtype = subtype
@@ -29,9 +29,7 @@ Public Class MFDecoder
     ''' False while 8 decoded frames wait to be read. The caller keeps and releases its frame.
     ''' </summary>
     Public Overrides Function WriteFrame(f As VCFrame) As Boolean
-        SyncLock m_OutQueue
-            If m_OutQueue.Count >= MAX_QUEUE_COUNT Then Return False
-        End SyncLock
+        If m_OutQueue.IsFull Then Return False
 
         Dim src As VCBuffer = f.GetBuffer(0)
         Dim p As IntPtr = src.LockBuffer
@@ -55,9 +53,7 @@ Public Class MFDecoder
             o.Timestamp = f.Timestamp
             o.KeyFrame = True
 
-            SyncLock m_OutQueue
-                m_OutQueue.Enqueue(o)
-            End SyncLock
+            m_OutQueue.Enqueue(o)
         Finally
             src.UnlockBuffer()
         End Try
@@ -65,19 +61,11 @@ Public Class MFDecoder
     End Function
 
     Public Overrides Function ReadFrame(ByRef f As VCFrame) As Boolean
-        SyncLock m_OutQueue
-            If m_OutQueue.Count = 0 Then Return False
-            f = m_OutQueue.Dequeue()
-            Return True
-        End SyncLock
+        Return m_OutQueue.Dequeue(f)
     End Function
 
     Protected Overrides Sub DisposeInternal()
-        SyncLock m_OutQueue
-            While m_OutQueue.Count > 0
-                m_OutQueue.Dequeue().Release()
-            End While
-        End SyncLock
+        m_OutQueue.Clear()
         MyBase.DisposeInternal()
     End Sub
 End Class

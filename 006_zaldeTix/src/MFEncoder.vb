@@ -19,7 +19,7 @@ Public Class MFEncoder
     Private m_Subtype As Guid
     Private m_Device As VCDevice
     Private m_Info As VCVideoInfo
-    Private m_OutQueue As New Queue(Of VCFrame)
+    Private m_OutQueue As New VCFrameQueue(MAX_QUEUE_COUNT)
 
     Public Sub New(subtype As Guid, dev As VCDevice)
         m_Subtype = subtype
@@ -41,9 +41,7 @@ Public Class MFEncoder
     ''' frames wait to be read.
     ''' </summary>
     Public Overrides Function WriteFrame(f As VCFrame) As Boolean
-        SyncLock m_OutQueue
-            If m_OutQueue.Count >= MAX_QUEUE_COUNT Then Return False
-        End SyncLock
+        If m_OutQueue.IsFull Then Return False
 
         Dim info As VCVideoInfo = If(f.Info, m_Info)
         Dim src As VCBuffer = f.GetBuffer(0)
@@ -67,18 +65,12 @@ Public Class MFEncoder
         o.Timestamp = f.Timestamp
         o.KeyFrame = True
 
-        SyncLock m_OutQueue
-            m_OutQueue.Enqueue(o)
-        End SyncLock
+        m_OutQueue.Enqueue(o)
         Return True
     End Function
 
     Public Overrides Function ReadFrame(ByRef f As VCFrame) As Boolean
-        SyncLock m_OutQueue
-            If m_OutQueue.Count = 0 Then Return False
-            f = m_OutQueue.Dequeue()
-            Return True
-        End SyncLock
+        Return m_OutQueue.Dequeue(f)
     End Function
 
     ''' <summary>
@@ -89,11 +81,7 @@ Public Class MFEncoder
     End Sub
 
     Protected Overrides Sub DisposeInternal()
-        SyncLock m_OutQueue
-            While m_OutQueue.Count > 0
-                m_OutQueue.Dequeue().Release()
-            End While
-        End SyncLock
+        m_OutQueue.Clear()
         MyBase.DisposeInternal()
     End Sub
 End Class
