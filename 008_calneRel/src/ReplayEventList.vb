@@ -4,7 +4,7 @@
 ''' selected camera marked. A click on a camera column header or cell picks that camera (a, event
 ''' e); the mouse wheel over the in, out or speed cell nudges it (event g); F2 edits the event's
 ''' text in a box with the session tags (TagDropDown to fill them, TextEdited when done); other
-''' keys go to the panel (event c).
+''' keys go to the panel (event c). Selected rows can be dragged onto another row to move them.
 ''' </summary>
 Friend Class ReplayEventList
     Inherits ListView
@@ -62,10 +62,11 @@ Friend Class ReplayEventList
     End Sub
 
     ''' <summary>
-    ''' True when an event row is at the point.
+    ''' True when the point lies above the first row shown, on the column headers (where the
+    ''' panel opens no list menu).
     ''' </summary>
     Public Function h(ByVal location As Point) As Boolean
-        Return Me.GetItemAt(location.X, location.Y) IsNot Nothing
+        Return Me.TopItem IsNot Nothing AndAlso location.Y < Me.TopItem.Bounds.Top
     End Function
 
     ''' <summary>
@@ -169,6 +170,19 @@ Friend Class ReplayEventList
             End If
         End If
         MyBase.OnMouseWheel(e)
+    End Sub
+
+    ''' <summary>
+    ''' Dragging selected events starts a move; the panel places them where they are dropped.
+    ''' </summary>
+    Protected Overrides Sub OnItemDrag(ByVal e As ItemDragEventArgs)
+        MyBase.OnItemDrag(e)
+        If Me.SelectedItems.Count > 0 Then Me.DoDragDrop(Me.SelectedItems, DragDropEffects.Move)
+    End Sub
+
+    Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
+        MyBase.OnDragOver(e)
+        If e.Data.GetDataPresent(GetType(SelectedListViewItemCollection)) Then e.Effect = DragDropEffects.Move
     End Sub
 
     Protected Overrides Sub OnItemSelectionChanged(ByVal e As ListViewItemSelectionChangedEventArgs)

@@ -93,4 +93,217 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The replay panel of the open session, docked in the main window or in its own window.
+    ''' </summary>
+    Private Shared Function FindPanel(ByVal root As Control) As ReplayControl
+        If TypeOf root Is ReplayControl Then Return DirectCast(root, ReplayControl)
+        For Each child As Control In root.Controls
+            Dim found As ReplayControl = FindPanel(child)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Puts events of one second at the given seconds into a list of the session stored in folder.
+    ''' </summary>
+    Private Shared Sub AddEvents(ByVal folder As String, ByVal list As Integer, ParamArray seconds As Integer())
+        Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+        For Each second As Integer In seconds
+            session.Events.Add(list, New ChannelInfo With {.InPoint = second * 10000000L, .OutPoint = (second + 1) * 10000000L}, False)
+        Next
+        session.Save()
+    End Sub
+
+    ''' <summary>
+    ''' The in points (in seconds) of the events the panel's list shows.
+    ''' </summary>
+    Private Shared Function Rows(ByVal panel As ReplayControl) As Long()
+        Return panel.ChannelList.Items.Cast(Of ListViewItem).Select(Function(x) DirectCast(x.Tag, ChannelInfo).InPoint \ 10000000L).ToArray()
+    End Function
+
+    Private Shared Sub SelectRows(ByVal panel As ReplayControl, ParamArray rows As Integer())
+        panel.ChannelList.SelectedItems.Clear()
+        For Each row As Integer In rows
+            panel.ChannelList.Items(row).Selected = True
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EventsCopiedMovedAndCutThroughTheListMenus()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            Assert.Equal({10L, 20L, 30L}, Rows(panel))
+
+            SelectRows(panel, 0)
+            panel.CopyToMenuItem.DropDownItems(1).PerformClick()
+            SelectRows(panel, 1)
+            panel.MoveToMenuItem.DropDownItems(1).PerformClick()
+            SelectRows(panel, 1)
+            panel.ExitMenuItem.PerformClick()
+            Assert.Equal({10L}, Rows(panel))
+
+            panel.SelectIndex(1, True)
+            Assert.Equal({10L, 20L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    Private Shared Function Ids(ByVal panel As ReplayControl) As Integer()
+        Return panel.ChannelList.Items.Cast(Of ListViewItem).Select(Function(x) DirectCast(x.Tag, ChannelInfo).Id).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub CopyToAndDuplicateKeepTheOriginalAndGiveTheCopyItsOwnIdAtItsInPoint()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            AddEvents(folder, 1, 5, 25)
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            Dim original As Integer() = Ids(panel)
+
+            SelectRows(panel, 1)
+            panel.CopyToMenuItem.DropDownItems(1).PerformClick()
+            SelectRows(panel, 0)
+            panel.HelpMenuItem.PerformClick()
+            Assert.Equal({10L, 10L, 20L, 30L}, Rows(panel))
+            Assert.Equal(original, Ids(panel).Where(Function(x) original.Contains(x)).ToArray())
+            Dim duplicate As Integer = Ids(panel).Single(Function(x) Not original.Contains(x))
+
+            panel.SelectIndex(1, True)
+            Assert.Equal({5L, 20L, 25L}, Rows(panel))
+            Dim copy As Integer = Ids(panel)(1)
+            Assert.DoesNotContain(copy, original)
+            Assert.NotEqual(duplicate, copy)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PasteGoesAfterTheSelectedEventAndPasteBeforeInFrontOfIt()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10)
+            AddEvents(folder, 1, 5, 25)
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            SelectRows(panel, 0)
+            panel.ExportMenuItem.PerformClick()
+
+            panel.SelectIndex(1, True)
+            SelectRows(panel, 0)
+            panel.PrintMenuItem.PerformClick()
+            Assert.Equal({5L, 10L, 25L}, Rows(panel))
+            SelectRows(panel, 0)
+            panel.AboutMenuItem.PerformClick()
+            Assert.Equal({10L, 5L, 10L, 25L}, Rows(panel))
+
+            panel.SelectIndex(0, True)
+            Assert.Equal({10L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The session's list names label the 20 list buttons and the Copy To and Move To menus, and
+    ''' list 20 keeps its events in the session; with sorting off, a moved event goes to the end of
+    ''' its new list.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTwentyListsShowTheirNamesAndKeepTheirEventsInTheSession()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20)
+            AddEvents(folder, 19, 30)
+            Dim stored As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            stored.Events(0) = "Goals"
+            stored.Events(19) = "Saves"
+            stored.SortEvents = False
+            stored.Save()
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            Assert.Equal("1 Goals", panel.CancelButton.Text)
+            Assert.Equal("20 Saves", panel.LocationLabel.Text)
+            Assert.Equal(20, panel.MoveToMenuItem.DropDownItems.Count)
+            Assert.Equal("20 Saves", panel.CopyToMenuItem.DropDownItems(19).Text)
+
+            SelectRows(panel, 0)
+            panel.MoveToMenuItem.DropDownItems(19).PerformClick()
+            panel.SelectIndex(19, True)
+            Assert.Equal({30L, 10L}, Rows(panel))
+            SelectRows(panel, 1)
+
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            Assert.Equal("Saves", session.Events(19))
+            Assert.Equal({30L, 10L}, session.Events.GetAll(19).Select(Function(x) x.InPoint \ 10000000L).ToArray())
+            Assert.Equal({20L}, session.Events.GetAll(0).Select(Function(x) x.InPoint \ 10000000L).ToArray())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MoveUpStopsAtTheTopAndMoveDownAtTheBottom()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            SelectRows(panel, 1)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventUp, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventUp, "", ReplayChannelType.Current)
+            Assert.Equal({20L, 10L, 30L}, Rows(panel))
+            SelectRows(panel, 1)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventDown, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventDown, "", ReplayChannelType.Current)
+            Assert.Equal({20L, 30L, 10L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The copy, move and duplicate shortcuts take the target list from their value; one that is
+    ''' no number does nothing, while duplicate ignores it and copies into the event's own list.
+    ''' </summary>
+    <Fact>
+    Public Sub EventShortcutsTakeTheirTargetListFromTheValue()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveLastEvent, "two", ReplayChannelType.Current)
+            Assert.Equal({10L, 20L}, Rows(panel))
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveLastEvent, "2", ReplayChannelType.Current)
+            Assert.Equal({10L}, Rows(panel))
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayDuplicateLastEvent, "two", ReplayChannelType.Current)
+            Assert.Equal({10L, 10L}, Rows(panel))
+            panel.SelectIndex(2, True)
+            Assert.Equal({20L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
