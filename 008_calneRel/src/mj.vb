@@ -170,7 +170,8 @@ Partial Friend Class mj
     End Sub
 
     ''' <summary>
-    ''' The API state: version, fader, and the web remote's dynamic inputs and values.
+    ''' The API state: version, the inputs (each writes its own node), fader, and the web remote's
+    ''' dynamic inputs and values.
     ''' </summary>
     Friend Function GetState(ByVal full As Boolean, ByVal compact As Boolean) As ApiState
         Dim doc As New XmlDocument
@@ -179,6 +180,13 @@ Partial Friend Class mj
         Dim node As XmlNode = doc.CreateElement("version")
         node.InnerText = GetType(mj).Assembly.GetName.Version.ToString
         root.AppendChild(node)
+        Dim inputsNode As XmlNode = doc.CreateElement("inputs")
+        For Each input As CallPanelBase In Me.Inputs
+            node = doc.CreateElement("input")
+            input.WriteStateXML(node)
+            inputsNode.AppendChild(node)
+        Next
+        root.AppendChild(inputsNode)
         node = doc.CreateElement("fader")
         node.InnerText = Fader.ToString
         root.AppendChild(node)

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports calneRel.Replay
 
@@ -302,6 +303,131 @@ Public Class ReplayTests
             panel.SelectIndex(2, True)
             Assert.Equal({20L}, Rows(panel))
         Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The newest event of the list exported through the replay input's export function: the clip
+    ''' file holds the event's frames from its in to its out point, which the codec decodes back to
+    ''' the red of the camera.
+    ''' </summary>
+    <Fact>
+    Public Sub ARecordedEventExportedHoldsItsFrames()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim camera As CallPanelBase = AddBlank(Color.Red)
+            Dim folder As String = NewSession(camera)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Thread.Sleep(1000)
+            replay.MarkIn(True)
+            Thread.Sleep(1000)
+            replay.MarkOut()
+            replay.StopRecording()
+            Dim clip As ChannelInfo = FindPanel(f).ChannelList.Items.Cast(Of ListViewItem).Select(Function(x) DirectCast(x.Tag, ChannelInfo)).Single()
+
+            Dim target As String = Path.Combine(folder, "out", "goal")
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayExportLastEvent, target, ReplayChannelType.Current)
+
+            Using reader As New BinaryReader(File.OpenRead(target & ".vmxclip"))
+                Assert.Equal("VMXCLIP", New String(reader.ReadChars(7)))
+                Dim count As Integer = reader.ReadInt32()
+                Assert.True(count >= 10, "frames exported: " & count)
+                Dim codec As IntPtr = qzzzzzo.CodecCreate(720, 480)
+                Dim picture As IntPtr = Marshal.AllocHGlobal(720 * 2 * 480)
+                Try
+                    For i As Integer = 1 To count
+                        Dim time As Long = reader.ReadInt64()
+                        Dim data As Byte() = reader.ReadBytes(reader.ReadInt32())
+                        Assert.InRange(time, clip.InPoint, clip.OutPoint)
+                        Assert.Equal(0, qzzzzzo.CodecLoadFrom_1(codec, data, data.Length))
+                        Assert.Equal(0, qzzzzzo.CodecDecodeUYVY_1(codec, picture, 720 * 2))
+                        Dim uyvy(3) As Byte
+                        Marshal.Copy(IntPtr.Add(picture, 240 * 720 * 2 + 360 * 2), uyvy, 0, 4)
+                        Assert.Equal({90, 82, 240, 82}, uyvy.Select(Function(x) CInt(x)).ToArray())
+                    Next
+                Finally
+                    Marshal.FreeHGlobal(picture)
+                    qzzzzzo.CodecDestroy(codec)
+                End Try
+            End Using
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The API state (as scripts and the web API read it) holds the replay input's node with its
+    ''' replay element: the list chosen through an API function, one-based, and the recording flag.
+    ''' </summary>
+    <Fact>
+    Public Sub TheApiStateHoldsTheReplayListAndRecordingState()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(AddBlank(Color.Blue)))
+            Dim api As New calneRel.Scripting.Internal.API()
+            api.Function("ReplaySelectEvents3")
+            replay.StartRecording()
+            Dim state As XElement = XElement.Parse(api.XML())
+            replay.StopRecording()
+
+            Dim node As XElement = state.Element("inputs").Elements("input").Single(Function(x) x.Attribute("key").Value = replay.ID.ToString())
+            Assert.Equal(replay.DisplayTitle, node.Attribute("title").Value)
+            Dim element As XElement = node.Element("replay")
+            Assert.Equal("3", element.Attribute("events").Value)
+            Assert.Equal("True", element.Attribute("recording").Value)
+            Assert.Equal("1", element.Attribute("cameraA").Value)
+            Assert.Equal(replay.ID.ToString(), state.Element("inputs").Elements("input").Last().Attribute("key").Value)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The replay's tallies: Recording while recording, and for the camera a channel shows the
+    ''' channel's CameraN (ACamera2 for camera 2 on channel A) and, for the current channel, the
+    ''' plain CameraN; the other cameras' tallies go off.
+    ''' </summary>
+    <Fact>
+    Public Sub TalliesFollowRecordingAndTheCameraEachChannelShows()
+        Dim f As New frmmain()
+        f.Show()
+        Dim tallies As New Dictionary(Of String, Boolean)
+        Dim record As ChangeDispatcher.ChangedEventHandler = Sub(source, change)
+                                                                 If change.Name = "Replay" Then
+                                                                     SyncLock tallies
+                                                                         tallies(change.Key) = change.Value
+                                                                     End SyncLock
+                                                                 End If
+                                                             End Sub
+        AddHandler ChangeDispatcher.Changed, record
+        Try
+            Dim first As CallPanelBase = AddBlank(Color.Red)
+            Dim second As CallPanelBase = AddBlank(Color.Green)
+            Dim folder As String = NewSession(first)
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            session(1).SourceName = second.DisplayTitle
+            session(1).SourceId = second.ID.ToString()
+            session.Save()
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Assert.True(tallies("Recording"))
+
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayACamera2, "", ReplayChannelType.Current)
+            WaitFor(Function() tallies.ContainsKey("ACamera2") AndAlso tallies("ACamera2"))
+            SyncLock tallies
+                Assert.True(tallies("ACamera2"))
+                Assert.False(tallies("ACamera1"))
+                Assert.True(tallies("Camera2"))
+                Assert.False(tallies("Camera1"))
+            End SyncLock
+            replay.StopRecording()
+            Assert.False(tallies("Recording"))
+        Finally
+            RemoveHandler ChangeDispatcher.Changed, record
             f.Close()
         End Try
     End Sub
