@@ -19,6 +19,7 @@ Partial Friend NotInheritable Class AppHost
         Dim input As New ReplayInput(Guid.NewGuid, folder)
         AppState.Channels.AddInput(input, True, True, True)
         input.ShowReplayWindow()
+        input.QueueRefresh()
         Return input
     End Function
 
