@@ -432,4 +432,35 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The search text keeps only the events one of whose texts holds it, whatever its case; an
+    ''' empty search shows them all again.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSearchShowsOnlyTheEventsWhoseTextHoldsIt()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            SelectRows(panel, 1)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetSelectedEventText, "Goal by 9", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetLastEventText, "own GOAL", ReplayChannelType.Current)
+
+            panel.CategoryCombo.Text = "goal"
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents2, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents1, "", ReplayChannelType.Current)
+            Assert.Equal({20L, 30L}, Rows(panel))
+
+            panel.CategoryCombo.Text = ""
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents2, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents1, "", ReplayChannelType.Current)
+            Assert.Equal({10L, 20L, 30L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
