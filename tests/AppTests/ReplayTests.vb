@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports calneRel.Replay
 
@@ -88,6 +89,375 @@ Public Class ReplayTests
             Assert.Throws(Of calneRel.CALNERELException)(Sub() AppHost.OpenReplay(NewSession(Nothing)))
             Assert.Equal(count, AppState.Channels.Inputs.Length)
             Assert.Same(first, ReplayInput.GetActiveInstance())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The replay panel of the open session, docked in the main window or in its own window.
+    ''' </summary>
+    Private Shared Function FindPanel(ByVal root As Control) As ReplayControl
+        If TypeOf root Is ReplayControl Then Return DirectCast(root, ReplayControl)
+        For Each child As Control In root.Controls
+            Dim found As ReplayControl = FindPanel(child)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Puts events of one second at the given seconds into a list of the session stored in folder.
+    ''' </summary>
+    Private Shared Sub AddEvents(ByVal folder As String, ByVal list As Integer, ParamArray seconds As Integer())
+        Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+        For Each second As Integer In seconds
+            session.Events.Add(list, New ChannelInfo With {.InPoint = second * 10000000L, .OutPoint = (second + 1) * 10000000L}, False)
+        Next
+        session.Save()
+    End Sub
+
+    ''' <summary>
+    ''' The in points (in seconds) of the events the panel's list shows.
+    ''' </summary>
+    Private Shared Function Rows(ByVal panel As ReplayControl) As Long()
+        Return panel.ChannelList.Items.Cast(Of ListViewItem).Select(Function(x) DirectCast(x.Tag, ChannelInfo).InPoint \ 10000000L).ToArray()
+    End Function
+
+    Private Shared Sub SelectRows(ByVal panel As ReplayControl, ParamArray rows As Integer())
+        panel.ChannelList.SelectedItems.Clear()
+        For Each row As Integer In rows
+            panel.ChannelList.Items(row).Selected = True
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EventsCopiedMovedAndCutThroughTheListMenus()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            Assert.Equal({10L, 20L, 30L}, Rows(panel))
+
+            SelectRows(panel, 0)
+            panel.CopyToMenuItem.DropDownItems(1).PerformClick()
+            SelectRows(panel, 1)
+            panel.MoveToMenuItem.DropDownItems(1).PerformClick()
+            SelectRows(panel, 1)
+            panel.ExitMenuItem.PerformClick()
+            Assert.Equal({10L}, Rows(panel))
+
+            panel.SelectIndex(1, True)
+            Assert.Equal({10L, 20L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    Private Shared Function Ids(ByVal panel As ReplayControl) As Integer()
+        Return panel.ChannelList.Items.Cast(Of ListViewItem).Select(Function(x) DirectCast(x.Tag, ChannelInfo).Id).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub CopyToAndDuplicateKeepTheOriginalAndGiveTheCopyItsOwnIdAtItsInPoint()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            AddEvents(folder, 1, 5, 25)
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            Dim original As Integer() = Ids(panel)
+
+            SelectRows(panel, 1)
+            panel.CopyToMenuItem.DropDownItems(1).PerformClick()
+            SelectRows(panel, 0)
+            panel.HelpMenuItem.PerformClick()
+            Assert.Equal({10L, 10L, 20L, 30L}, Rows(panel))
+            Assert.Equal(original, Ids(panel).Where(Function(x) original.Contains(x)).ToArray())
+            Dim duplicate As Integer = Ids(panel).Single(Function(x) Not original.Contains(x))
+
+            panel.SelectIndex(1, True)
+            Assert.Equal({5L, 20L, 25L}, Rows(panel))
+            Dim copy As Integer = Ids(panel)(1)
+            Assert.DoesNotContain(copy, original)
+            Assert.NotEqual(duplicate, copy)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PasteGoesAfterTheSelectedEventAndPasteBeforeInFrontOfIt()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10)
+            AddEvents(folder, 1, 5, 25)
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            SelectRows(panel, 0)
+            panel.ExportMenuItem.PerformClick()
+
+            panel.SelectIndex(1, True)
+            SelectRows(panel, 0)
+            panel.PrintMenuItem.PerformClick()
+            Assert.Equal({5L, 10L, 25L}, Rows(panel))
+            SelectRows(panel, 0)
+            panel.AboutMenuItem.PerformClick()
+            Assert.Equal({10L, 5L, 10L, 25L}, Rows(panel))
+
+            panel.SelectIndex(0, True)
+            Assert.Equal({10L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The session's list names label the 20 list buttons and the Copy To and Move To menus, and
+    ''' list 20 keeps its events in the session; with sorting off, a moved event goes to the end of
+    ''' its new list.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTwentyListsShowTheirNamesAndKeepTheirEventsInTheSession()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20)
+            AddEvents(folder, 19, 30)
+            Dim stored As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            stored.Events(0) = "Goals"
+            stored.Events(19) = "Saves"
+            stored.SortEvents = False
+            stored.Save()
+            AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            Assert.Equal("1 Goals", panel.CancelButton.Text)
+            Assert.Equal("20 Saves", panel.LocationLabel.Text)
+            Assert.Equal(20, panel.MoveToMenuItem.DropDownItems.Count)
+            Assert.Equal("20 Saves", panel.CopyToMenuItem.DropDownItems(19).Text)
+
+            SelectRows(panel, 0)
+            panel.MoveToMenuItem.DropDownItems(19).PerformClick()
+            panel.SelectIndex(19, True)
+            Assert.Equal({30L, 10L}, Rows(panel))
+            SelectRows(panel, 1)
+
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            Assert.Equal("Saves", session.Events(19))
+            Assert.Equal({30L, 10L}, session.Events.GetAll(19).Select(Function(x) x.InPoint \ 10000000L).ToArray())
+            Assert.Equal({20L}, session.Events.GetAll(0).Select(Function(x) x.InPoint \ 10000000L).ToArray())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MoveUpStopsAtTheTopAndMoveDownAtTheBottom()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            SelectRows(panel, 1)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventUp, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventUp, "", ReplayChannelType.Current)
+            Assert.Equal({20L, 10L, 30L}, Rows(panel))
+            SelectRows(panel, 1)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventDown, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveSelectedEventDown, "", ReplayChannelType.Current)
+            Assert.Equal({20L, 30L, 10L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The copy, move and duplicate shortcuts take the target list from their value; one that is
+    ''' no number does nothing, while duplicate ignores it and copies into the event's own list.
+    ''' </summary>
+    <Fact>
+    Public Sub EventShortcutsTakeTheirTargetListFromTheValue()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveLastEvent, "two", ReplayChannelType.Current)
+            Assert.Equal({10L, 20L}, Rows(panel))
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMoveLastEvent, "2", ReplayChannelType.Current)
+            Assert.Equal({10L}, Rows(panel))
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayDuplicateLastEvent, "two", ReplayChannelType.Current)
+            Assert.Equal({10L, 10L}, Rows(panel))
+            panel.SelectIndex(2, True)
+            Assert.Equal({20L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The newest event of the list exported through the replay input's export function: the clip
+    ''' file holds the event's frames from its in to its out point, which the codec decodes back to
+    ''' the red of the camera.
+    ''' </summary>
+    <Fact>
+    Public Sub ARecordedEventExportedHoldsItsFrames()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim camera As CallPanelBase = AddBlank(Color.Red)
+            Dim folder As String = NewSession(camera)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Thread.Sleep(1000)
+            replay.MarkIn(True)
+            Thread.Sleep(1000)
+            replay.MarkOut()
+            replay.StopRecording()
+            Dim clip As ChannelInfo = FindPanel(f).ChannelList.Items.Cast(Of ListViewItem).Select(Function(x) DirectCast(x.Tag, ChannelInfo)).Single()
+
+            Dim target As String = Path.Combine(folder, "out", "goal")
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayExportLastEvent, target, ReplayChannelType.Current)
+
+            Using reader As New BinaryReader(File.OpenRead(target & ".vmxclip"))
+                Assert.Equal("VMXCLIP", New String(reader.ReadChars(7)))
+                Dim count As Integer = reader.ReadInt32()
+                Assert.True(count >= 10, "frames exported: " & count)
+                Dim codec As IntPtr = qzzzzzo.CodecCreate(720, 480)
+                Dim picture As IntPtr = Marshal.AllocHGlobal(720 * 2 * 480)
+                Try
+                    For i As Integer = 1 To count
+                        Dim time As Long = reader.ReadInt64()
+                        Dim data As Byte() = reader.ReadBytes(reader.ReadInt32())
+                        Assert.InRange(time, clip.InPoint, clip.OutPoint)
+                        Assert.Equal(0, qzzzzzo.CodecLoadFrom_1(codec, data, data.Length))
+                        Assert.Equal(0, qzzzzzo.CodecDecodeUYVY_1(codec, picture, 720 * 2))
+                        Dim uyvy(3) As Byte
+                        Marshal.Copy(IntPtr.Add(picture, 240 * 720 * 2 + 360 * 2), uyvy, 0, 4)
+                        Assert.Equal({90, 82, 240, 82}, uyvy.Select(Function(x) CInt(x)).ToArray())
+                    Next
+                Finally
+                    Marshal.FreeHGlobal(picture)
+                    qzzzzzo.CodecDestroy(codec)
+                End Try
+            End Using
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The API state (as scripts and the web API read it) holds the replay input's node with its
+    ''' replay element: the list chosen through an API function, one-based, and the recording flag.
+    ''' </summary>
+    <Fact>
+    Public Sub TheApiStateHoldsTheReplayListAndRecordingState()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(AddBlank(Color.Blue)))
+            Dim api As New calneRel.Scripting.Internal.API()
+            api.Function("ReplaySelectEvents3")
+            replay.StartRecording()
+            Dim state As XElement = XElement.Parse(api.XML())
+            replay.StopRecording()
+
+            Dim node As XElement = state.Element("inputs").Elements("input").Single(Function(x) x.Attribute("key").Value = replay.ID.ToString())
+            Assert.Equal(replay.DisplayTitle, node.Attribute("title").Value)
+            Dim element As XElement = node.Element("replay")
+            Assert.Equal("3", element.Attribute("events").Value)
+            Assert.Equal("True", element.Attribute("recording").Value)
+            Assert.Equal("1", element.Attribute("cameraA").Value)
+            Assert.Equal(replay.ID.ToString(), state.Element("inputs").Elements("input").Last().Attribute("key").Value)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The replay's tallies: Recording while recording, and for the camera a channel shows the
+    ''' channel's CameraN (ACamera2 for camera 2 on channel A) and, for the current channel, the
+    ''' plain CameraN; the other cameras' tallies go off.
+    ''' </summary>
+    <Fact>
+    Public Sub TalliesFollowRecordingAndTheCameraEachChannelShows()
+        Dim f As New frmmain()
+        f.Show()
+        Dim tallies As New Dictionary(Of String, Boolean)
+        Dim record As ChangeDispatcher.ChangedEventHandler = Sub(source, change)
+                                                                 If change.Name = "Replay" Then
+                                                                     SyncLock tallies
+                                                                         tallies(change.Key) = change.Value
+                                                                     End SyncLock
+                                                                 End If
+                                                             End Sub
+        AddHandler ChangeDispatcher.Changed, record
+        Try
+            Dim first As CallPanelBase = AddBlank(Color.Red)
+            Dim second As CallPanelBase = AddBlank(Color.Green)
+            Dim folder As String = NewSession(first)
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            session(1).SourceName = second.DisplayTitle
+            session(1).SourceId = second.ID.ToString()
+            session.Save()
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Assert.True(tallies("Recording"))
+
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayACamera2, "", ReplayChannelType.Current)
+            WaitFor(Function() tallies.ContainsKey("ACamera2") AndAlso tallies("ACamera2"))
+            SyncLock tallies
+                Assert.True(tallies("ACamera2"))
+                Assert.False(tallies("ACamera1"))
+                Assert.True(tallies("Camera2"))
+                Assert.False(tallies("Camera1"))
+            End SyncLock
+            replay.StopRecording()
+            Assert.False(tallies("Recording"))
+        Finally
+            RemoveHandler ChangeDispatcher.Changed, record
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The search text keeps only the events one of whose texts holds it, whatever its case; an
+    ''' empty search shows them all again.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSearchShowsOnlyTheEventsWhoseTextHoldsIt()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(Nothing)
+            AddEvents(folder, 0, 10, 20, 30)
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim panel As ReplayControl = FindPanel(f)
+            SelectRows(panel, 1)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetSelectedEventText, "Goal by 9", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetLastEventText, "own GOAL", ReplayChannelType.Current)
+
+            panel.CategoryCombo.Text = "goal"
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents2, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents1, "", ReplayChannelType.Current)
+            Assert.Equal({20L, 30L}, Rows(panel))
+
+            panel.CategoryCombo.Text = ""
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents2, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents1, "", ReplayChannelType.Current)
+            Assert.Equal({10L, 20L, 30L}, Rows(panel))
         Finally
             f.Close()
         End Try
