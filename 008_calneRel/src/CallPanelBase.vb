@@ -207,9 +207,11 @@ Partial Friend MustInherit Class CallPanelBase
     End Sub
 
     ''' <summary>
-    ''' Called by the render loop once a frame, after the input has drawn what it has.
+    ''' Called by the render loop once a frame, after the input has drawn what it has. An input
+    ''' showing a replay channel draws the channel's frame into its texture here.
     ''' </summary>
     Public Overridable Sub Render()
+        If bol IsNot Nothing AndAlso bol.q IsNot Nothing Then bol.q.RenderFrame(0)
         Dim buffer As vMix2DTextureFromBuffer = Alloc
         If buffer IsNot Nothing AndAlso buffer.Present() Then Me._ReadyToPresent(Size.Empty)
     End Sub

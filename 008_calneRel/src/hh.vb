@@ -147,33 +147,60 @@ Partial Friend Class hh
         Dim x0 As Integer = CInt(view.X + (1 + matrix.M41) * view.Width / 2 - w / 2)
         Dim y0 As Integer = CInt(view.Y + (1 - matrix.M42) * view.Height / 2 - h / 2)
         If w <= 0 OrElse h <= 0 Then target.UnlockRectangle() : Return
-        Dim src As Byte() = ReadPixels(texture.PrimarySurface, texture.Width * texture.Height * 4)
-        Dim dst(CInt(locked.Data.Length) - 1) As Byte
-        locked.Data.Read(dst, 0, dst.Length)
+        ' Only the rows and columns the texture covers are read and written, one row at a time;
+        ' each target column takes the source column at the same place (sourceX).
+        Dim left As Integer = Math.Max(0, Math.Max(x0, view.X))
+        Dim right As Integer = Math.Min(targetWidth, Math.Min(x0 + w, view.X + view.Width))
+        If right <= left Then target.UnlockRectangle() : Return
+        Dim sourceX(right - left - 1) As Integer
+        For x As Integer = left To right - 1
+            sourceX(x - left) = CInt((x - x0) * CLng(texture.Width) \ w) * 4
+        Next
+        Dim sourceLocked As SlimDX.DataRectangle = texture.PrimarySurface.LockRectangle(LockFlags.None)
+        Dim src(texture.Width * 4 - 1) As Byte
+        Dim dst((right - left) * 4 - 1) As Byte
+        Dim srcPixels(texture.Width - 1) As Integer
+        Dim dstPixels(right - left - 1) As Integer
+        Dim lastRow As Integer = -1
+        Dim opaque As Boolean
         For y As Integer = Math.Max(0, Math.Max(y0, view.Y)) To Math.Min(targetHeight, Math.Min(y0 + h, view.Y + view.Height)) - 1
             Dim sy As Integer = CInt((y - y0) * CLng(texture.Height) \ h)
-            For x As Integer = Math.Max(0, Math.Max(x0, view.X)) To Math.Min(targetWidth, Math.Min(x0 + w, view.X + view.Width)) - 1
-                Dim s As Integer = (sy * texture.Width + CInt((x - x0) * CLng(texture.Width) \ w)) * 4
-                Dim d As Integer = (y * targetWidth + x) * 4
-                Dim alpha As Single = opacity * src(s + 3) / 255.0F
-                For c As Integer = 0 To 2
-                    dst(d + c) = CByte(src(s + c) * alpha + dst(d + c) * (1 - alpha))
+            If sy <> lastRow Then
+                sourceLocked.Data.Position = CLng(sy) * sourceLocked.Pitch
+                sourceLocked.Data.Read(src, 0, src.Length)
+                lastRow = sy
+                opaque = opacity >= 1
+                For a As Integer = 3 To src.Length - 1 Step 4
+                    If Not opaque Then Exit For
+                    opaque = src(a) = 255
                 Next
-                dst(d + 3) = CByte(Math.Min(255, src(s + 3) * opacity + dst(d + 3) * (1 - alpha)))
-            Next
+            End If
+            locked.Data.Position = CLng(y) * locked.Pitch + left * 4
+            If opaque Then
+                ' At full opacity over an opaque row the blend gives the source pixels.
+                Buffer.BlockCopy(src, 0, srcPixels, 0, src.Length)
+                For i As Integer = 0 To sourceX.Length - 1
+                    dstPixels(i) = srcPixels(sourceX(i) \ 4)
+                Next
+                Buffer.BlockCopy(dstPixels, 0, dst, 0, dst.Length)
+            Else
+                locked.Data.Read(dst, 0, dst.Length)
+                locked.Data.Position = CLng(y) * locked.Pitch + left * 4
+                For i As Integer = 0 To sourceX.Length - 1
+                    Dim s As Integer = sourceX(i)
+                    Dim d As Integer = i * 4
+                    Dim alpha As Single = opacity * src(s + 3) / 255.0F
+                    For c As Integer = 0 To 2
+                        dst(d + c) = CByte(src(s + c) * alpha + dst(d + c) * (1 - alpha))
+                    Next
+                    dst(d + 3) = CByte(Math.Min(255, src(s + 3) * opacity + dst(d + 3) * (1 - alpha)))
+                Next
+            End If
+            locked.Data.Write(dst, 0, dst.Length)
         Next
-        locked.Data.Position = 0
-        locked.Data.Write(dst, 0, dst.Length)
+        texture.PrimarySurface.UnlockRectangle()
         target.UnlockRectangle()
     End Sub
-
-    Private Shared Function ReadPixels(ByVal surface As Surface, ByVal length As Integer) As Byte()
-        Dim locked As SlimDX.DataRectangle = surface.LockRectangle(LockFlags.None)
-        Dim pixels(length - 1) As Byte
-        locked.Data.Read(pixels, 0, length)
-        surface.UnlockRectangle()
-        Return pixels
-    End Function
 
     Public Sub Start()
         If m_Running Then Return

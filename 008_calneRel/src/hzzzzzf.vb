@@ -84,10 +84,12 @@ Friend Class hzzzzzf
     End Sub
 
     ''' <summary>
-    ''' Queues the frame's pictures: Current for the first angle, Previous for the second.
+    ''' Queues the frame's pictures: Current for the first angle, Previous for the second. A frame
+    ''' read where nothing is recorded takes its place too (v keeps the picture shown), so the
+    ''' decoder thread waits once the places are full instead of reading on.
     ''' </summary>
     Public Sub b(ByVal frame As gzzzzze, ByVal layout As OverlayLayout, ByVal reverse As Boolean)
-        If frame Is Nothing OrElse (frame.Current Is Nothing AndAlso frame.Previous Is Nothing) Then Return
+        If frame Is Nothing Then Return
         Dim queued As New QueuedFrame With {.Layout = layout, .Time = frame.Time}
         queued.Primary = Me.ToPixels(frame.Current)
         queued.Secondary = If(frame.Previous Is frame.Current, queued.Primary, Me.ToPixels(frame.Previous))

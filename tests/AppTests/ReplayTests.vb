@@ -93,4 +93,69 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The name of the colour at the middle of the replay input's picture (channel A's output
+    ''' texture): Red or Blue where it is one of them after the trip through the recorded frames,
+    ''' else its own name.
+    ''' </summary>
+    Private Shared Function Shown(ByVal replay As ReplayInput) As String
+        Dim pixel As Color
+        Using frame As Bitmap = replay.Texture.ToBitmap()
+            pixel = frame.GetPixel(frame.Width \ 2, frame.Height \ 2)
+        End Using
+        For Each colour As Color In {Color.Red, Color.Blue}
+            If Math.Abs(CInt(pixel.R) - colour.R) <= 8 AndAlso Math.Abs(CInt(pixel.G) - colour.G) <= 8 AndAlso Math.Abs(CInt(pixel.B) - colour.B) <= 8 Then Return colour.Name
+        Next
+        Return pixel.Name
+    End Function
+
+    ''' <summary>
+    ''' The colours channel A shows from now until stop has shown or seconds have passed, each
+    ''' once in the order they came.
+    ''' </summary>
+    Private Shared Function ColoursShown(ByVal replay As ReplayInput, ByVal stopAt As String, ByVal seconds As Integer) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < until AndAlso Not seen.Contains(stopAt)
+            Dim colour As String = Shown(replay)
+            If seen.Count = 0 OrElse seen(seen.Count - 1) <> colour Then seen.Add(colour)
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+        Return seen
+    End Function
+
+    ''' <summary>
+    ''' A replay input recording the camera for one second of red and one of blue, with an event
+    ''' marked in after the first half second of red and out at the end.
+    ''' </summary>
+    Private Shared Function RecordRedThenBlue(ByVal camera As CallPanelBase) As ReplayInput
+        Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(camera))
+        replay.StartRecording()
+        Thread.Sleep(500)
+        replay.MarkIn(True)
+        Thread.Sleep(1000)
+        camera.Colour = Color.Blue
+        Thread.Sleep(1000)
+        replay.MarkOut()
+        replay.StopRecording()
+        Return replay
+    End Function
+
+    <Fact>
+    Public Sub AnEventMarkedInAndOutPlaysBackOnChannelAWithTheFramesRecorded()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
+            Assert.True(replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current))
+            Dim seen As List(Of String) = ColoursShown(replay, "Blue", 10)
+            Dim text As String = String.Join(",", seen)
+            Assert.True(seen.Contains("Red") AndAlso seen.Contains("Blue"), text)
+            Assert.True(seen.IndexOf("Red") = seen.IndexOf("Blue") - 1, text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
