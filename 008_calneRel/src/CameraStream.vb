@@ -148,6 +148,9 @@ Friend MustInherit Class CameraStream
             If Not m_Recording Then Return
             Dim time As Long = ((m_Recorder.GetElapsedTicks() - m_Delay) \ m_FrameDuration) * m_FrameDuration
             If time <= m_LastFrameTime Then time = m_LastFrameTime + m_FrameDuration
+            ' A frame a slot or more late: the slots between take the last frame again, so the index
+            ' holds a frame at every frame duration, the steps the channels read it in.
+            If m_LastFrame IsNot Nothing AndAlso time > m_LastFrameTime + m_FrameDuration Then Me.Advance(CInt((time - m_LastFrameTime) \ m_FrameDuration) - 1)
             m_LastFrame = encoded
             Me.Write(encoded, time, False)
         End SyncLock

@@ -158,4 +158,30 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TheSpeedSetIsTheSpeedTheEventPlaysAtAndJumpingBackFramesShowsTheEarlierFrame()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
+            Assert.True(replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetSpeed, "0.5", ReplayChannelType.Current))
+            Assert.Equal(0.5, replay.Channel.Speed)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current)
+            ColoursShown(replay, "Red", 10)
+            Dim clock As Stopwatch = Stopwatch.StartNew()
+            Assert.Contains("Blue", ColoursShown(replay, "Blue", 10))
+            ' About a second of red was recorded in the event: at half speed it shows for two.
+            Assert.True(clock.Elapsed.TotalSeconds > 1.5, clock.Elapsed.ToString())
+
+            ' Twenty frames back from the first blue ones is red, and twenty on from there blue again.
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "-=20", ReplayChannelType.Current)
+            Assert.Contains("Red", ColoursShown(replay, "Red", 5))
+            Assert.False(replay.Channel.Playing)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "+=20", ReplayChannelType.Current)
+            Assert.Contains("Blue", ColoursShown(replay, "Blue", 5))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
