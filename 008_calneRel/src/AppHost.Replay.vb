@@ -8,7 +8,8 @@ Partial Friend NotInheritable Class AppHost
 
     ''' <summary>
     ''' Opens the session in folder as a replay input: the services it draws on are made where the
-    ''' start made none, the input goes into the input list and its panel is shown.
+    ''' start made none, the input goes into the input list and its panel is shown, and channel B
+    ''' gets its own input (" - B").
     ''' </summary>
     Friend Shared Function OpenReplay(ByVal folder As String) As ReplayInput
         If AppState.Scheduler Is Nothing Then AppState.Scheduler = New sc
@@ -19,6 +20,7 @@ Partial Friend NotInheritable Class AppHost
         Dim input As New ReplayInput(Guid.NewGuid, folder)
         AppState.Channels.AddInput(input, True, True, True)
         input.ShowReplayWindow()
+        ReplayInput.RefreshActiveInstance()
         Return input
     End Function
 

@@ -94,11 +94,11 @@ Public Class ReplayTests
     End Sub
 
     ''' <summary>
-    ''' The name of the colour at the middle of the replay input's picture (channel A's output
+    ''' The name of the colour at the middle of the input's picture (a replay channel's output
     ''' texture): Red or Blue where it is one of them after the trip through the recorded frames,
     ''' else its own name.
     ''' </summary>
-    Private Shared Function Shown(ByVal replay As ReplayInput) As String
+    Private Shared Function Shown(ByVal replay As CallPanelBase) As String
         Dim pixel As Color
         Using frame As Bitmap = replay.Texture.ToBitmap()
             pixel = frame.GetPixel(frame.Width \ 2, frame.Height \ 2)
@@ -110,10 +110,10 @@ Public Class ReplayTests
     End Function
 
     ''' <summary>
-    ''' The colours channel A shows from now until stop has shown or seconds have passed, each
+    ''' The colours the input shows from now until stopAt has shown or seconds have passed, each
     ''' once in the order they came.
     ''' </summary>
-    Private Shared Function ColoursShown(ByVal replay As ReplayInput, ByVal stopAt As String, ByVal seconds As Integer) As List(Of String)
+    Private Shared Function ColoursShown(ByVal replay As CallPanelBase, ByVal stopAt As String, ByVal seconds As Integer) As List(Of String)
         Dim seen As New List(Of String)
         Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
         While DateTime.Now < until AndAlso Not seen.Contains(stopAt)
@@ -179,6 +179,26 @@ Public Class ReplayTests
             Assert.False(replay.Channel.Playing)
             replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "+=20", ReplayChannelType.Current)
             Assert.Contains("Blue", ColoursShown(replay, "Blue", 5))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChannelBHasItsOwnInputThatPlaysTheEventInModeB()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
+            Dim b As ReplayPreviewInput = ReplayPreviewInput.GetCurrent()
+            Assert.Contains(b, AppState.Channels.Inputs)
+            Assert.Equal(replay.zj & " - B", b.DisplayTitle)
+
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectChannelB, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.B)
+            Dim seen As List(Of String) = ColoursShown(b, "Blue", 10)
+            Dim text As String = String.Join(",", seen)
+            Assert.True(seen.Contains("Red") AndAlso seen.IndexOf("Red") = seen.IndexOf("Blue") - 1, text)
         Finally
             f.Close()
         End Try
