@@ -56,11 +56,11 @@ Partial Friend Class CallPanelBase
     End Property
 
     ''' <summary>
-    ''' The title under the engine's name.
+    ''' The input's own title under the engine's name (the replay input's without its " - A").
     ''' </summary>
     Public ReadOnly Property zj As String
         Get
-            Return Me.DisplayTitle
+            Return Me.Title
         End Get
     End Property
 

@@ -19,6 +19,7 @@ Partial Friend Class mj
         input.SetupPanel(p)
         Me.WireClicks(p, input)
         panel.Controls.Add(p)
+        p.BringToFront()
         panel.Width += p.Width
     End Sub
 

@@ -67,6 +67,8 @@ Partial Friend Class mj
         If showPanel AndAlso m_Holder IsNot Nothing Then
             Dim p As New Panel With {.Width = 160, .Height = 110, .BackColor = Color.FromArgb(26, 60, 117), .Margin = New Padding(2)}
             input.SetupPanel(p)
+            ' The panel grows to hold what the input put in it (the replay input's mini panel).
+            p.Height = Math.Max(p.Height, p.Controls.Cast(Of Control)().Select(Function(c) c.Bottom).DefaultIfEmpty(0).Max())
             Me.WireClicks(p, input)
             m_Panels(input) = p
             Me.LayoutPanels()

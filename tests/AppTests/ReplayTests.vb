@@ -192,7 +192,7 @@ Public Class ReplayTests
             Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
             Dim b As ReplayPreviewInput = ReplayPreviewInput.GetCurrent()
             Assert.Contains(b, AppState.Channels.Inputs)
-            Assert.Equal(replay.zj & " - B", b.DisplayTitle)
+            Assert.Equal(replay.Title & " - B", b.DisplayTitle)
 
             replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectChannelB, "", ReplayChannelType.Current)
             replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.B)
