@@ -20,6 +20,7 @@ Partial Friend NotInheritable Class AppHost
         Dim input As New ReplayInput(Guid.NewGuid, folder)
         AppState.Channels.AddInput(input, True, True, True)
         input.ShowReplayWindow()
+        input.QueueRefresh()
         ReplayInput.RefreshActiveInstance()
         Return input
     End Function
