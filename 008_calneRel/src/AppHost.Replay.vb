@@ -8,7 +8,8 @@ Partial Friend NotInheritable Class AppHost
 
     ''' <summary>
     ''' Opens the session in folder as a replay input: the services it draws on are made where the
-    ''' start made none, the input goes into the input list and its panel is shown.
+    ''' start made none, the input goes into the input list and its panel is shown, and channel B
+    ''' gets its own input (" - B").
     ''' </summary>
     Friend Shared Function OpenReplay(ByVal folder As String) As ReplayInput
         If AppState.Scheduler Is Nothing Then AppState.Scheduler = New sc
@@ -20,6 +21,7 @@ Partial Friend NotInheritable Class AppHost
         AppState.Channels.AddInput(input, True, True, True)
         input.ShowReplayWindow()
         input.QueueRefresh()
+        ReplayInput.RefreshActiveInstance()
         Return input
     End Function
 
