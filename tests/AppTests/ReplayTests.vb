@@ -186,65 +186,6 @@ Public Class ReplayTests
             Dim copy As Integer = Ids(panel)(1)
             Assert.DoesNotContain(copy, original)
             Assert.NotEqual(duplicate, copy)
-    ''' The name of the colour at the middle of the input's picture (a replay channel's output
-    ''' texture): Red or Blue where it is one of them after the trip through the recorded frames,
-    ''' else its own name.
-    ''' </summary>
-    Private Shared Function Shown(ByVal replay As CallPanelBase) As String
-        Dim pixel As Color
-        Using frame As Bitmap = replay.Texture.ToBitmap()
-            pixel = frame.GetPixel(frame.Width \ 2, frame.Height \ 2)
-        End Using
-        For Each colour As Color In {Color.Red, Color.Blue}
-            If Math.Abs(CInt(pixel.R) - colour.R) <= 8 AndAlso Math.Abs(CInt(pixel.G) - colour.G) <= 8 AndAlso Math.Abs(CInt(pixel.B) - colour.B) <= 8 Then Return colour.Name
-        Next
-        Return pixel.Name
-    End Function
-
-    ''' <summary>
-    ''' The colours the input shows from now until stopAt has shown or seconds have passed, each
-    ''' once in the order they came.
-    ''' </summary>
-    Private Shared Function ColoursShown(ByVal replay As CallPanelBase, ByVal stopAt As String, ByVal seconds As Integer) As List(Of String)
-        Dim seen As New List(Of String)
-        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
-        While DateTime.Now < until AndAlso Not seen.Contains(stopAt)
-            Dim colour As String = Shown(replay)
-            If seen.Count = 0 OrElse seen(seen.Count - 1) <> colour Then seen.Add(colour)
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-        Return seen
-    End Function
-
-    ''' <summary>
-    ''' A replay input recording the camera for one second of red and one of blue, with an event
-    ''' marked in after the first half second of red and out at the end.
-    ''' </summary>
-    Private Shared Function RecordRedThenBlue(ByVal camera As CallPanelBase) As ReplayInput
-        Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(camera))
-        replay.StartRecording()
-        Thread.Sleep(500)
-        replay.MarkIn(True)
-        Thread.Sleep(1000)
-        camera.Colour = Color.Blue
-        Thread.Sleep(1000)
-        replay.MarkOut()
-        replay.StopRecording()
-        Return replay
-    End Function
-
-    <Fact>
-    Public Sub AnEventMarkedInAndOutPlaysBackOnChannelAWithTheFramesRecorded()
-        Dim f As New frmmain()
-        f.Show()
-        Try
-            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
-            Assert.True(replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current))
-            Dim seen As List(Of String) = ColoursShown(replay, "Blue", 10)
-            Dim text As String = String.Join(",", seen)
-            Assert.True(seen.Contains("Red") AndAlso seen.Contains("Blue"), text)
-            Assert.True(seen.IndexOf("Red") = seen.IndexOf("Blue") - 1, text)
         Finally
             f.Close()
         End Try
@@ -313,26 +254,6 @@ Public Class ReplayTests
             Assert.Equal("Saves", session.Events(19))
             Assert.Equal({30L, 10L}, session.Events.GetAll(19).Select(Function(x) x.InPoint \ 10000000L).ToArray())
             Assert.Equal({20L}, session.Events.GetAll(0).Select(Function(x) x.InPoint \ 10000000L).ToArray())
-    Public Sub TheSpeedSetIsTheSpeedTheEventPlaysAtAndJumpingBackFramesShowsTheEarlierFrame()
-        Dim f As New frmmain()
-        f.Show()
-        Try
-            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
-            Assert.True(replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetSpeed, "0.5", ReplayChannelType.Current))
-            Assert.Equal(0.5, replay.Channel.Speed)
-            replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current)
-            ColoursShown(replay, "Red", 10)
-            Dim clock As Stopwatch = Stopwatch.StartNew()
-            Assert.Contains("Blue", ColoursShown(replay, "Blue", 10))
-            ' About a second of red was recorded in the event: at half speed it shows for two.
-            Assert.True(clock.Elapsed.TotalSeconds > 1.5, clock.Elapsed.ToString())
-
-            ' Twenty frames back from the first blue ones is red, and twenty on from there blue again.
-            replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "-=20", ReplayChannelType.Current)
-            Assert.Contains("Red", ColoursShown(replay, "Red", 5))
-            Assert.False(replay.Channel.Playing)
-            replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "+=20", ReplayChannelType.Current)
-            Assert.Contains("Blue", ColoursShown(replay, "Blue", 5))
         Finally
             f.Close()
         End Try
@@ -537,6 +458,103 @@ Public Class ReplayTests
             replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents2, "", ReplayChannelType.Current)
             replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectEvents1, "", ReplayChannelType.Current)
             Assert.Equal({10L, 20L, 30L}, Rows(panel))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The name of the colour at the middle of the input's picture (a replay channel's output
+    ''' texture): Red or Blue where it is one of them after the trip through the recorded frames,
+    ''' else its own name.
+    ''' </summary>
+    Private Shared Function Shown(ByVal replay As CallPanelBase) As String
+        Dim pixel As Color
+        Using frame As Bitmap = replay.Texture.ToBitmap()
+            pixel = frame.GetPixel(frame.Width \ 2, frame.Height \ 2)
+        End Using
+        For Each colour As Color In {Color.Red, Color.Blue}
+            If Math.Abs(CInt(pixel.R) - colour.R) <= 8 AndAlso Math.Abs(CInt(pixel.G) - colour.G) <= 8 AndAlso Math.Abs(CInt(pixel.B) - colour.B) <= 8 Then Return colour.Name
+        Next
+        Return pixel.Name
+    End Function
+
+    ''' <summary>
+    ''' The colours the input shows from now until stopAt has shown or seconds have passed, each
+    ''' once in the order they came.
+    ''' </summary>
+    Private Shared Function ColoursShown(ByVal replay As CallPanelBase, ByVal stopAt As String, ByVal seconds As Integer) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < until AndAlso Not seen.Contains(stopAt)
+            Dim colour As String = Shown(replay)
+            If seen.Count = 0 OrElse seen(seen.Count - 1) <> colour Then seen.Add(colour)
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+        Return seen
+    End Function
+
+    ''' <summary>
+    ''' A replay input recording the camera for one second of red and one of blue, with an event
+    ''' marked in after the first half second of red and out at the end.
+    ''' </summary>
+    Private Shared Function RecordRedThenBlue(ByVal camera As CallPanelBase) As ReplayInput
+        Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(camera))
+        replay.StartRecording()
+        Thread.Sleep(500)
+        replay.MarkIn(True)
+        Thread.Sleep(1000)
+        camera.Colour = Color.Blue
+        Thread.Sleep(1000)
+        replay.MarkOut()
+        replay.StopRecording()
+        Return replay
+    End Function
+
+    <Fact>
+    Public Sub AnEventMarkedInAndOutPlaysBackOnChannelAWithTheFramesRecorded()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
+            Assert.True(replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current))
+            Dim seen As List(Of String) = ColoursShown(replay, "Blue", 10)
+            Dim text As String = String.Join(",", seen)
+            Assert.True(seen.Contains("Red") AndAlso seen.Contains("Blue"), text)
+            Assert.True(seen.IndexOf("Red") = seen.IndexOf("Blue") - 1, text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheSpeedSetIsTheSpeedTheEventPlaysAtAndJumpingBackFramesShowsTheEarlierFrame()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim replay As ReplayInput = RecordRedThenBlue(AddBlank(Color.Red))
+            Assert.True(replay.ExecuteShortcutAction(ShortcutFunction.ReplaySetSpeed, "0.5", ReplayChannelType.Current))
+            Assert.Equal(0.5, replay.Channel.Speed)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current)
+            ColoursShown(replay, "Red", 10)
+            Dim clock As Stopwatch = Stopwatch.StartNew()
+            Assert.Contains("Blue", ColoursShown(replay, "Blue", 10))
+            ' About a second of red was recorded in the event: at half speed it shows for two.
+            Assert.True(clock.Elapsed.TotalSeconds > 1.5, clock.Elapsed.ToString())
+
+            ' Twenty frames back from the first blue ones is red, and twenty on from there blue again.
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "-=20", ReplayChannelType.Current)
+            Assert.Contains("Red", ColoursShown(replay, "Red", 5))
+            Assert.False(replay.Channel.Playing)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "+=20", ReplayChannelType.Current)
+            Assert.Contains("Blue", ColoursShown(replay, "Blue", 5))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChannelBHasItsOwnInputThatPlaysTheEventInModeB()
         Dim f As New frmmain()
         f.Show()
