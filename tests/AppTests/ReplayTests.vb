@@ -380,7 +380,7 @@ Public Class ReplayTests
             Assert.Equal("3", element.Attribute("events").Value)
             Assert.Equal("True", element.Attribute("recording").Value)
             Assert.Equal("1", element.Attribute("cameraA").Value)
-            Assert.Equal(replay.ID.ToString(), state.Element("inputs").Elements("input").Last().Attribute("key").Value)
+            Assert.Equal(AppState.Channels.Inputs.Select(Function(i) i.ID.ToString()), state.Element("inputs").Elements("input").Select(Function(x) x.Attribute("key").Value))
         Finally
             f.Close()
         End Try
