@@ -496,7 +496,7 @@ Public Class ReplayTests
     End Function
 
     ''' <summary>
-    ''' A replay input recording the camera for one second of red and one of blue, with an event
+    ''' A replay input recording the camera for two seconds of red and one of blue, with an event
     ''' marked in after the first half second of red and out at the end.
     ''' </summary>
     Private Shared Function RecordRedThenBlue(ByVal camera As CallPanelBase) As ReplayInput
@@ -504,7 +504,7 @@ Public Class ReplayTests
         replay.StartRecording()
         Thread.Sleep(500)
         replay.MarkIn(True)
-        Thread.Sleep(1000)
+        Thread.Sleep(2000)
         camera.Colour = Color.Blue
         Thread.Sleep(1000)
         replay.MarkOut()
@@ -540,8 +540,8 @@ Public Class ReplayTests
             ColoursShown(replay, "Red", 10)
             Dim clock As Stopwatch = Stopwatch.StartNew()
             Assert.Contains("Blue", ColoursShown(replay, "Blue", 10))
-            ' About a second of red was recorded in the event: at half speed it shows for two.
-            Assert.True(clock.Elapsed.TotalSeconds > 1.5, clock.Elapsed.ToString())
+            ' Two seconds of red were recorded in the event: at half speed they show for four.
+            Assert.True(clock.Elapsed.TotalSeconds > 3, clock.Elapsed.ToString())
 
             ' Twenty frames back from the first blue ones is red, and twenty on from there blue again.
             replay.ExecuteShortcutAction(ShortcutFunction.ReplayJumpFrames, "-=20", ReplayChannelType.Current)
