@@ -168,6 +168,7 @@ Partial Friend Class hh
             If sy <> lastRow Then
                 sourceLocked.Data.Position = CLng(sy) * sourceLocked.Pitch
                 sourceLocked.Data.Read(src, 0, src.Length)
+                Buffer.BlockCopy(src, 0, srcPixels, 0, src.Length)
                 lastRow = sy
                 opaque = opacity >= 1
                 For a As Integer = 3 To src.Length - 1 Step 4
@@ -178,7 +179,6 @@ Partial Friend Class hh
             locked.Data.Position = CLng(y) * locked.Pitch + left * 4
             If opaque Then
                 ' At full opacity over an opaque row the blend gives the source pixels.
-                Buffer.BlockCopy(src, 0, srcPixels, 0, src.Length)
                 For i As Integer = 0 To sourceX.Length - 1
                     dstPixels(i) = srcPixels(sourceX(i) \ 4)
                 Next
