@@ -130,6 +130,13 @@ Public Class SRTSendReceive
                         End If
                     End If
                     stage = "Accept"
+                    ' Dispose may have run after the last connection broke and before this pass
+                    ' made a new listener, which it then never closed: nothing would wake the accept.
+                    If m_Thread.IsThreadExited Then
+                        SRT.srt_close(m_Listener)
+                        m_Listener = SRT.SRT_INVALID_SOCK
+                        Return SRT.SRT_INVALID_SOCK
+                    End If
                     sck = SRT.srt_accept(m_Listener, IntPtr.Zero, IntPtr.Zero)
                     If sck = SRT.SRT_INVALID_SOCK Then Fail(stage)
 
