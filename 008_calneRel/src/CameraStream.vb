@@ -116,10 +116,12 @@ Friend MustInherit Class CameraStream
         m_Data = New FileStream(m_Segment.c(), FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
         m_VideoIndex = New CachedSegment(m_Segment.b(False))
         m_AudioIndex = New CachedSegment(m_Segment.b(True))
-        m_VideoIndexFile = New FileStream(m_VideoIndex.FilePath, FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
-        m_AudioIndexFile = New FileStream(m_AudioIndex.FilePath, FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
+        ' Shared before its file exists: a reader that finds the file takes this index, not an
+        ' empty copy loaded from the file that the writer never adds to.
         m_Recorder.TempFiles.Register(m_VideoIndex)
         m_Recorder.TempFiles.Register(m_AudioIndex)
+        m_VideoIndexFile = New FileStream(m_VideoIndex.FilePath, FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
+        m_AudioIndexFile = New FileStream(m_AudioIndex.FilePath, FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
         m_Recorder.ApplySampleTiming(m_Slot, m_VideoIndex)
         m_Recorder.ApplyAudioTiming(m_Slot, m_AudioIndex)
     End Sub
