@@ -61,7 +61,7 @@ Partial Friend Class ShortcutManager
 
 
     ' shortcut events
-    Protected Sub RefreshAll()
+    Friend Sub RefreshAll()
         zzze()
         NotifyUpdate()
         StartupHelper.a()
@@ -407,6 +407,14 @@ Partial Friend Class ShortcutManager
     Public Sub MoveDown(ByVal sc As Shortcut)
         MoveLater(sc, _globalShortcuts)
         MoveLater(sc, _importedShortcuts)
+    End Sub
+
+    ''' <summary>
+    ''' Takes the shortcut out of whichever list holds it.
+    ''' </summary>
+    Public Sub Remove(ByVal sc As Shortcut)
+        _globalShortcuts.Remove(sc)
+        _importedShortcuts.Remove(sc)
     End Sub
 
 

@@ -18,9 +18,9 @@ Public Class ScreenTests
 
     ''' <summary>
     ''' Runs the action while a timer closes every window it opens (message boxes, modal dialogs),
-    ''' and returns those windows.
+    ''' and returns those windows; seen looks at each one before it closes.
     ''' </summary>
-    Private Shared Function CloseOpenedWindows(action As Action) As List(Of Form)
+    Private Shared Function CloseOpenedWindows(action As Action, Optional seen As Action(Of Form) = Nothing) As List(Of Form)
         Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim opened As New List(Of Form)
         Using t As New Timer With {.Interval = 300}
@@ -28,6 +28,7 @@ Public Class ScreenTests
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If Not before.Contains(f) AndAlso f.Visible Then
                                            opened.Add(f)
+                                           If seen IsNot Nothing Then seen(f)
                                            f.Close()
                                        End If
                                    Next
@@ -185,10 +186,84 @@ Public Class ScreenTests
     Public Sub ExternalOutputSettingsOpensTheSettingsWindowAtItsPage()
         Dim main As New frmmain()
         main.Show()
-        Dim opened = CloseOpenedWindows(Sub() main.SettingsToolStripMenuItem.PerformClick())
-        Dim settings As frmSettings = opened.OfType(Of frmSettings).Single()
-        Assert.Equal("External Output", settings.SelectedMenu)
+        Dim asked As String = Nothing, page As String = Nothing
+        Dim rows As New List(Of String)
+        CloseOpenedWindows(Sub() main.SettingsToolStripMenuItem.PerformClick(),
+                           Sub(f)
+                               Dim settings As frmSettings = CType(f, frmSettings)
+                               asked = settings.SelectedMenu
+                               page = CStr(settings.SettingsMenu.SelectedItem)
+                               If settings.GridPanel.Visible AndAlso Not settings.pShortcuts.Visible Then
+                                   rows = settings.GridPanel.Controls.OfType(Of Label).Select(Function(l) l.Text).ToList
+                               End If
+                           End Sub)
         main.Close()
+        Assert.Equal("Outputs / NDI / SRT", page)
+        Assert.Equal(asked, page)
+        Assert.Equal(Enumerable.Range(1, 9).Select(Function(i) "Output " & i), rows)
+    End Sub
+
+    ''' <summary>
+    ''' The settings window at its Shortcuts page over a new store that holds these shortcuts.
+    ''' </summary>
+    Private Shared Function ShortcutsPage(ParamArray shortcuts As calneRel.Shortcut()) As frmSettings
+        Global.My.MySettings.Default.ShortcutsXML = ""
+        If AppState.Channels Is Nothing Then AppState.Channels = New mj(Nothing)
+        AppState.Bridge = New ShortcutManager()
+        AppState.Bridge.ApplyTemplate(New ShortcutsTemplate With {.Name = "t", .Shortcuts = shortcuts})
+        Dim f As New frmSettings With {.SelectedMenu = "Shortcuts"}
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Private Shared Function Listed(f As frmSettings) As calneRel.Shortcut()
+        Return f.lstShortcuts.Items.Cast(Of ListViewItem).Select(Function(item) CType(item.Tag, calneRel.Shortcut)).ToArray
+    End Function
+
+    Private Shared Function Values(f As frmSettings) As String()
+        Return Listed(f).Select(Function(sc) sc.StaticValue).ToArray
+    End Function
+
+    Private Shared Function NewShortcut(key As vMixKeys, value As String) As calneRel.Shortcut
+        Return New calneRel.Shortcut With {.Key = key, .Function = "SetDynamicValue1", .StaticValue = value}
+    End Function
+
+    <Fact>
+    Public Sub ShortcutsPageMovesAndDuplicatesAndOKKeepsThem()
+        Dim a As calneRel.Shortcut = NewShortcut(vMixKeys.F5, "a")
+        Dim b As calneRel.Shortcut = NewShortcut(vMixKeys.F6, "b")
+        Using f As frmSettings = ShortcutsPage(a, b)
+            Assert.True(f.pShortcuts.Visible)
+            f.lstShortcuts.Items(0).Selected = True
+            f.cmdDown.PerformClick()
+            f.cmdCloneShortcut.PerformClick()
+            Assert.Equal({"b", "a", "a"}, Values(f))
+            f.cmdOK.PerformClick()
+        End Using
+
+        ' the store reloads from the settings, as at the next start
+        AppState.Bridge = New ShortcutManager()
+        Using f As New frmSettings With {.SelectedMenu = "Shortcuts"}
+            f.Show()
+            Dim ids As Guid() = Listed(f).Select(Function(sc) sc.ID).ToArray
+            Assert.Equal({"b", "a", "a"}, Values(f))
+            Assert.Equal({b.ID, a.ID}, ids.Take(2))
+            Assert.NotEqual(a.ID, ids(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShortcutsPageRemovesTheSelectedAndNothingWithoutASelection()
+        Using f As frmSettings = ShortcutsPage(NewShortcut(vMixKeys.F5, "a"), NewShortcut(vMixKeys.F6, "b"))
+            f.lstShortcuts.Items(1).Selected = True
+            f.cmdRemoveShortcut.PerformClick()
+            Assert.Equal({"a"}, Values(f))
+            Assert.Empty(f.lstShortcuts.SelectedItems)
+            f.cmdUp.PerformClick()
+            f.cmdRemoveShortcut.PerformClick()
+            Assert.Equal({"a"}, Values(f))
+        End Using
     End Sub
 
 End Class

@@ -136,7 +136,7 @@ Partial Class frmmain
     End Sub
 
     Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingsToolStripMenuItem.Click
-        ShowSettings("External Output")
+        ShowSettings("Outputs / NDI / SRT")
     End Sub
 
     ''' <summary>
