@@ -8,7 +8,9 @@ Namespace My
         ''' </summary>
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As ApplicationServices.StartupEventArgs) Handles Me.Startup
             If AppHost.Current.c() <> Global.EC.EC.EditionResult.OK Then
-                My.Forms.frmManual.ShowDialog()
+                ' A registration ends the start: its files apply at the next one.
+                e.Cancel = My.Forms.frmManual.ShowDialog() = DialogResult.OK
+                My.Forms.frmManual = Nothing
             End If
         End Sub
 

@@ -20,7 +20,12 @@ Public Class LicenseManager
     ''' Checks the stored edition and signature files; on OK the edition is held.
     ''' </summary>
     Public Function c() As EC.EC.EditionResult
-        Return License.GE(Path.Combine(m_Folder, "EditionStore.xml"), Path.Combine(m_Folder, "Signature.xml"))
+        Try
+            Return License.GE(Path.Combine(m_Folder, "EditionStore.xml"), Path.Combine(m_Folder, "Signature.xml"))
+        Catch ex As FormatException
+            ' GE throws on a signature that is not Base64: a damaged pair like any other.
+            Return EC.EC.EditionResult.Corrupt
+        End Try
     End Function
 
     ''' <summary>

@@ -22,6 +22,7 @@ Public Class frmManual
         End If
 
         LicenseManager.Instance.RegisterManual(txtEditionStore.Text, txtSignature.Text)
+        Me.DialogResult = Windows.Forms.DialogResult.OK
 
         ' Application.Exit closes every open form, not just this dialog, so the user must restart.
         MsgBox("Please restart calneRel to complete the registration", MsgBoxStyle.Information)
