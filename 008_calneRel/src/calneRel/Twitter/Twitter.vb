@@ -370,7 +370,7 @@ Public Class TwitterAPI
 
         Dim response As String = MakeRequest(uri, type, params, body)
 
-        Dim xml As XmlDocument = JsonXmlConverter.ConvertToXML(response)
+        Dim xml As XmlDocument = JSON.ConvertToXML(response)
 
 
         Return xml
@@ -391,7 +391,7 @@ Public Class TwitterAPI
         Dim output As Byte() = wC.UploadValues(url, params)
         Dim response As String = Encoding.UTF8.GetString(output)
 
-        Dim xml As XmlDocument = JsonXmlConverter.ConvertToXML(response)
+        Dim xml As XmlDocument = JSON.ConvertToXML(response)
         Return xml
     End Function
 
