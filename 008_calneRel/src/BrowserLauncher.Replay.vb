@@ -60,8 +60,4 @@ Partial Friend Class BrowserLauncher
         Return Double.TryParse(text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, value)
     End Function
 
-    Friend Shared Sub FillEnumComboBox(ByVal combo As ComboBox, ByVal value As [Enum], ByVal selected As Integer)
-        FillEnumCombo(combo, value, selected)
-    End Sub
-
 End Class

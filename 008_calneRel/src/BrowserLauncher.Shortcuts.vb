@@ -24,7 +24,7 @@ Partial Friend Class BrowserLauncher
     ''' <summary>
     ''' Fills a combo with the names of value's enum and selects the one whose number is selected.
     ''' </summary>
-    Friend Shared Sub FillEnumCombo(ByVal cbo As ComboBox, ByVal value As [Enum], ByVal selected As Integer)
+    Friend Shared Sub FillEnumComboBox(ByVal cbo As ComboBox, ByVal value As [Enum], ByVal selected As Integer)
         cbo.Items.Clear()
         For Each x As [Enum] In [Enum].GetValues(value.GetType)
             Dim index As Integer = cbo.Items.Add(x.ToString)

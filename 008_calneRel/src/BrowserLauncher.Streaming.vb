@@ -30,7 +30,7 @@ Partial Friend Class BrowserLauncher
     End Sub
 
     ''' <summary>
-    ''' The member named by the combo's selection (as FillEnumCombo lists them), or value when
+    ''' The member named by the combo's selection (as FillEnumComboBox lists them), or value when
     ''' nothing is selected.
     ''' </summary>
     Friend Shared Function GetSelectedEnum(cb As ComboBox, value As [Enum]) As [Enum]

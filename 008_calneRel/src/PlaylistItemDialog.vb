@@ -24,7 +24,7 @@ Friend Class PlaylistItemDialog
             ' TryParse already accepted this text as an integer, so "500" becomes 500 ms. Negative
             ' integers also pass.
             Me.Item.TransitionDuration = TimeSpan.FromMilliseconds(CDbl(TransitionDurationTextBox.Text))
-            Me.Item.Transition = CType(BrowserLauncher.GetSelection(TransitionComboBox, Me.Item.Transition), TransitionEffect)
+            Me.Item.Transition = CType(BrowserLauncher.GetSelectedEnum(TransitionComboBox, Me.Item.Transition), TransitionEffect)
             ' Must follow the Transition read. A non-stinger choice resets Stinger to 0, and with
             ' no selection Stinger is left as it was.
             Me.setStingter()
@@ -39,7 +39,7 @@ Friend Class PlaylistItemDialog
     End Sub
 
     Private Sub frmPlayListItem_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AppState.FormHelper.Init(Me)
+        ThemeStore.InitializeComponentWithStore(Me)
         ' Durations of a day or more roll into the next date, so 25:00:00 shows as 01:00:00.
         DurationPicker.Value = Today.AddMilliseconds(Me.Item.Duration.TotalMilliseconds)
         If Me.Item.Position >= TimeSpan.Zero Then
@@ -50,7 +50,7 @@ Friend Class PlaylistItemDialog
         End If
 
         TransitionComboBox.Items.Clear()
-        BrowserLauncher.InitList(TransitionComboBox, Me.Item.Transition, CInt(Me.Item.Transition))
+        BrowserLauncher.FillEnumComboBox(TransitionComboBox, Me.Item.Transition, CInt(Me.Item.Transition))
 
         ' Runs after InitList so the four stinger names are the last items, which the Count - 4 to
         ' Count - 1 indexes rely on. A saved Stinger of 1 to 4 overrides the transition InitList
@@ -62,7 +62,7 @@ Friend Class PlaylistItemDialog
         Me.Item.FillDisplayType(DisplayTypeComboBox)
 
         Dim inp As CallPanelBase
-        inp = AppState.Channels.GetInput(Me.Item.InputKey)
+        inp = AppState.Channels.FindInput(Me.Item.InputKey)
 
         If inp IsNot Nothing Then
             If inp.IsSelectable Then

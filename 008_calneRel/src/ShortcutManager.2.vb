@@ -82,7 +82,7 @@ Partial Friend Class ShortcutManager
     End Sub
 
     Public Sub FillDisplayFlagsCombo(cbo As ComboBox, ByVal t As ShortcutDisplay, ByVal f As ShortcutDisplay)
-        BrowserLauncher.FillEnumCombo(cbo, t, CInt(t))
+        BrowserLauncher.FillEnumComboBox(cbo, t, CInt(t))
         Dim flag As ShortcutDisplay
         ' Walks backwards so RemoveAt does not skip the entry after a removed one.
         For i As Integer = cbo.Items.Count - 1 To 0 Step -1

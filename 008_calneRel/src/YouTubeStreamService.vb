@@ -144,7 +144,7 @@ Class YouTubeStreamService
         cb.EndUpdate()
     End Sub
     Public Sub FillPrivacyList(cb As ComboBox)
-        BrowserLauncher.FillEnumCombo(cb, Me.privacyStatus, CInt(Me.privacyStatus))
+        BrowserLauncher.FillEnumComboBox(cb, Me.privacyStatus, CInt(Me.privacyStatus))
     End Sub
     Public Function GetAccount() As String
         If auth.f() Then

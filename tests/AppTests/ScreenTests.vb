@@ -156,6 +156,40 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub PlaylistItemDialogShowsAnItemAndOkWritesItBack()
+        If AppState.Channels Is Nothing Then AppState.Channels = New mj(Nothing)
+        Dim item As New PlaylistItem With {.Duration = New TimeSpan(0, 1, 30), .Position = TimeSpan.FromSeconds(-1), .Transition = TransitionEffect.Wipe,
+                                           .TransitionDuration = TimeSpan.FromMilliseconds(750), .DisplayType = 1}
+        Using f As New PlaylistItemDialog With {.Item = item}
+            f.Show()
+            Assert.Equal(New TimeSpan(0, 1, 30), f.DurationPicker.Value.TimeOfDay)
+            Assert.False(f.StartingPositionCheckBox.Checked)
+            Assert.Equal("Wipe", f.TransitionComboBox.SelectedItem)
+            Assert.Equal("750", f.TransitionDurationTextBox.Text)
+            Assert.Equal("PictureInPicture", f.DisplayTypeComboBox.SelectedItem)
+
+            f.StartingPositionCheckBox.Checked = True
+            f.PositionPicker.Value = Today.AddSeconds(20)
+            f.TransitionComboBox.SelectedItem = "Stinger2"
+            f.DisplayTypeComboBox.SelectedIndex = 0
+            f.TransitionDurationTextBox.Text = "soon"
+            Dim errors = ErrorsShownBy(Sub() f.OkButton.PerformClick())
+            Assert.Contains(errors, Function(l) l.Contains("Duration is not a number"))
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            Assert.Equal(0, item.Stinger)
+
+            f.TransitionDurationTextBox.Text = "500"
+            f.OkButton.PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.Equal(TimeSpan.FromSeconds(20), item.Position)
+        Assert.Equal(TimeSpan.FromMilliseconds(500), item.TransitionDuration)
+        Assert.Equal(TransitionEffect.Wipe, item.Transition)
+        Assert.Equal(2, item.Stinger)
+        Assert.Equal(0, item.DisplayType)
+    End Sub
+
+    <Fact>
     Public Sub InputSettingsLoadsWithItsMenuShowingOnePage()
         Using f As New frmInputSettings
             f.Show()
