@@ -118,6 +118,19 @@ Public Class SrtTests
     End Sub
 
     <Fact>
+    Public Sub TwoSrtInputsWithOutputSlotOneEnabledGetThreeDistinctPorts()
+        AppState.Channel.SetEnabled(0, True)
+        Dim add As ToolStripItem = _form.cmAddInput.Items.OfType(Of ToolStripItem)().Single(Function(item) item.Text = "SRT")
+        add.PerformClick()
+        add.PerformClick()
+        Dim inputs As SrtInput() = AppState.Channel.GetInputs().Cast(Of SrtInput).ToArray()
+        Dim ports As Integer() = inputs.Select(Function(i) i.Port).Concat({AppState.Registry.GetStreamSetting(0).Port}).ToArray()
+        Assert.Equal(3, ports.Distinct().Count())
+        Array.ForEach(inputs, Sub(i) AppState.Channels.RemoveInput(i))
+        AppState.Channel.SetEnabled(0, False)
+    End Sub
+
+    <Fact>
     Public Sub SrtInputWithoutLatencyIsRefusedBeforeItListens()
         Dim ex As CALNERELException = Assert.Throws(Of CALNERELException)(Function() New SrtInput(Guid.NewGuid, calneRel.StreamType.SRTListener, "", FreePort(), 0, 0, "", 0, "", False))
         Assert.Equal(CALNERELError.INVALID_LATENCY, ex.ErrorCode)

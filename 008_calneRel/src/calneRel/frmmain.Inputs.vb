@@ -16,12 +16,14 @@ Partial Class frmmain
 
     ''' <summary>
     ''' An SRT input listening with the stored defaults of an SRT slot (1000 ms latency, 16-byte
-    ''' key) on port 9000 and up, one port for each SRT input there is.
+    ''' key) on the first port from 9000 up that no SRT input and no enabled listener slot uses.
     ''' </summary>
     Private Sub AddSrtInput()
         Try
             Dim defaults As New SettingItem
-            Dim port As Integer = 9000 + AppState.Channel.GetInputs().Length
+            Dim used As List(Of Integer) = AppState.Channels.Inputs.OfType(Of SrtInput).Select(Function(i) i.Port).Concat(
+                Enumerable.Range(0, rb.StreamCount).Select(Function(i) AppState.Registry.GetStreamSetting(i)).Where(Function(s) s.IsEnabled AndAlso s.Type = SRTType.Listener).Select(Function(s) s.Port)).ToList()
+            Dim port As Integer = Enumerable.Range(9000, 65536 - 9000).First(Function(p) Not used.Contains(p))
             AppState.Channels.AddInput(New SrtInput(Guid.NewGuid, StreamType.SRTListener, "", port, defaults.LatencyMS, 0, defaults.PassPhrase, defaults.KeySize, defaults.StreamID, defaults.Hardware), True, True, True)
         Catch ex As Exception
             Logger.Show(ex, "SRT.Input")
