@@ -3,6 +3,8 @@ namespace AVSDK
 {
     public abstract class AVChannel
     {
+        private bool m_Disposed;
+
         protected AVDevice m_Device;
 
         protected AVChannel(AVDevice device)
@@ -27,6 +29,18 @@ namespace AVSDK
         public abstract AVAudioFormat GetAudioFormat();
 
         public abstract AVStream CreateStream();
+
+        /// <summary>
+        /// Runs DisposeInternal once; later calls do nothing.
+        /// </summary>
+        public void Dispose()
+        {
+            if (!m_Disposed)
+            {
+                m_Disposed = true;
+                DisposeInternal();
+            }
+        }
 
         protected virtual void DisposeInternal()
         {

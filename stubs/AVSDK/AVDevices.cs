@@ -3,9 +3,23 @@ namespace AVSDK
 {
     public abstract class AVDevices
     {
+        private bool m_Disposed;
+
         public abstract int GetDeviceCount();
 
         public abstract AVDevice GetDevice(int index);
+
+        /// <summary>
+        /// Runs DisposeInternal once; later calls do nothing.
+        /// </summary>
+        public void Dispose()
+        {
+            if (!m_Disposed)
+            {
+                m_Disposed = true;
+                DisposeInternal();
+            }
+        }
 
         protected virtual void DisposeInternal()
         {

@@ -3,6 +3,8 @@ namespace AVSDK
 {
     public abstract class AVStream
     {
+        private bool m_Disposed;
+
         protected AVChannel m_Channel;
 
         protected AVStream(AVChannel channel)
@@ -15,6 +17,18 @@ namespace AVSDK
         public abstract void SendBegin(ref AVBuffer video, ref AVBuffer audio);
 
         public abstract void SendEnd();
+
+        /// <summary>
+        /// Runs DisposeInternal once; later calls do nothing.
+        /// </summary>
+        public void Dispose()
+        {
+            if (!m_Disposed)
+            {
+                m_Disposed = true;
+                DisposeInternal();
+            }
+        }
 
         protected virtual void DisposeInternal()
         {
