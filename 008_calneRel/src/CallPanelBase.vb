@@ -383,6 +383,15 @@ Partial Friend MustInherit Class CallPanelBase
     Public Property Audio As vMixAudioEngineInputSource
 
     ''' <summary>
+    ''' The input's sound for count samples per channel at sampleRate and channels, taken from its
+    ''' audio source; Nothing for an input without sound.
+    ''' </summary>
+    Public Overridable Function ReadSamples(ByVal count As Integer, ByVal sampleRate As Integer, ByVal channels As Integer) As Single()
+        If Audio Is Nothing Then Return Nothing
+        Return Audio.ReadSamples(count, sampleRate, channels)
+    End Function
+
+    ''' <summary>
     ''' Where the input's raw stream data goes.
     ''' </summary>
     Public ReadOnly Property Sinks As SinkRegistry

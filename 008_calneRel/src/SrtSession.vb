@@ -93,6 +93,7 @@ Friend Class SrtSession
         Dim clock As Stopwatch = Stopwatch.StartNew()
         Dim frames As Long = 0
         Dim samples As Long = 0
+        Dim position As Long = -1
         Try
             While _running
                 Dim frame As VCFrame = _encoder.GetFrame()
@@ -107,7 +108,7 @@ Friend Class SrtSession
                 frames += 1
 
                 Dim count As Integer = CInt(frames * _renderer.SampleRate \ _renderer.FrameRate - samples)
-                Dim s As VCSample = _renderer.ReadSamples(count)
+                Dim s As VCSample = _renderer.ReadSamples(count, position)
                 s.Timestamp = samples
                 _encoder.WriteSamples(s)
                 samples += count

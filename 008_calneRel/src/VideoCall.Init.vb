@@ -35,6 +35,8 @@ Partial Friend Class VideoCall
         Me._TextureHasChanged(host.CreateColorTexture(Color.Black), SlimDX.Direct3D9.Format.A8R8G8B8)
         Me.m_VideoDecimate = New WebRTCDecimator(host.n.Duration)
         Me.m_AudioRender = New DirectSoundSource
+        Me.Audio = New vMixAudioEngineInputSource(AppState.Buffer.ChannelType, "Call", Me.OutputFormat.SampleRate)
+        Me.Audio.SetFormat(Me.OutputFormat)
 
         Me.m_Session = New WebRTCSession(password, hostMode, callerName, Me)
         Me.m_CallKey = Me.m_Session.Key
@@ -46,6 +48,19 @@ Partial Friend Class VideoCall
         RecreateVideoStream()
         Me.m_Session.Instance.Connect()
     End Sub
+
+    ''' <summary>
+    ''' The call's sound: the blocks the other end sent, waiting in the audio output, go to the
+    ''' input's audio source, which gives them at the output's rate and channels.
+    ''' </summary>
+    Public Overrides Function ReadSamples(ByVal count As Integer, ByVal sampleRate As Integer, ByVal channels As Integer) As Single()
+        Dim block As Byte() = Me.m_AudioRender.Output.Read()
+        While block IsNot Nothing
+            Me.Audio.WriteSamples(block, block.Length, Me.Audio, Me.Audio.SampleTime)
+            block = Me.m_AudioRender.Output.Read()
+        End While
+        Return MyBase.ReadSamples(count, sampleRate, channels)
+    End Function
 
     ''' <summary>
     ''' Each end tells the other its caller name once connected.

@@ -173,17 +173,25 @@ End Class
 
 ''' <summary>
 ''' The audio a call sends: the selected bus (0 master, 1 headphones, 2 to 8 buses A to G) of the
-''' input's audio stream.
+''' input's audio stream. The master's sound comes as one of the master sinks; the other buses
+''' carry none.
 ''' </summary>
 Friend Class AudioSourceSelector
-    Implements IDisposable
+    Implements IDisposable, IDeviceResource
 
     Private m_Session As WebRTCSession
+    Private ReadOnly m_Stream As AudioStream
     Private ReadOnly m_Index As Integer
+    Private m_Sinks As SinkRegistry
 
     Public Sub New(ByVal session As WebRTCSession, ByVal stream As AudioStream, ByVal index As Integer)
         m_Session = session
+        m_Stream = stream
         m_Index = index
+        If index = 0 Then
+            m_Sinks = AppState.Buffer.Audio.Mixer.GetSinks(calneRel.AudioChannelType.Master)
+            m_Sinks.b(Me)
+        End If
     End Sub
 
     Public Shared Function GetSourceNames() As String()
@@ -198,8 +206,44 @@ Friend Class AudioSourceSelector
         If session IsNot Nothing Then session.SendAudio(samples, length, sampleRate, timestamp)
     End Sub
 
+    ''' <summary>
+    ''' A block of the master's sound, in the stream's format.
+    ''' </summary>
+    Public Sub UploadData(ByVal data As Byte(), ByVal length As Integer, ByVal timestamp As Long) Implements IDeviceResource.UploadData
+        Me.Write(data, length, m_Stream.Format.SampleRate, timestamp)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Session = Nothing
+        If m_Sinks IsNot Nothing Then m_Sinks.c(Me)
+        m_Sinks = Nothing
+    End Sub
+
+    Public Sub Begin() Implements IDeviceResource.Begin
+    End Sub
+
+    Public Sub Map(ByVal buffer As IntPtr, ByVal offset As Long, ByVal length As Long) Implements IDeviceResource.Map
+    End Sub
+
+    Public Sub SetSurface(ByVal surface As SlimDX.Direct3D9.Surface) Implements IDeviceResource.SetSurface
+    End Sub
+
+    Public Function IsReady() As Boolean Implements IDeviceResource.IsReady
+        Return m_Session IsNot Nothing
+    End Function
+
+    Public Function IsLost() As Boolean Implements IDeviceResource.IsLost
+        Return False
+    End Function
+
+    Public Function IsDisposed() As Boolean Implements IDeviceResource.IsDisposed
+        Return m_Session Is Nothing
+    End Function
+
+    Public Sub SetParameter(ByVal sender As Object, ByVal e As SampleEventArgs) Implements IDeviceResource.SetParameter
+    End Sub
+
+    Public Sub ReadData(ByVal buffer As IntPtr, ByVal length As Integer, ByVal timestamp As Long) Implements IDeviceResource.ReadData
     End Sub
 End Class
 

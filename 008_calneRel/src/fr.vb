@@ -13,11 +13,19 @@ Friend Class fr
     Public ReadOnly SampleRate As Integer
     Public ReadOnly Channels As Integer
 
+    ''' <summary>
+    ''' The program sound of the last second, interleaved, in a ring: the sample at time t (samples
+    ''' per channel since the start) stands at t Mod SampleRate. m_SoundTime counts those written.
+    ''' </summary>
+    Private ReadOnly m_Sound As Single()
+    Private m_SoundTime As Long
+
     Public Sub New(size As Size, frameRate As Integer, sampleRate As Integer, channels As Integer)
         Me.Size = size
         Me.FrameRate = frameRate
         Me.SampleRate = sampleRate
         Me.Channels = channels
+        m_Sound = New Single(sampleRate * channels - 1) {}
     End Sub
 
     Default Public ReadOnly Property Item(index As Integer) As fr
@@ -104,10 +112,33 @@ Friend Class fr
     End Function
 
     ''' <summary>
-    ''' The program audio for one frame's time: silence, until the output takes the mixer's audio.
+    ''' Keeps the program sound that the render host's frame step reads: the Active input's.
     ''' </summary>
-    Public Function ReadSamples(samplesPerChannel As Integer) As VCSample
-        Return New VCSample(samplesPerChannel, Channels, SampleRate)
+    Public Sub WriteSamples(samples As Single())
+        SyncLock m_Sound
+            For i As Integer = 0 To samples.Length - 1
+                m_Sound(CInt((m_SoundTime * Channels + i) Mod m_Sound.Length)) = samples(i)
+            Next
+            m_SoundTime += samples.Length \ Channels
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' The program audio for one frame's time, from position on (each output keeps its own, -1 at
+    ''' its start); position then stands after it. An output that starts, falls a second behind or
+    ''' would pass the sound written starts again two reads behind the last sample written.
+    ''' </summary>
+    Public Function ReadSamples(samplesPerChannel As Integer, ByRef position As Long) As VCSample
+        Dim s As New VCSample(samplesPerChannel, Channels, SampleRate)
+        SyncLock m_Sound
+            If position < Math.Max(0, m_SoundTime - SampleRate) OrElse position > m_SoundTime - samplesPerChannel Then position = m_SoundTime - 2 * samplesPerChannel
+            For i As Integer = 0 To s.Samples.Length - 1
+                Dim t As Long = position * Channels + i
+                If t >= 0 Then s.Samples(i) = m_Sound(CInt(t Mod m_Sound.Length))
+            Next
+            position += samplesPerChannel
+        End SyncLock
+        Return s
     End Function
 
 End Class

@@ -23,6 +23,8 @@ Partial Friend Class hh
     Private m_Running As Boolean
     Private m_Lost As Boolean
     Private m_Target As Surface
+    Private m_Frames As Long
+    Private m_Blocks As Long
     Private ReadOnly m_Levels As Single() = Enumerable.Range(0, 256).Select(Function(i) i / 255.0F).ToArray()
 
     ''' <summary>
@@ -244,6 +246,7 @@ Partial Friend Class hh
                 Next
             End If
         End SyncLock
+        Me.ReadSound(channels)
         Dim form As frmmain = AppHost.MainForm
         If form Is Nothing OrElse Not form.IsHandleCreated Then Return
         Try
@@ -252,6 +255,35 @@ Partial Friend Class hh
         Catch ex As InvalidOperationException
             ' The window closed between the check and the call.
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The frame step's sound, in the whole 10 ms blocks due by the frame: each input's sound is
+    ''' read, and the Active input's is the program sound (silence while none is Active), kept by
+    ''' AppState.Renderer for the outputs and handed to the master sinks block by block.
+    ''' </summary>
+    Private Sub ReadSound(ByVal channels As mj)
+        Dim renderer As fr = AppState.Renderer
+        Dim buffer As bf = AppState.Buffer
+        If renderer Is Nothing OrElse buffer Is Nothing Then Return
+        m_Frames += 1
+        Dim first As Long = m_Blocks
+        m_Blocks = m_Frames * m_FrameInterval.Ticks \ 100000
+        Dim blockLength As Integer = (renderer.SampleRate \ 100) * renderer.Channels
+        Dim program(CInt(m_Blocks - first) * blockLength - 1) As Single
+        For Each input As CallPanelBase In channels.Inputs
+            Dim sound As Single() = input.ReadSamples(program.Length \ renderer.Channels, renderer.SampleRate, renderer.Channels)
+            If input Is channels.Active AndAlso sound IsNot Nothing Then program = sound
+        Next
+        renderer.WriteSamples(program)
+        Dim sinks As IDeviceResource() = buffer.Audio.Mixer.GetSinks(calneRel.AudioChannelType.Master).GetSinks()
+        For block As Integer = 0 To CInt(m_Blocks - first) - 1
+            Dim data(blockLength * 4 - 1) As Byte
+            System.Buffer.BlockCopy(program, block * data.Length, data, 0, data.Length)
+            For Each sink As IDeviceResource In sinks
+                sink.UploadData(data, data.Length, (first + block) * 100000)
+            Next
+        Next
     End Sub
 
     ''' <summary>

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' An input's source in the audio engine, on one audio channel. The input writes its samples
-''' through Caller; the engine keeps the last second of them in the format set last, and
-''' SampleTime counts the samples (per channel) written since the format was set.
+''' through Caller; the engine keeps the last second of them in the format set last, until
+''' ReadSamples takes them, and SampleTime counts the samples (per channel) written since the
+''' format was set.
 ''' </summary>
 Friend Class vMixAudioEngineInputSource
 
@@ -11,6 +12,7 @@ Friend Class vMixAudioEngineInputSource
     Private ReadOnly m_Queue As New Queue(Of Byte())
     Private m_Format As AudioFormat
     Private m_QueuedBytes As Integer
+    Private m_Offset As Integer
     Private m_Playing As Boolean
     Private m_SampleTime As Long
 
@@ -46,6 +48,7 @@ Friend Class vMixAudioEngineInputSource
             m_Format = format
             m_Queue.Clear()
             m_QueuedBytes = 0
+            m_Offset = 0
             Threading.Interlocked.Exchange(m_SampleTime, 0)
         End SyncLock
     End Sub
@@ -63,12 +66,50 @@ Friend Class vMixAudioEngineInputSource
             System.Buffer.BlockCopy(data, 0, block, 0, length)
             m_Queue.Enqueue(block)
             m_QueuedBytes += length
-            While m_QueuedBytes - m_Queue.Peek().Length >= format.SampleRate * format.BlockAlign
-                m_QueuedBytes -= m_Queue.Dequeue().Length
+            While m_QueuedBytes - (m_Queue.Peek().Length - m_Offset) >= format.SampleRate * format.BlockAlign
+                m_QueuedBytes -= m_Queue.Dequeue().Length - m_Offset
+                m_Offset = 0
             End While
             If clock IsNot Nothing Then Threading.Interlocked.Exchange(clock.m_SampleTime, sampleTime + length \ format.BlockAlign)
         End SyncLock
     End Sub
+
+    ''' <summary>
+    ''' Takes the kept samples, oldest first, for count samples per channel at sampleRate and
+    ''' channels (the output's): each output sample is the kept sample at or before its time, each
+    ''' channel the same channel or the last one kept. What is not there yet is silence; Nothing
+    ''' before a format is set. The samples are 32-bit floats, as the inputs write them.
+    ''' </summary>
+    Public Function ReadSamples(ByVal count As Integer, ByVal sampleRate As Integer, ByVal channels As Integer) As Single()
+        Dim format As AudioFormat
+        Dim kept() As Single
+        SyncLock m_Queue
+            format = m_Format
+            If format Is Nothing Then Return Nothing
+            ReDim kept(CInt(CLng(count) * format.SampleRate \ sampleRate) * format.Channels - 1)
+            Dim taken As Integer = 0
+            While taken < kept.Length * 4 AndAlso m_Queue.Count > 0
+                Dim block As Byte() = m_Queue.Peek()
+                Dim length As Integer = Math.Min(block.Length - m_Offset, kept.Length * 4 - taken)
+                System.Buffer.BlockCopy(block, m_Offset, kept, taken, length)
+                taken += length
+                m_Offset += length
+                m_QueuedBytes -= length
+                If m_Offset = block.Length Then
+                    m_Queue.Dequeue()
+                    m_Offset = 0
+                End If
+            End While
+        End SyncLock
+        Dim samples(count * channels - 1) As Single
+        For i As Integer = 0 To count - 1
+            Dim source As Integer = CInt(CLng(i) * format.SampleRate \ sampleRate) * format.Channels
+            For c As Integer = 0 To channels - 1
+                samples(i * channels + c) = kept(source + Math.Min(c, format.Channels - 1))
+            Next
+        Next
+        Return samples
+    End Function
 
     ''' <summary>
     ''' The engine plays the source from now on.
