@@ -82,14 +82,16 @@ Friend Class gzzzzzw
 
     ''' <summary>
     ''' Asks the decoder thread to read from position on (flushing audio with flushAudio and the
-    ''' decoded frames with flushFrames), on camera angle unless that is -1.
+    ''' decoded frames with flushFrames), on camera angle unless that is -1. A seek takes the
+    ''' channel out of live once it has read camera 1; the reset of a new channel (ResetToStart,
+    ''' nothing read yet) keeps it live.
     ''' </summary>
     Public Sub Seek(ByVal position As Long, ByVal flushAudio As Boolean, ByVal flushFrames As Boolean, ByVal angle As Integer, ByVal speed As Single, ByVal keepLive As Boolean, ByVal force As Boolean)
         SyncLock m_Lock
             m_Position = position
             If angle >= 0 Then m_PendingAngle = angle
             If speed > 0 Then m_PendingSpeed = speed
-            If Not keepLive Then m_LeaveLive = True
+            If Not keepLive AndAlso m_Channel(0) Then m_LeaveLive = True
             m_Requests.Enqueue(New gzzzzzv With {.a = position, .b = flushAudio, .c = flushFrames})
         End SyncLock
     End Sub

@@ -79,6 +79,28 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A new session's first recording stays live past the recorder's reset of its channels, so the
+    ''' last two seconds marked end at the newest frame rather than at the first.
+    ''' </summary>
+    <Fact>
+    Public Sub MarksInANewSessionsFirstRecordingLandWhereTheyWerePressed()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(AddBlank(Color.Red))
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            WaitFor(Function() False, 4)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMarkInOut, "2", ReplayChannelType.Current)
+            replay.StopRecording()
+            Dim clip As ChannelInfo = New RecordingSession(RecordingSession.GetSettingsPath(folder), False).Events.GetAll(0).Single()
+            Assert.True(clip.InPoint >= 10000000L AndAlso clip.OutPoint - clip.InPoint = 20000000L, clip.InPoint & "-" & clip.OutPoint)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ASecondReplaySessionIsRefusedWhileOneIsOpen()
         Dim f As New frmmain()
