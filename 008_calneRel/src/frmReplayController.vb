@@ -77,7 +77,12 @@ Friend Class ReplayPanelHost
         Me.Visible = False
     End Sub
 
+    ''' <summary>
+    ''' The host takes its window's width first: hidden, it is not laid out, and the panel's own
+    ''' layout places its right-hand controls by the width it is docked at.
+    ''' </summary>
     Public Sub SetContent(ByVal content As Control)
+        If Me.Parent IsNot Nothing Then Me.Width = Me.Parent.ClientSize.Width
         content.Dock = DockStyle.Fill
         content.Parent = Me
     End Sub
