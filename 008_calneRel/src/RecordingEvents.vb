@@ -11,7 +11,7 @@ Friend Class RecordingEvents
     Public Const ListCount As Integer = 20
 
     Private ReadOnly m_Lists As List(Of ChannelInfo)() = Enumerable.Range(0, ListCount).Select(Function(x) New List(Of ChannelInfo)).ToArray()
-    Private ReadOnly m_Names As String() = Enumerable.Range(1, ListCount).Select(Function(x) "Events " & x.ToString("00")).ToArray()
+    Private ReadOnly m_Names As String() = Enumerable.Repeat("", ListCount).ToArray()
     Private m_NextId As Integer = 1
 
     ''' <summary>
