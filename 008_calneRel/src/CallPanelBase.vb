@@ -314,11 +314,13 @@ Partial Friend MustInherit Class CallPanelBase
     End Function
 
     ''' <summary>
-    ''' Fills the input's panel in the input list: its title. Inputs add their own controls after it.
+    ''' Fills the input's panel in the input list: its title, across the panel's width as it is now
+    ''' and in front. Inputs add their own controls after it, or beside it as the panel widens.
     ''' </summary>
     Public Overridable Sub SetupPanel(ByVal p As Panel)
-        m_TitleLabel = New Label With {.Dock = DockStyle.Top, .Height = 20, .ForeColor = Color.White, .Text = m_OutputTitle}
+        m_TitleLabel = New Label With {.Size = New Size(p.Width, 20), .AutoEllipsis = True, .ForeColor = Color.White, .Text = m_OutputTitle}
         p.Controls.Add(m_TitleLabel)
+        m_TitleLabel.BringToFront()
     End Sub
 
     ''' <summary>
