@@ -19,6 +19,7 @@ Partial Friend Class CallPanelBase
     Private m_FilePath As String = ""
     Private m_FileTitle As String = ""
     Private m_CurrentRate As Double = 1
+    Private m_PreviewBox As PictureBox
 
     Public Sub SetId(ByVal id As Guid)
         Me.AssignID(id)
@@ -210,12 +211,27 @@ Partial Friend Class CallPanelBase
     End Sub
 
     ''' <summary>
-    ''' A picture box of PreviewSize under the title showing the input's frames.
+    ''' A picture box of PreviewSize under the title showing the input's frames (DrawPreview).
     ''' </summary>
     Protected Sub ShowPreview(ByVal p As Panel, ByVal visible As Boolean, ByVal live As Boolean)
-        Dim box As New PictureBox With {.Size = Me.PreviewSize, .Location = New Point(0, 20), .SizeMode = PictureBoxSizeMode.Zoom, .BackColor = Color.Black, .Visible = visible}
-        p.Controls.Add(box)
-        If p.Height < box.Bottom Then p.Height = box.Bottom
+        m_PreviewBox = New PictureBox With {.Size = Me.PreviewSize, .Location = New Point(0, 20), .SizeMode = PictureBoxSizeMode.Zoom, .BackColor = Color.Black, .Visible = visible}
+        p.Controls.Add(m_PreviewBox)
+        If p.Height < m_PreviewBox.Bottom Then p.Height = m_PreviewBox.Bottom
+    End Sub
+
+    ''' <summary>
+    ''' Draws the input's last frame into its panel's picture box, as the main window's canvases
+    ''' show theirs.
+    ''' </summary>
+    Protected Sub DrawPreview()
+        If m_PreviewBox Is Nothing OrElse m_PreviewBox.IsDisposed OrElse AppState.Host Is Nothing Then Return
+        Dim frame As Bitmap = Nothing
+        SyncLock AppState.Host
+            If Me.Texture IsNot Nothing Then frame = Me.Texture.ToBitmap()
+        End SyncLock
+        Dim old As Image = m_PreviewBox.Image
+        m_PreviewBox.Image = frame
+        If old IsNot Nothing Then old.Dispose()
     End Sub
 
 End Class

@@ -1125,6 +1125,7 @@ Friend Class ReplayInput
         Try
             If Me Is AppState.Channels.Active Then AppHost.MainForm.UpdateActive()
             If Me Is AppState.Channels.Preview Then AppHost.MainForm.UpdatePreview()
+            Me.DrawPreview()
         Catch ex As Exception
             Logger.Show(ex, "Replay_PositionUpdated")
         End Try
