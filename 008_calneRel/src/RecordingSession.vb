@@ -354,7 +354,8 @@ Friend Class RecordingSession
     End Function
 
     ''' <summary>
-    ''' Forgets every segment; with deleteFiles also deletes the segment and index files.
+    ''' With deleteFiles, deletes every segment's files and forgets the segments; without, leaves
+    ''' them as they are (RotateFileCleaner calls it so before it closes the streams).
     ''' </summary>
     Public Sub ClearRecordings(ByVal deleteFiles As Boolean)
         For Each slot As SegmentIndex In m_Slots
@@ -368,8 +369,8 @@ Friend Class RecordingSession
                     Next
                     segment.e = True
                 Next
+                slot.Clear()
             End If
-            slot.Clear()
         Next
     End Sub
 
@@ -390,7 +391,11 @@ Friend Class RecordingSession
         If File.Exists(raw) Then File.Delete(raw)
     End Sub
 
+    ''' <summary>
+    ''' The events and audio of the session go; the list names and settings stay.
+    ''' </summary>
     Public Sub s()
+        Me.ClearEvents()
         Me.ClearAudio()
     End Sub
 

@@ -101,6 +101,39 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Configure's Delete All, as its dialog calls back into the input once confirmed: the
+    ''' segment files and the events go, the list names stay.
+    ''' </summary>
+    <Fact>
+    Public Sub DeleteAllLeavesNoSegmentFileAndNoEventAndKeepsTheListNames()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(AddBlank(Color.Red))
+            Dim stored As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            stored.Events(0) = "Goals"
+            stored.Save()
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Thread.Sleep(1000)
+            replay.MarkIn(True)
+            Thread.Sleep(500)
+            replay.MarkOut()
+            Dim recorded As String() = Directory.GetFiles(folder, "cam*")
+            Assert.NotEmpty(recorded)
+
+            DirectCast([Delegate].CreateDelegate(GetType(ThreadStart), replay, "DeleteAll"), ThreadStart)()
+            Assert.Empty(recorded.Where(AddressOf File.Exists))
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            Assert.Equal(0, session(0).b)
+            Assert.Empty(session.Events.GetAll(0))
+            Assert.Equal("Goals", session.Events(0))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ASecondReplaySessionIsRefusedWhileOneIsOpen()
         Dim f As New frmmain()
