@@ -79,6 +79,61 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A new session's first recording stays live past the recorder's reset of its channels, so the
+    ''' last two seconds marked end at the newest frame rather than at the first.
+    ''' </summary>
+    <Fact>
+    Public Sub MarksInANewSessionsFirstRecordingLandWhereTheyWerePressed()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(AddBlank(Color.Red))
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            WaitFor(Function() False, 4)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayMarkInOut, "2", ReplayChannelType.Current)
+            replay.StopRecording()
+            Dim clip As ChannelInfo = New RecordingSession(RecordingSession.GetSettingsPath(folder), False).Events.GetAll(0).Single()
+            Assert.True(clip.InPoint >= 10000000L AndAlso clip.OutPoint - clip.InPoint = 20000000L, clip.InPoint & "-" & clip.OutPoint)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Configure's Delete All, as its dialog calls back into the input once confirmed: the
+    ''' segment files and the events go, the list names stay.
+    ''' </summary>
+    <Fact>
+    Public Sub DeleteAllLeavesNoSegmentFileAndNoEventAndKeepsTheListNames()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim folder As String = NewSession(AddBlank(Color.Red))
+            Dim stored As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            stored.Events(0) = "Goals"
+            stored.Save()
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Thread.Sleep(1000)
+            replay.MarkIn(True)
+            Thread.Sleep(500)
+            replay.MarkOut()
+            Dim recorded As String() = Directory.GetFiles(folder, "cam*")
+            Assert.NotEmpty(recorded)
+
+            DirectCast([Delegate].CreateDelegate(GetType(ThreadStart), replay, "DeleteAll"), ThreadStart)()
+            Assert.Empty(recorded.Where(AddressOf File.Exists))
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            Assert.Equal(0, session(0).b)
+            Assert.Empty(session.Events.GetAll(0))
+            Assert.Equal("Goals", session.Events(0))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ASecondReplaySessionIsRefusedWhileOneIsOpen()
         Dim f As New frmmain()
