@@ -65,12 +65,28 @@ Partial Friend Class ShortcutManager
     ''' Runs a shortcut's function. Returns False for a function no part of the program carries
     ''' out (as ReplayInput.ExecuteShortcutAction does for functions it does not handle), so the
     ''' caller refuses the request. flash lights the shortcut's desktop button for a moment.
+    ''' The web server and scripts call from their own threads: the function runs on the UI
+    ''' thread (InvokeSync), and what it throws is thrown here.
     ''' </summary>
     Public Function ProcessShortcut(ByVal sc As Shortcut, ByVal flash As Boolean) As Boolean
+        Dim done As Boolean
+        InvokeSync(New Func(Of Exception)(Function()
+                                              Try
+                                                  done = RunShortcut(sc, flash)
+                                              Catch ex As Exception
+                                                  Return ex
+                                              End Try
+                                              Return Nothing
+                                          End Function))
+        Return done
+    End Function
+
+    Private Function RunShortcut(ByVal sc As Shortcut, ByVal flash As Boolean) As Boolean
         If sc Is Nothing OrElse String.IsNullOrEmpty(sc.Function) Then Return False
 
-        Dim fn As ShortcutFunction
-        If Not [Enum].TryParse(sc.Function, True, fn) OrElse Not [Enum].IsDefined(GetType(ShortcutFunction), fn) Then Return False
+        ' Names only: a number is no function's name.
+        Dim fn As ShortcutFunction = ParseShortcutFunction(sc.Function)
+        If Not [Enum].IsDefined(GetType(ShortcutFunction), fn) Then Return False
 
         ' Dynamic1 to Dynamic4 as a value stand for the web remote's dynamic values.
         Dim value As String = sc.Value
@@ -82,6 +98,7 @@ Partial Friend Class ShortcutManager
         Dim done As Boolean = True
         Select Case fn
             Case ShortcutFunction.SetDynamicInput1, ShortcutFunction.SetDynamicInput2, ShortcutFunction.SetDynamicInput3, ShortcutFunction.SetDynamicInput4
+                If Not String.IsNullOrEmpty(value) AndAlso ShortcutInput.Parse(value).b(False) Is Nothing Then Return False
                 SetInput(fn - ShortcutFunction.SetDynamicInput1, value)
                 NotifyUpdate()
             Case ShortcutFunction.SetDynamicValue1, ShortcutFunction.SetDynamicValue2, ShortcutFunction.SetDynamicValue3, ShortcutFunction.SetDynamicValue4
@@ -105,6 +122,25 @@ Partial Friend Class ShortcutManager
                 For Each name As String In _scripts.Keys.ToArray
                     StopScript(name)
                 Next
+            Case ShortcutFunction.StartSRTOutput, ShortcutFunction.StopSRTOutput, ShortcutFunction.StartStopSRTOutput
+                ' The value is the output's index from 0; blank is Output 1.
+                Dim index As Integer
+                Integer.TryParse(value, index)
+                If fn = ShortcutFunction.StartStopSRTOutput Then
+                    AppState.Channel.ToggleSession(index)
+                Else
+                    AppState.Channel.SetEnabled(index, fn = ShortcutFunction.StartSRTOutput)
+                End If
+            Case ShortcutFunction.CallManagerShowHide
+                ' The call manager is shared by the calls; any call shows or hides it.
+                Dim calls As VideoCall() = VideoCall.GetCalls()
+                If calls.Length = 0 Then Return False
+                calls(0).ToggleUserInterface()
+            Case ShortcutFunction.VideoCallAudioSource, ShortcutFunction.VideoCallVideoSource
+                ' Carried out by the video call given as the input.
+                Dim target As VideoCall = TryCast(If(sc.Input Is Nothing, Nothing, sc.Input.b(False)), VideoCall)
+                If target Is Nothing Then Return False
+                If fn = ShortcutFunction.VideoCallAudioSource Then target.SelectAudioSource(value) Else target.SelectVideoSource(value)
             Case Else
                 ' The Replay functions are carried out by the replay input, which refuses the
                 ' others. No other function has an action in the program.

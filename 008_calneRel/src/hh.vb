@@ -306,11 +306,24 @@ Friend Class WebRemoteState
     End Sub
 
     ''' <summary>
-    ''' The JPEG thumbnail of the shortcut's input as it is now; joined with [inputs], which draw the
-    ''' input frames. Nothing until then.
+    ''' The JPEG thumbnail of the shortcut's input as it is now, or Nothing when the shortcut's
+    ''' input has no picture.
     ''' </summary>
     Friend Function b(ByVal id As Guid) As Byte()
-        Return Nothing
+        Dim sc As calneRel.Shortcut = AppState.Bridge.FindById(id.ToString)
+        Dim input As CallPanelBase = If(sc Is Nothing OrElse sc.Input Is Nothing, Nothing, sc.Input.b(False))
+        Dim host As hh = AppState.Host
+        If input Is Nothing OrElse host Is Nothing Then Return Nothing
+        Using thumb As New Bitmap(ShortcutManager.ThumbnailWidth, ShortcutManager.ThumbnailHeight), ms As New IO.MemoryStream
+            SyncLock host
+                If input.Texture Is Nothing Then Return Nothing
+                Using frame As Bitmap = input.Texture.ToBitmap(), g As Graphics = Graphics.FromImage(thumb)
+                    g.DrawImage(frame, New Rectangle(0, 0, thumb.Width, thumb.Height))
+                End Using
+            End SyncLock
+            thumb.Save(ms, ImageFormat.Jpeg)
+            Return ms.ToArray
+        End Using
     End Function
 
 End Class

@@ -55,11 +55,22 @@ Public Class ShortcutInput
 
     ''' <summary>
     ''' The input panel this refers to, looked up in the program's input list (by key, title or
-    ''' number; a dynamic input through AppState.Bridge.GetInputHandle). Joined with [inputs],
-    ''' which write that list: Nothing until then.
+    ''' number, -1 the output and 0 the preview; a dynamic input through
+    ''' AppState.Bridge.GetInputHandle). Nothing when no input matches.
     ''' </summary>
     Friend Function b(ByVal forScript As Boolean) As CallPanelBase
-        Return Nothing
+        Dim channels As mj = AppState.Channels
+        If Key <> Guid.Empty Then Return channels.FindInput(Key)
+        If Not String.IsNullOrEmpty(Title) Then Return channels.Inputs.FirstOrDefault(Function(input) String.Equals(input.DisplayTitle, Title, StringComparison.OrdinalIgnoreCase))
+        Select Case Number
+            Case -1
+                Return channels.Active
+            Case 0
+                Return channels.Preview
+            Case -4, -5, -6, -7
+                Return AppState.Bridge.GetInputHandle(-4 - Number)
+        End Select
+        Return channels.zzzzd(Number)
     End Function
 
     <XmlIgnore()> Friend ReadOnly Property Command As CallPanelBase
