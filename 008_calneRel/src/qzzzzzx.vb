@@ -77,7 +77,7 @@ Friend Class qzzzzzx
                             Write(response, 200, "text/plain", "Function completed successfully.")
                         End If
                     Else
-                        Write(response, 200, "text/html", "<!DOCTYPE html><html><head><meta charset=""utf-8""><title>Shortcuts</title><style>.shortcut{display:inline-block;width:" & ShortcutManager.ThumbnailWidth & "px;height:" & ShortcutManager.ThumbnailHeight & "px;margin:2px;background:#333 center/100% 100% no-repeat;color:#fff;cursor:pointer}</style></head><body>" & AppState.Bridge.BuildKeyMapText() & "</body></html>")
+                        Write(response, 200, "text/html", "<!DOCTYPE html><html><head><meta charset=""utf-8""><title>Shortcuts</title><style>.shortcut{display:inline-block;width:" & ShortcutManager.ThumbnailWidth & "px;height:" & ShortcutManager.ThumbnailHeight & "px;margin:2px;vertical-align:top;background:#333 center/100% 100% no-repeat;color:#fff;cursor:pointer}</style></head><body>" & AppState.Bridge.BuildKeyMapText() & "</body></html>")
                     End If
                 Case Else
                     Write(response, 404, "text/plain", "Not found")
