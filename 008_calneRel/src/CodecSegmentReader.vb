@@ -70,7 +70,7 @@ Partial Class CodecSegmentReader
     ''' Runs on the queue thread. Clearing _frameReady first keeps an earlier result from being
     ''' returned for this request.
     ''' </summary>
-    Private Sub OnDecodeRequest(ByVal sender As Object, ByVal args As LogWriteArgs(Of DecodeRequest)) Handles m_ThreadQueue.a
+    Private Sub OnDecodeRequest(ByVal sender As Object, ByVal args As LogWriteArgs(Of DecodeRequest)) Handles m_ThreadQueue.ItemCompleted
 
         Try
 
@@ -78,8 +78,8 @@ Partial Class CodecSegmentReader
 
             With args
 
-                If Not .b Then
-                    With .a
+                If Not .Handled Then
+                    With .Item
                         Dim t As Int32 = qzzzzzo.CodecLoadFrom_1(_codec, _buffer, .ByteCount)
 
                         ' Only a return code of 0 goes on to decode and marks a frame ready.

@@ -1417,12 +1417,12 @@ Friend Class ReplayRecorder
     End Sub
 
     ''' <summary>
-    ''' Runs each queued delegate unless args.b is set; exceptions are logged and not rethrown.
+    ''' Runs each queued delegate unless args.Handled is set; exceptions are logged and not rethrown.
     ''' </summary>
-    Private Sub OnTaskCompleted(sender As Object, args As LogWriteArgs(Of ThreadStart)) Handles m_Tasks.a
+    Private Sub OnTaskCompleted(sender As Object, args As LogWriteArgs(Of ThreadStart)) Handles m_Tasks.ItemCompleted
         Try
-            If Not args.b Then
-                args.a.Invoke()
+            If Not args.Handled Then
+                args.Item.Invoke()
             End If
         Catch ex As Exception
             Logger.e("Replay.ThreadTasks", ex.ToString())

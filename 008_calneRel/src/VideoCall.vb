@@ -1453,11 +1453,11 @@ Partial Friend Class VideoCall
         ''' The file is opened in append mode for every item and closed right after, so each line is
         ''' on disk as soon as it is written.
         ''' </summary>
-        Private Sub m_Thread_ItemCompleted(sender As Object, e As LogWriteArgs(Of String)) Handles m_Thread.a
-            If Not e.b Then
+        Private Sub m_Thread_ItemCompleted(sender As Object, e As LogWriteArgs(Of String)) Handles m_Thread.ItemCompleted
+            If Not e.Handled Then
                 Try
                     Using sw As New IO.StreamWriter(m_FileName, True)
-                        sw.WriteLine(e.a)
+                        sw.WriteLine(e.Item)
                     End Using
                 Catch ex As Exception
                 End Try

@@ -354,9 +354,9 @@ Friend NotInheritable Class BackgroundWorkQueue
     Public Shared Sub Enqueue(ByVal work As Threading.WaitCallback)
         SyncLock Queue
             If Not m_Started Then
-                AddHandler Queue.a, Sub(sender As Object, e As LogWriteArgs(Of Threading.WaitCallback))
-                                        If e.a IsNot Nothing Then e.a(Nothing)
-                                    End Sub
+                AddHandler Queue.ItemCompleted, Sub(sender As Object, e As LogWriteArgs(Of Threading.WaitCallback))
+                                                    If e.Item IsNot Nothing Then e.Item(Nothing)
+                                                End Sub
                 Queue.Start()
                 m_Started = True
             End If
