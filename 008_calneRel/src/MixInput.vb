@@ -33,7 +33,7 @@ Friend Class MixInput
     Private m_updatingChildInputUIPending As Boolean = False
     Private m_contextMenu As ContextMenuStrip
     Public Const FadeButtonName As String = "cmdMixFade"
-    Private m_index As Integer = 0
+    Private m_index As Integer = -1
     Private m_pendingPreviewID As Integer = 0
     Private m_pendingOutputID As Integer = 0
     Private m_updatingList As Boolean = False
@@ -408,6 +408,7 @@ Friend Class MixInput
         Me.m_panel.Left = p.Width
         Me.m_panel.Height = p.Height
         p.Width += Me.m_panel.Width
+        MyBase.SetupPanel(p)
     End Sub
 
     Public Overrides Sub Render()

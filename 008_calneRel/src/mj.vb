@@ -67,8 +67,9 @@ Partial Friend Class mj
         If showPanel AndAlso m_Holder IsNot Nothing Then
             Dim p As New Panel With {.Width = 160, .Height = 110, .BackColor = Color.FromArgb(26, 60, 117), .Margin = New Padding(2)}
             input.SetupPanel(p)
-            ' The panel grows to hold what the input put in it (the replay input's mini panel).
-            p.Height = Math.Max(p.Height, p.Controls.Cast(Of Control)().Select(Function(c) c.Bottom).DefaultIfEmpty(0).Max())
+            ' The panel grows to hold what the input put in it (the replay input's mini panel, the
+            ' mix panel's Fade button).
+            p.Height = Fit(p)
             Me.WireClicks(p, input)
             m_Panels(input) = p
             Me.LayoutPanels()
@@ -80,6 +81,16 @@ Partial Friend Class mj
             RaiseEvent a(Me, EventArgs.Empty)
         End If
     End Sub
+
+    ''' <summary>
+    ''' The height that holds the control's children, the panels among them grown first to hold theirs.
+    ''' </summary>
+    Private Shared Function Fit(ByVal c As Control) As Integer
+        For Each child As Panel In c.Controls.OfType(Of Panel)()
+            child.Height = Fit(child)
+        Next
+        Return Math.Max(c.Height, c.Controls.Cast(Of Control)().Select(Function(x) x.Bottom).DefaultIfEmpty(0).Max())
+    End Function
 
     ''' <summary>
     ''' Takes the input out of the list, Preview and Active, renumbers the rest and disposes it.
