@@ -31,11 +31,10 @@ Friend Class CallLicense
     Private m_Info As CallLicenseInfo
 
     ''' <summary>
-    ''' Reads the licence's key for the call servers; Info stays Nothing while no edition is held.
+    ''' Reads the licence's key for the call servers; it stays Nothing while no edition is held.
     ''' </summary>
     Public Sub Init()
-        Dim edition As EC.Edition = AppHost.Current.License.Edition
-        If edition IsNot Nothing Then m_Info = New CallLicenseInfo With {.productKey = edition.machineKey} Else m_Info = Nothing
+        m_Info = New CallLicenseInfo With {.productKey = AppHost.Current.License.Edition?.machineKey}
     End Sub
 
     Public ReadOnly Property Info As CallLicenseInfo

@@ -1,7 +1,7 @@
 Namespace My
     ''' <summary>
-    ''' The settings the calls use: the audio engine's rate and the host the
-    ''' calls' short links, servers and STUN come from.
+    ''' The settings the calls use: the audio engine's rate and the server the
+    ''' calls' short links and server list come from.
     ''' </summary>
     Partial Friend NotInheritable Class MySettings
 
@@ -11,17 +11,10 @@ Namespace My
         Public Shared ReadOnly Audio As New AudioSettings
 
         ''' <summary>
-        ''' The host of the call server (short links, TURN/STUN list).
+        ''' The call server (short links, TURN/STUN list) with its scheme: VideoCall's own, or the
+        ''' run's app setting "CallServer.BaseAddress".
         ''' </summary>
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("127.0.0.1")>
-        Public Property CallServerHost() As String
-            Get
-                Return CType(Me("CallServerHost"), String)
-            End Get
-            Set(ByVal value As String)
-                Me("CallServerHost") = value
-            End Set
-        End Property
+        Public Property CallServerHost As String = AppHost.ServiceAddress("CallServer", VideoCall.DefaultServer)
 
     End Class
 

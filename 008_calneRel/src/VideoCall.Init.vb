@@ -9,8 +9,13 @@ Partial Friend Class VideoCall
     Private m_CallerName As String
 
     ''' <summary>
+    ''' The call server the short links and the server list come from: DefaultServerKey over https.
+    ''' </summary>
+    Friend Const DefaultServer As String = "https://" & DefaultServerKey
+
+    ''' <summary>
     ''' Takes the settings, makes the session (named by the caller: Host for a host) and connects it;
-    ''' the servers come from the call server host setting.
+    ''' the server list comes from the call server setting.
     ''' </summary>
     Private Sub Call_Init(ByVal password As String, ByVal videoSource As String, ByVal audioSource As Integer, ByVal hostMode As Boolean, ByVal profile As CallProfile, ByVal callerName As String, ByVal directConnection As Boolean, ByVal blankOnDisconnect As Boolean, ByVal bandwidth As Integer, ByVal chatReturn As Boolean)
         Me.m_IsHost = hostMode
@@ -25,8 +30,7 @@ Partial Friend Class VideoCall
         Me.m_ReturnChat = chatReturn
         Me._Title = TitlePrefix & password
 
-        WebRTCServer.ServerHost = AppConfig.Default.CallServerHost
-        Me.m_TURNServers = {"stun:" & AppConfig.Default.CallServerHost & ":10349"}
+        WebRTCServer.BaseAddress = AppConfig.Default.CallServerHost
         Me.m_SessionBandwidthKey = GetServerKey()
         SetupLogger()
 
@@ -52,6 +56,26 @@ Partial Friend Class VideoCall
     ''' </summary>
     Private Sub Call_Connected(sender As Object, e As EventArgs) Handles m_Session.Connected
         Me.m_Session.WriteText("caller", Me.m_CallerName)
+    End Sub
+
+    ''' <summary>
+    ''' Once a second, on the main window's refresh timer: each call fills its status line in the
+    ''' call manager, made when first needed; the lines of calls that are gone are removed.
+    ''' </summary>
+    Friend Shared Sub RefreshStatus()
+        If s_UI Is Nothing OrElse s_UI.IsDisposed Then Return
+        Dim calls As VideoCall() = GetCalls()
+        For Each line As calneRel.UIVideoCallStatus In s_UI.Controls.OfType(Of calneRel.UIVideoCallStatus)().ToArray()
+            If Not calls.Contains(TryCast(line.Tag, VideoCall)) Then line.Dispose()
+        Next
+        For Each c As VideoCall In calls
+            Dim line As calneRel.UIVideoCallStatus = s_UI.Controls.OfType(Of calneRel.UIVideoCallStatus)().FirstOrDefault(Function(l) l.Tag Is c)
+            If line Is Nothing Then
+                line = New calneRel.UIVideoCallStatus With {.Dock = DockStyle.Top, .Tag = c}
+                s_UI.Controls.Add(line)
+            End If
+            c.UpdateUserInterface(line)
+        Next
     End Sub
 
     ''' <summary>

@@ -391,7 +391,7 @@ Partial Friend Class VideoCall
         Try
             Dim tmpClient As New WebClientTimeout(3000)
             SyncLock m_Links
-                If m_Links.ContainsKey(a) = False Then m_Links.Add(a, tmpClient.DownloadString("http://" & AppConfig.Default.CallServerHost & "/shortlink.ashx?Password=" & a))
+                If m_Links.ContainsKey(a) = False Then m_Links.Add(a, tmpClient.DownloadString(AppConfig.Default.CallServerHost & "/shortlink.ashx?Password=" & a))
                 Return m_Links(a)
             End SyncLock
         Catch ex As Exception

@@ -1,7 +1,7 @@
 ' Stand-in for PhoenixLibrary (the WebRTC call library): a call is carried between two sessions on
 ' this machine that share a password, one host and one guest. Video frames travel as 32-bit BGRA
 ' pictures, audio as sample blocks, chat and caller text as typed messages; each end keeps the
-' statistics of what it sent and received. The server list comes from the server host setting.
+' statistics of what it sent and received. The server list comes from the call server setting.
 Imports System.Net
 Imports System.Security.Cryptography
 
@@ -24,16 +24,16 @@ Namespace PhoenixLibrary
         Public Password As String
 
         ''' <summary>
-        ''' The host the server list, the short links and STUN are had from.
+        ''' The call server the server list is had from, with its scheme; the program sets it.
         ''' </summary>
-        Public Shared ServerHost As String = "127.0.0.1"
+        Public Shared BaseAddress As String
 
         ''' <summary>
         ''' The servers the host offers for the call, one a line.
         ''' </summary>
         Public Shared Function GetServers(ByVal password As String) As String()
             Using client As New WebClient
-                Dim text As String = client.DownloadString("http://" & ServerHost & "/servers.ashx?Password=" & Uri.EscapeDataString(password))
+                Dim text As String = client.DownloadString(BaseAddress & "/servers.ashx?Password=" & Uri.EscapeDataString(password))
                 Return text.Split(New Char() {ChrW(13), ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
             End Using
         End Function

@@ -1,4 +1,4 @@
-' Stand-in for the online streaming services, for a run of the program: starts them all on
+' Stand-in for the online streaming services and the calls' server, for a run of the program: starts them all on
 ' 127.0.0.1 and writes the app settings that point the program at them.
 Imports System.Xml
 
@@ -8,12 +8,12 @@ Module Program
     ''' one they are printed.
     ''' </summary>
     Sub Main(args As String())
-        Using youTube As New YouTubeService, twitter As New TwitterService, restream As New RestreamService, cloud As New CloudAuthService
+        Using youTube As New YouTubeService, twitter As New TwitterService, restream As New RestreamService, cloud As New CloudAuthService, calls As New CallService
             Dim config As New XmlDocument
             If args.Length > 0 AndAlso IO.File.Exists(args(0)) Then config.Load(args(0)) Else config.LoadXml("<configuration/>")
             Dim settings As XmlNode = config.SelectSingleNode("configuration/appSettings")
             If settings Is Nothing Then settings = config.DocumentElement.AppendChild(config.CreateElement("appSettings"))
-            For Each setting As String() In {({"YouTube", youTube.Address}), ({"GoogleSignIn", youTube.Address}), ({"Twitter", twitter.Address}), ({"Restream", restream.Address}), ({"CloudAuth", cloud.Address})}
+            For Each setting As String() In {({"YouTube", youTube.Address}), ({"GoogleSignIn", youTube.Address}), ({"Twitter", twitter.Address}), ({"Restream", restream.Address}), ({"CloudAuth", cloud.Address}), ({"CallServer", calls.Address})}
                 Dim add As XmlElement = CType(settings.SelectSingleNode("add[@key='" & setting(0) & ".BaseAddress']"), XmlElement)
                 If add Is Nothing Then add = CType(settings.AppendChild(config.CreateElement("add")), XmlElement)
                 add.SetAttribute("key", setting(0) & ".BaseAddress")
