@@ -1,5 +1,6 @@
 ' The main window's part for the alerts and the mix and call inputs: the alerts polled on the
-' refresh timer into the tAlert status label, the Add Input entries, and the call manager shown.
+' refresh timer into the tAlert status label, the calls' status lines, the Add Input entries, and the
+' call manager shown.
 Namespace calneRel
 Partial Class frmmain
 
@@ -39,6 +40,7 @@ Partial Class frmmain
 
     Private Sub RefreshTimer_TickMixCall(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
         UpdateAlerts()
+        VideoCall.RefreshStatus()
     End Sub
 
     ''' <summary>

@@ -107,6 +107,17 @@ Partial Class frmmain
         InitializeComponent()
     End Sub
 
+    'Form overrides dispose to clean up the component list (its timers stop).
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The designer leaves the window disabled until the start has run: the inputs and render
     ''' host first, as the shortcuts and outputs use them.
