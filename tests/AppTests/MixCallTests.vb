@@ -113,78 +113,98 @@ Public Class MixCallTests
     End Sub
 
     ''' <summary>
-    ''' Behind the gate: the mix's two render-target copies (preview red, output blue) drawn
-    ''' through a transition from AppState.Cache at the halfway point, as MixInput.Render does.
+    ''' An input started behind its licence gate: its constructor runs on a bare object and is
+    ''' refused at the gate (its base and fields are made by then); the caller then runs the
+    ''' constructor's own steps after the gate.
     ''' </summary>
-    Private Shared Function MixHalfway(ByVal effect As TransitionEffect) As Bitmap
-        Dim f As New frmmain()
-        f.Show()
-        Try
-            Dim host As hh = AppState.Host
-            Dim preview As New BlankSource(Guid.NewGuid) With {.Colour = Color.Red}
-            Dim output As New BlankSource(Guid.NewGuid) With {.Colour = Color.Blue}
-            Dim top As nz = host.zo()
-            Dim bottom As nz = host.zo()
-            Dim target As calneRelTexture = host.zp()
-            Dim viewport As SlimDX.Direct3D9.Viewport
-            SyncLock host
-                preview.Render()
-                output.Render()
-                host.zz(OutputType.RenderTarget, Nothing, top.a, preview, Nothing, viewport)
-                host.zz(OutputType.RenderTarget, Nothing, bottom.a, output, Nothing, viewport)
-                Dim fx As IDrawable = AppState.Cache.e(effect)
-                fx.Draw(127.5F, bottom, bottom.PrimaryMatrix, top, top.PrimaryMatrix)
-                host.zx(target.PrimarySurface)
-                Try
-                    If fx.IsEnabled() Then host.p(bottom.Texture, host.zv()(fx.GetIndex()), bottom.VideoShader, fx.GetTransform(), False)
-                    If fx.IsVisible() Then host.p(top.Texture, host.zv()(fx.GetTotal()), top.VideoShader, fx.GetProjection(), False)
-                Finally
-                    host.zy()
-                End Try
-                Return target.ToBitmap()
-            End SyncLock
-        Finally
-            f.Close()
-        End Try
+    Private Shared Function BehindGate(Of T As CallPanelBase)(ParamArray args As Object()) As T
+        Dim input As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
+        Dim ex As Exception = Assert.Throws(Of Reflection.TargetInvocationException)(Function() GetType(T).GetConstructors()(0).Invoke(input, args))
+        Assert.Equal(CALNERELError.FEATURE_NOT_SUPPORTED, CType(ex.InnerException, CALNERELException).ErrorCode)
+        Return input
+    End Function
+
+    Private Shared Function Member(ByVal type As Type, ByVal name As String) As Reflection.MemberInfo
+        Return type.GetMember(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)(0)
+    End Function
+
+    ''' <summary>
+    ''' A mix as Add Input makes it: its constructor's steps after the edition gate, then added.
+    ''' </summary>
+    Private Shared Function StartMix() As MixInput
+        Dim mix As MixInput = BehindGate(Of MixInput)(Guid.NewGuid)
+        AppState.Channels.zzzzzzs()
+        mix.AssignID(Guid.NewGuid)
+        CType(Member(GetType(MixInput), "InitializeRendering"), Reflection.MethodInfo).Invoke(mix, Nothing)
+        CType(Member(GetType(MixInput), "CreatePanel"), Reflection.MethodInfo).Invoke(mix, Nothing)
+        AddHandler AppState.Channels.a, CType([Delegate].CreateDelegate(GetType(mj.ClickHandler), mix, CType(Member(GetType(MixInput), "OnInputsChanged"), Reflection.MethodInfo)), mj.ClickHandler)
+        CType(Member(GetType(CallPanelBase), "_VideoType"), Reflection.FieldInfo).SetValue(mix, VideoType.Mix)
+        AppState.Channels.zzzzzzp(mix)
+        mix.RefreshTitle()
+        AppState.Channels.AddInput(mix, True, True, True)
+        Return mix
     End Function
 
     <Fact>
-    Public Sub FadeHalfwayBlendsPreviewOverOutput()
-        Using frame As Bitmap = MixHalfway(TransitionEffect.Fade)
-            Dim pixel As Color = frame.GetPixel(960, 540)
-            Assert.InRange(CInt(pixel.R), 120, 135)
-            Assert.InRange(CInt(pixel.B), 120, 135)
-            Assert.Equal(pixel, frame.GetPixel(10, 10))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub SlideHalfwayShowsOutputLeavingLeftAndPreviewComingInFromTheRight()
-        Using frame As Bitmap = MixHalfway(TransitionEffect.Slide)
-            Assert.Equal(Color.Blue.ToArgb(), frame.GetPixel(400, 540).ToArgb())
-            Assert.Equal(Color.Red.ToArgb(), frame.GetPixel(1500, 540).ToArgb())
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub FadeButtonMenuStoresEffectAndDurationThatSetTheStepPerFrame()
+    Public Sub FirstMixIsTitledMix1AndItsPanelHoldsItsButtonsWhole()
         Dim f As New frmmain()
         f.Show()
         Try
-            Dim button As New Button
-            Dim menu As New ContextMenuStrip
-            AppState.Cache.i(menu, button, False)
-            Dim effect As TransitionEffect = TransitionEffect.Fade
-            Dim duration As Integer = 0
-            AppState.Cache.l(button, effect, duration)
-            Assert.Equal(0, duration)
-            menu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Wipe").PerformClick()
-            menu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "1000 ms").PerformClick()
-            AppState.Cache.l(button, effect, duration)
-            Assert.Equal(TransitionEffect.Wipe, effect)
-            Assert.Equal(1000, duration)
-            ' 25 frames a second: 40 ms a frame moves 255 * 40 / 1000 of the way.
-            Assert.Equal(10.2F, BrowserLauncher.zzz(duration, AppState.Host.n), 3)
+            StartMix()
+            Dim fade As Control = f.Controls.Find(MixInput.FadeButtonName, True).Single()
+            Assert.Contains(fade.Parent.Parent.Controls.OfType(Of Label)(), Function(l) l.Text = "1 Mix1")
+            Assert.InRange(fade.Bottom, 1, fade.Parent.Height)
+            Assert.InRange(fade.Parent.Bottom, 1, fade.Parent.Parent.Height)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Renders the sources and then the mix, frames times; the mix's picture.
+    ''' </summary>
+    Private Shared Function RenderMix(ByVal mix As MixInput, ByVal frames As Integer, ParamArray sources As CallPanelBase()) As Bitmap
+        SyncLock AppState.Host
+            For i As Integer = 1 To frames
+                For Each source As CallPanelBase In sources
+                    source.Render()
+                Next
+                mix.Render()
+            Next
+            Return mix.Texture.ToBitmap()
+        End SyncLock
+    End Function
+
+    <Fact>
+    Public Sub MixSlidesItsPreviewInOverItsOutputWithTheFadeButtonsEffectAndSwapsThem()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            AppState.Host.RenderPaused = True
+            Dim red As New BlankSource(Guid.NewGuid) With {.Colour = Color.Red}
+            Dim blue As New BlankSource(Guid.NewGuid) With {.Colour = Color.Blue}
+            AppState.Channels.AddInput(red, False, True, True)
+            AppState.Channels.AddInput(blue, False, True, True)
+            Dim mix As MixInput = StartMix()
+            Dim fade As Control = f.Controls.Find(MixInput.FadeButtonName, True).Single()
+            Dim combos As ComboBox() = fade.Parent.Controls.OfType(Of ComboBox)().ToArray()
+            WaitFor(Function() combos(1).Items.Count = 3)
+            combos(0).SelectedItem = combos(0).Items.Cast(Of SourceDisplay)().Single(Function(s) s.Source Is red)
+            combos(1).SelectedItem = combos(1).Items.Cast(Of SourceDisplay)().Single(Function(s) s.Source Is blue)
+            fade.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Slide").PerformClick()
+            fade.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "1000 ms").PerformClick()
+            CType(Member(GetType(Control), "OnMouseClick"), Reflection.MethodInfo).Invoke(fade, {New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)})
+            ' 25 frames a second over 1000 ms: 10.2 a frame, so the 13th frame draws at 122.4 of 255.
+            Using frame As Bitmap = RenderMix(mix, 13, red, blue)
+                Assert.Equal(Color.Blue.ToArgb(), frame.GetPixel(400, 540).ToArgb())
+                Assert.Equal(Color.Red.ToArgb(), frame.GetPixel(1500, 540).ToArgb())
+            End Using
+            ' The 25th frame reaches 255: preview and output trade places.
+            Using frame As Bitmap = RenderMix(mix, 13, red, blue)
+                Assert.Equal(Color.Red.ToArgb(), frame.GetPixel(400, 540).ToArgb())
+            End Using
+            WaitFor(Function() CType(combos(1).SelectedItem, SourceDisplay).Source Is red)
+            Assert.Same(blue, CType(combos(0).SelectedItem, SourceDisplay).Source)
         Finally
             f.Close()
         End Try
@@ -324,6 +344,74 @@ Public Class MixCallTests
         Finally
             host.Dispose()
             guest.Dispose()
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' One end of a call as the program makes it, the output's picture sent: its constructor's steps
+    ''' after the seat, registration and checksum gates, then added.
+    ''' </summary>
+    Private Shared Function StartCall(ByVal password As String, ByVal host As Boolean) As VideoCall
+        Dim settings As Object() = {password, "Output", 0, host, CallProfile.Menu(0), If(host, VideoCall.Host, "Guest"), False, False, 0, False}
+        Dim c As VideoCall = BehindGate(Of VideoCall)(New Object() {Guid.NewGuid}.Concat(settings).ToArray())
+        c.AssignID(Guid.NewGuid)
+        CType(Member(GetType(VideoCall), "Call_Init"), Reflection.MethodInfo).Invoke(c, settings)
+        CType(Member(GetType(VideoCall), "SetupAdditionalMenuOptions"), Reflection.MethodInfo).Invoke(c, Nothing)
+        c.RefreshTitle()
+        AppState.Channels.AddInput(c, False, True, True)
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub CallGetsItsShortLinkAndServerListFromTheCallServer()
+        Dim f As New frmmain()
+        f.Show()
+        Dim saved As String = Global.My.MySettings.Default.CallServerHost
+        Using server As New StreamingServices.CallService
+            Try
+                Global.My.MySettings.Default.CallServerHost = server.Address
+                Dim host As VideoCall = StartCall("linkpass1", True)
+                Assert.True(StartCall("linkpass1", False).Session.IsConnected)
+                Dim link As String = VideoCall.GenerateLink(host.CallPassword)
+                Assert.StartsWith(server.Address & "/", link)
+                Assert.Contains("Call linkpass1", New Net.WebClient().DownloadString(link))
+                Dim servers As PhoenixLibrary.WebRTCServer() = host.GetServers()
+                Assert.Equal({"turn:127.0.0.1:3478?transport=udp", "stun:127.0.0.1:10349"}, servers.Select(Function(s) s.Server))
+                Assert.Equal({"vmixclient-" & VideoCall.GetServerKey(), Nothing}, servers.Select(Function(s) s.Username))
+                ' Direct connections only: the first server alone, as STUN.
+                Dim advanced As ToolStripMenuItem = host.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text = "Advanced Settings")
+                advanced.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Allow only direct peer to peer connections").PerformClick()
+                Assert.Equal("stun:127.0.0.1:3478", host.GetServers().Single().Server)
+            Finally
+                Global.My.MySettings.Default.CallServerHost = saved
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CallShowsItsStatusLineInTheCallManagerAfterAFewFrames()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim output As New BlankSource(Guid.NewGuid) With {.Colour = Color.Red}
+            AppState.Channels.AddInput(output, False, True, True)
+            AppState.Channels.SetActive(output)
+            Dim host As VideoCall = StartCall("statuspass1", True)
+            StartCall("statuspass1", False)
+            host.ShowUserInterface()
+            Dim ui As CallUI = UIHost.Forms.CallManager.Controls.OfType(Of CallUI)().Single()
+            Dim line As UIVideoCallStatus = Nothing
+            WaitFor(Function()
+                        line = ui.Controls.OfType(Of UIVideoCallStatus)().FirstOrDefault(Function(l) l.Tag Is host)
+                        Return line IsNot Nothing AndAlso line.LoadingDetails.Text <> ""
+                    End Function)
+            Assert.Matches("^320x180 \d+ kbps \d+ fps 0 ms$", line.LoadingDetails.Text)
+            Assert.Equal("Call statuspass1 - Guest (statuspass1)", line.BackTitle.Text)
+            Assert.Equal(Color.DarkGreen, line.BackTitle.BackColor)
+            Assert.Equal(2, ui.Controls.OfType(Of UIVideoCallStatus)().Count())
+        Finally
             f.Close()
         End Try
     End Sub
