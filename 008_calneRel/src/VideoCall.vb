@@ -391,7 +391,7 @@ Partial Friend Class VideoCall
         Try
             Dim tmpClient As New WebClientTimeout(3000)
             SyncLock m_Links
-                If m_Links.ContainsKey(a) = False Then m_Links.Add(a, tmpClient.DownloadString("http://" & AppConfig.Default.CallServerHost & "/shortlink.ashx?Password=" & a))
+                If m_Links.ContainsKey(a) = False Then m_Links.Add(a, tmpClient.DownloadString(AppConfig.Default.CallServerHost & "/shortlink.ashx?Password=" & a))
                 Return m_Links(a)
             End SyncLock
         Catch ex As Exception
@@ -1453,11 +1453,11 @@ Partial Friend Class VideoCall
         ''' The file is opened in append mode for every item and closed right after, so each line is
         ''' on disk as soon as it is written.
         ''' </summary>
-        Private Sub m_Thread_ItemCompleted(sender As Object, e As LogWriteArgs(Of String)) Handles m_Thread.a
-            If Not e.b Then
+        Private Sub m_Thread_ItemCompleted(sender As Object, e As LogWriteArgs(Of String)) Handles m_Thread.ItemCompleted
+            If Not e.Handled Then
                 Try
                     Using sw As New IO.StreamWriter(m_FileName, True)
-                        sw.WriteLine(e.a)
+                        sw.WriteLine(e.Item)
                     End Using
                 Catch ex As Exception
                 End Try
