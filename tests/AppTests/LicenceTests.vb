@@ -61,6 +61,9 @@ Public Class LicenceTests
                 CType(Activator.CreateInstance(GetType(frmmain).Assembly.GetType("My.MyApplication"), True), ApplicationServices.WindowsFormsApplicationBase).Run({})
             Finally
                 Array.ForEach({"EditionStore.xml", "Signature.xml"}, Sub(n) File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "calneRel", n)))
+                ' The dialog's Application.Exit can leave its quit for the next message loop (Mono); the process
+                ' would end here, the test run goes on.
+                Application.DoEvents()
             End Try
         End Using
         Assert.Equal({"frmManual", "MessageBoxForm"}, shown.Select(Function(f) f.GetType().Name).ToArray())

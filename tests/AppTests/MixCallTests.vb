@@ -314,7 +314,7 @@ Public Class MixCallTests
             Dim output As New BlankSource(Guid.NewGuid) With {.Colour = Color.Red}
             AppState.Channels.AddInput(output, False, True, True)
             AppState.Channels.SetActive(output)
-            WaitFor(Function() f.DisplayCanvas.Frame IsNot Nothing)
+            WaitFor(Function() f.DisplayCanvas.Frame IsNot Nothing AndAlso f.DisplayCanvas.Frame.GetPixel(10, 10).ToArgb() = Color.Red.ToArgb())
             Dim renderer As New VideoCallRenderer("VP8", False, False)
             Dim received As PhoenixLibrary.WebRTCVideoSurface = Nothing
             AddHandler guest.FrameArrived, Sub(sender, e)
