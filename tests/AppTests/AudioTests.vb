@@ -11,36 +11,7 @@ Imports zaldeTix
 ''' out on the SRT output, into the replay recording and to a call.
 ''' </summary>
 Public Class AudioTests
-    Implements IDisposable
-
-    Private ReadOnly _form As frmmain
-    Private ReadOnly _file As String = Path.Combine(Path.GetTempPath(), "audio-" & Guid.NewGuid().ToString("N") & ".xml")
-
-    Public Sub New()
-        SrtManager.ListenAddress = IPAddress.Loopback
-        AppState.Registry = New rb(_file)
-        AppState.Renderer = New fr(New Size(64, 36), 25, 48000, 2)
-        _form = New frmmain()
-        AppHost.MainForm = _form
-        _form.Show()
-        Application.DoEvents()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _form.Close()
-        AppHost.MainForm = Nothing
-        AppState.Registry = Nothing
-        AppState.Renderer = Nothing
-        File.Delete(_file)
-    End Sub
-
-    Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
+    Inherits ProgramOutputTests
 
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
         Dim until As DateTime = DateTime.Now.AddSeconds(20)

@@ -3,11 +3,14 @@ Imports System.Net.Sockets
 Imports System.Threading
 Imports zaldeTix
 
-Public Class SrtTests
+''' <summary>
+''' The SRT and program sound tests' set-up.
+''' </summary>
+Public MustInherit Class ProgramOutputTests
     Implements IDisposable
 
-    Private ReadOnly _form As frmmain
-    Private ReadOnly _file As String = IO.Path.Combine(IO.Path.GetTempPath(), "srt-" & Guid.NewGuid().ToString("N") & ".xml")
+    Protected ReadOnly _form As frmmain
+    Protected ReadOnly _file As String = IO.Path.Combine(IO.Path.GetTempPath(), "srt-" & Guid.NewGuid().ToString("N") & ".xml")
 
     ''' <summary>
     ''' The main window started over a fresh settings store and a small program output. SRT
@@ -31,13 +34,18 @@ Public Class SrtTests
         IO.File.Delete(_file)
     End Sub
 
-    Private Shared Function FreePort() As Integer
+    Protected Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
         Return port
     End Function
+
+End Class
+
+Public Class SrtTests
+    Inherits ProgramOutputTests
 
     Private Shared Sub SetCaller(host As String, port As Integer)
         Dim s As SettingItem = AppState.Registry.GetStreamSetting(0)
