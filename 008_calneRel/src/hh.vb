@@ -24,6 +24,8 @@ Partial Friend Class hh
     Private m_Lost As Boolean
     Private m_Target As Surface
     Private m_Frames As Long
+    Private m_ActivePending As Integer
+    Private m_PreviewPending As Integer
     Private m_Blocks As Long
     Private ReadOnly m_Levels As Single() = Enumerable.Range(0, 256).Select(Function(i) i / 255.0F).ToArray()
 
@@ -250,8 +252,16 @@ Partial Friend Class hh
         Dim form As frmmain = AppHost.MainForm
         If form Is Nothing OrElse Not form.IsHandleCreated Then Return
         Try
-            If newActive Then form.BeginInvoke(New MethodInvoker(AddressOf form.UpdateActive))
-            If newPreview Then form.BeginInvoke(New MethodInvoker(AddressOf form.UpdatePreview))
+            ' A frame waiting to be shown takes the place of newer ones, so a slow window is not
+            ' handed a frame for every frame rendered.
+            If newActive AndAlso Threading.Interlocked.Exchange(m_ActivePending, 1) = 0 Then form.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                                                      m_ActivePending = 0
+                                                                                                                                      form.UpdateActive()
+                                                                                                                                  End Sub))
+            If newPreview AndAlso Threading.Interlocked.Exchange(m_PreviewPending, 1) = 0 Then form.BeginInvoke(New MethodInvoker(Sub()
+                                                                                                                                        m_PreviewPending = 0
+                                                                                                                                        form.UpdatePreview()
+                                                                                                                                    End Sub))
         Catch ex As InvalidOperationException
             ' The window closed between the check and the call.
         End Try
