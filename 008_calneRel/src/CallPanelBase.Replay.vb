@@ -224,13 +224,9 @@ Partial Friend Class CallPanelBase
     ''' show theirs.
     ''' </summary>
     Protected Sub DrawPreview()
-        If m_PreviewBox Is Nothing OrElse m_PreviewBox.IsDisposed OrElse AppState.Host Is Nothing Then Return
-        Dim frame As Bitmap = Nothing
-        SyncLock AppState.Host
-            If Me.Texture IsNot Nothing Then frame = Me.Texture.ToBitmap()
-        End SyncLock
+        If m_PreviewBox Is Nothing OrElse m_PreviewBox.IsDisposed Then Return
         Dim old As Image = m_PreviewBox.Image
-        m_PreviewBox.Image = frame
+        m_PreviewBox.Image = Me.GetPicture()
         If old IsNot Nothing Then old.Dispose()
     End Sub
 

@@ -146,6 +146,19 @@ Partial Friend MustInherit Class CallPanelBase
     End Property
 
     ''' <summary>
+    ''' The input's last frame as a picture, copied under the render host's lock; Nothing while it
+    ''' has none.
+    ''' </summary>
+    Public Function GetPicture() As Bitmap
+        Dim host As hh = AppState.Host
+        If host Is Nothing Then Return Nothing
+        SyncLock host
+            If Me.Texture Is Nothing Then Return Nothing
+            Return Me.Texture.ToBitmap()
+        End SyncLock
+    End Function
+
+    ''' <summary>
     ''' Places the input's texture when it is drawn into another picture (AppState.Host.p): the
     ''' identity fills the target.
     ''' </summary>

@@ -128,19 +128,13 @@ Friend Class VideoCallVideo
         Try
             If Not m_Session.IsConnected Then Return
             Dim source As CallPanelBase = Me.FindSource()
-            Dim host As hh = AppState.Host
-            If source Is Nothing OrElse host Is Nothing Then Return
             Dim size As Size = m_Profile.Size
             Dim data(size.Width * size.Height * 4 - 1) As Byte
-            Using frame As New Bitmap(size.Width, size.Height, PixelFormat.Format32bppArgb)
-                SyncLock host
-                    If source.Texture Is Nothing Then Return
-                    Using picture As Bitmap = source.Texture.ToBitmap()
-                        Using g As Graphics = Graphics.FromImage(frame)
-                            g.DrawImage(picture, New Rectangle(Point.Empty, size))
-                        End Using
-                    End Using
-                End SyncLock
+            Using picture As Bitmap = If(source Is Nothing, Nothing, source.GetPicture()), frame As New Bitmap(size.Width, size.Height, PixelFormat.Format32bppArgb)
+                If picture Is Nothing Then Return
+                Using g As Graphics = Graphics.FromImage(frame)
+                    g.DrawImage(picture, New Rectangle(Point.Empty, size))
+                End Using
                 Dim bits As BitmapData = frame.LockBits(New Rectangle(Point.Empty, size), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
                 Marshal.Copy(bits.Scan0, data, 0, data.Length)
                 frame.UnlockBits(bits)

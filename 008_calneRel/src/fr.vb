@@ -83,14 +83,8 @@ Friend Class fr
     ''' </summary>
     Private Function ProgramPicture() As Bitmap
         Dim channels As mj = AppState.Channels
-        Dim host As hh = AppState.Host
-        If channels Is Nothing OrElse host Is Nothing Then Return Nothing
-        Dim active As CallPanelBase = channels.Active
-        If active Is Nothing Then Return Nothing
-        SyncLock host
-            If active.Texture Is Nothing Then Return Nothing
-            Return active.Texture.ToBitmap()
-        End SyncLock
+        If channels Is Nothing OrElse channels.Active Is Nothing Then Return Nothing
+        Return channels.Active.GetPicture()
     End Function
 
     ''' <summary>

@@ -354,17 +354,15 @@ Friend Class WebRemoteState
     Friend Function b(ByVal id As Guid) As Byte()
         Dim sc As calneRel.Shortcut = AppState.Bridge.FindById(id.ToString)
         Dim input As CallPanelBase = If(sc Is Nothing OrElse sc.Input Is Nothing, Nothing, sc.Input.b(False))
-        Dim host As hh = AppState.Host
-        If input Is Nothing OrElse host Is Nothing Then Return Nothing
-        Using thumb As New Bitmap(ShortcutManager.ThumbnailWidth, ShortcutManager.ThumbnailHeight), ms As New IO.MemoryStream
-            SyncLock host
-                If input.Texture Is Nothing Then Return Nothing
-                Using frame As Bitmap = input.Texture.ToBitmap(), g As Graphics = Graphics.FromImage(thumb)
+        Using frame As Bitmap = If(input Is Nothing, Nothing, input.GetPicture())
+            If frame Is Nothing Then Return Nothing
+            Using thumb As New Bitmap(ShortcutManager.ThumbnailWidth, ShortcutManager.ThumbnailHeight), ms As New IO.MemoryStream
+                Using g As Graphics = Graphics.FromImage(thumb)
                     g.DrawImage(frame, New Rectangle(0, 0, thumb.Width, thumb.Height))
                 End Using
-            End SyncLock
-            thumb.Save(ms, ImageFormat.Jpeg)
-            Return ms.ToArray
+                thumb.Save(ms, ImageFormat.Jpeg)
+                Return ms.ToArray
+            End Using
         End Using
     End Function
 

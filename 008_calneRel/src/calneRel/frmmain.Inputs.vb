@@ -54,13 +54,7 @@ Partial Class frmmain
             canvas.BeginInvoke(New MethodInvoker(Sub() ShowFrame(canvas, input)))
             Return
         End If
-        Dim frame As Bitmap = Nothing
-        Dim host As hh = AppState.Host
-        If input IsNot Nothing AndAlso host IsNot Nothing Then
-            SyncLock host
-                If input.Texture IsNot Nothing Then frame = input.Texture.ToBitmap()
-            End SyncLock
-        End If
+        Dim frame As Bitmap = If(input Is Nothing, Nothing, input.GetPicture())
         Dim old As Bitmap = canvas.Frame
         canvas.Frame = frame
         If old IsNot Nothing Then old.Dispose()
