@@ -175,7 +175,16 @@ Public Class ShortcutTests
             Assert.False(AppState.Bridge.HandleRequest(d))
             Assert.Same(camera, AppState.Bridge.GetInputHandle(0))
 
-            ' a thumbnail button on Dynamic1 shows the camera's picture, at the button's size
+            ' a thumbnail button on Dynamic1 shows the camera's picture, at the button's size, once
+            ' the camera has drawn it (its texture starts black)
+            Dim until As DateTime = DateTime.Now.AddSeconds(10)
+            Do
+                Using picture As Bitmap = camera.GetPicture()
+                    If picture.GetPixel(0, 0).ToArgb() = Color.Red.ToArgb() OrElse DateTime.Now > until Then Exit Do
+                End Using
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
             Dim sc As New calneRel.Shortcut With {.Key = vMixKeys.F8, .Function = "SetDynamicValue1", .Input = New ShortcutInput("Dynamic1"), .DisplayType = ShortcutDisplay.Thumbnail}
             AppState.Bridge.ApplyTemplate(Template(sc))
             Dim status As Integer
