@@ -27,7 +27,7 @@ namespace MFPlugin
         [MethodImpl(MethodImplOptions.PreserveSig)]
         int SetStreamSelection(
             [In] int dwStreamIndex,
-            [In] bool fSelected
+            [In, MarshalAs(UnmanagedType.Bool)] bool fSelected
         );
 
         [MethodImpl(MethodImplOptions.PreserveSig)]
