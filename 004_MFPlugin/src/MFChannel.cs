@@ -325,6 +325,7 @@ namespace MFPlugin
             if (m_Source == null)
             {
                 CreateSource();
+                IsFormatSupported(m_Video);
             }
             m_ActiveStream = new MFStream(this, m_Source);
             return m_ActiveStream;
