@@ -161,7 +161,14 @@ internal class BackgroundQueue<T> : IDisposable
 						ItemHandler current = this.handler;
 						if (current != null)
 						{
-							current(this, e);
+							try
+							{
+								current(this, e);
+							}
+							catch (Exception handlerEx)
+							{
+								System.Diagnostics.Trace.WriteLine(handlerEx);
+							}
 						}
 					}
 				}
