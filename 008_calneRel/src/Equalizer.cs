@@ -39,6 +39,10 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         set
         {
+            if (this.gains[index] == value)
+            {
+                return;
+            }
             this.gains[index] = value;
             this.RebuildFilters();
             if (this.partner != null)
