@@ -14,7 +14,7 @@ Friend Interface IMediaTransform
     <PreserveSig()>
     Function GetStreamSelection(ByVal streamIndex As Integer, <MarshalAs(UnmanagedType.Bool)> ByRef selected As Boolean) As Integer
     <PreserveSig()>
-    Function SetStreamSelection(ByVal streamIndex As Integer, ByVal selected As Boolean) As Integer
+    Function SetStreamSelection(ByVal streamIndex As Integer, <MarshalAs(UnmanagedType.Bool)> ByVal selected As Boolean) As Integer
     <PreserveSig()>
     Function GetOutputAvailableType(ByVal streamIndex As Integer, ByVal typeIndex As Integer, ByRef mediaType As IMFMediaType) As Integer
     <PreserveSig()>
