@@ -348,6 +348,15 @@ Public Class MixCallTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CallWorkQueueGoesOnAfterAStepThatThrows()
+        Dim done As Boolean = False
+        BackgroundWorkQueue.Enqueue(Sub(state) Throw New InvalidOperationException())
+        BackgroundWorkQueue.Enqueue(Sub(state) done = True)
+        WaitFor(Function() done)
+        Assert.True(done)
+    End Sub
+
     ''' <summary>
     ''' One end of a call as the program makes it, the output's picture sent: its constructor's steps
     ''' after the seat, registration and checksum gates, then added.
