@@ -1,86 +1,148 @@
+Imports System.Drawing.Imaging
+Imports System.IO
+
 Namespace calneRel
-Public Class PowerPointSlide
-    Inherits SlideBase
+Public MustInherit Class SlideBase
+    Implements IDisposable
 
-    Private msContent As IO.MemoryStream
+    Private _orgindex As Integer
+    Private _index As Integer
+    Private _preview As Bitmap
+    Public Const PREVIEW_WIDTH As Integer = 172
+    Public Const PREVIEW_HEIGHT As Integer = 130
 
+    Private _size As New Size(PREVIEW_WIDTH, PREVIEW_HEIGHT)
+    Private _isdisposed As Boolean = False
     ''' <summary>
-    ''' The slide keeps m itself and disposes it in DisposeInternal, so callers must not dispose or
-    ''' reuse it.
+    ''' Sets both positions; the Index setter later changes only the current one, so OriginalIndex
+    ''' keeps this value.
     ''' </summary>
-    Public Sub New(ByVal index As Integer, ByVal m As IO.MemoryStream)
-        MyBase.New(index)
-
-        msContent = m
-        _CreatePreview(msContent)
+    Public Sub ResetIndex(ByVal index As Integer)
+        _orgindex = index
+        _index = index
     End Sub
 
-    Public ReadOnly Property Memory() As IO.MemoryStream
+    Protected Sub New(ByVal index As Integer)
+        ResetIndex(index)
+    End Sub
+
+    Public ReadOnly Property OriginalIndex() As Integer
         Get
-            Return msContent
+            Return _orgindex
         End Get
     End Property
 
 
+    Public Property Index() As Integer
+        Get
+            Return _index
+        End Get
+        Set(ByVal value As Integer)
+            _index = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Preview() As Bitmap
+        Get
+            Return _preview
+        End Get
+    End Property
+
+    Protected Sub _CreatePreview(ByVal src As MemoryStream)
+        _CreateThumbnail(Image.FromStream(src))
+    End Sub
+
+    Protected Sub _CreatePreview(ByVal src As String)
+
+        Try
+            Dim preview As Boolean = False
+
+            Using fs As New FileStream(src, FileMode.Open)
+                Using img As Image = Image.FromStream(fs, True, False)
+                    For Each i As Integer In img.PropertyIdList
+                        ' A matching property's bytes become the preview directly, kept at their
+                        ' own size rather than scaled to 172x130.
+                        If i = 20507 Then
+                            Dim pi As PropertyItem = img.GetPropertyItem(i)
+                            If Not pi Is Nothing Then
+                                If Not pi.Value Is Nothing Then
+                                    Using ms As New MemoryStream(pi.Value)
+                                        _preview = Image.FromStream(ms)
+                                        preview = True
+                                    End Using
+                                End If
+                            End If
+                        End If
+                    Next i
+
+                    If Not preview Then
+                        _CreateThumbnail(img)
+                    End If
+                End Using
+            End Using
+        Catch
+            ' Any failure, such as a missing file or unreadable image, gives a blank preview-sized
+            ' bitmap instead of an exception.
+            _preview = New Bitmap(_size.Width, _size.Height)
+        End Try
+
+    End Sub
+
     ''' <summary>
-    ''' Memory returns Nothing after this, and the stream is released before the base class cleans
-    ''' up.
+    ''' Takes ownership of src: it is disposed once the thumbnail is drawn.
     ''' </summary>
-    Protected Overrides Sub DisposeInternal()
-        If msContent IsNot Nothing Then
-            msContent.Dispose()
-            msContent = Nothing
+    Private Sub _CreateThumbnail(ByVal src As Bitmap)
+
+
+        Using img As Bitmap = src
+            Dim thumb As New Bitmap(_size.Width, _size.Height)
+            Using g As Graphics = Graphics.FromImage(thumb)
+                ' Stretches to exactly 172x130 without keeping aspect ratio, so a 1600x900 source
+                ' is squeezed horizontally.
+                g.DrawImage(img, New Rectangle(0, 0, _size.Width, _size.Height))
+            End Using
+            _preview = thumb
+        End Using
+
+    End Sub
+
+    Protected Overridable Sub DisposeInternal()
+    End Sub
+
+    Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
+        ' Runs DisposeInternal and frees the preview only once; later calls do nothing.
+        If Not _isdisposed Then
+            DisposeInternal()
+            If Not _preview Is Nothing Then
+                _preview.Dispose()
+                _preview = Nothing
+            End If
         End If
-        MyBase.DisposeInternal()
+        _isdisposed = True
+    End Sub
+
+    Public Overloads Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
     End Sub
 End Class
 
-Public Class PhotoSlide
-    Inherits SlideBase
-    Private szFilename As String
-    Private szName As String
 
-    Public Sub New(ByVal index As Integer, ByVal szFilename As String)
-        MyBase.New(index)
-
-        Me.szFilename = szFilename
-        ' Name holds only the file name part, e.g. "C:\a\b.jpg" gives "b.jpg", and the comparer
-        ' sorts on it.
-        szName = IO.Path.GetFileName(szFilename)
-        _CreatePreview(szFilename)
-    End Sub
-
-    Public ReadOnly Property Name() As String
-        Get
-            Return szName
-        End Get
-    End Property
-
-
-    Public ReadOnly Property Filename() As String
-        Get
-            Return szFilename
-        End Get
-    End Property
-End Class
-
-Public Class PhotoSlideComparer
+Public Class SlideBaseIndexComparer
     Implements IComparer(Of SlideBase)
-    Dim lsComparer As New ComparerHelper
 
-    Public Function Compare(ByVal x As SlideBase, ByVal y As SlideBase) As Integer Implements IComparer(Of SlideBase).Compare
-        ' Nothing, or any pair that is not two PhotoSlides, compares as equal, so those keep no
-        ' defined order.
-        If x Is Nothing OrElse y Is Nothing Then
-            Return 0
-        ElseIf TypeOf x Is PhotoSlide And TypeOf y Is PhotoSlide Then
-            Dim ps1 As PhotoSlide = x
-            Dim ps2 As PhotoSlide = y
-            Return Me.lsComparer.Compare(ps1.Name, ps2.Name)
-        Else
-            Return 0
+    Public Function Compare(ByVal x As SlideBase, ByVal y As SlideBase) As Integer Implements System.Collections.Generic.IComparer(Of SlideBase).Compare
+        ' Orders ascending by Index; if either argument is Nothing the pair counts as equal.
+        If Not x Is Nothing AndAlso Not y Is Nothing Then
+            If x.Index > y.Index Then
+                Return 1
+            ElseIf x.Index < y.Index Then
+                Return -1
+            Else
+                Return 0
+            End If
         End If
+        Return 0
     End Function
-
 End Class
 End Namespace
