@@ -211,8 +211,8 @@ namespace MFPlugin
                                 // height in the low 32 bits. For example, 0x00000500000002D0 gives
                                 // 1280x720.
                                 ulong width = val >> 32;
-                                ulong height = val & (ulong)4294967295;
-                                if (decimal.Compare(new decimal(width), new decimal(fmt.Dimensions.Width)) == 0 && decimal.Compare(new decimal(height), new decimal(fmt.Dimensions.Height)) == 0)
+                                ulong height = val & uint.MaxValue;
+                                if ((long)width == fmt.Dimensions.Width && (long)height == fmt.Dimensions.Height)
                                 {
                                     long frameRate = 0;
                                     if (mt.GetUINT64(MFAttributesClsid.MF_MT_FRAME_RATE, out frameRate) == 0)
@@ -223,8 +223,8 @@ namespace MFPlugin
                                         // 30000/1001 = 29.97 rounds to 30 and matches a requested
                                         // 30.0.
                                         ulong numerator = val >> 32;
-                                        ulong denominator = val & (ulong)4294967295;
-                                        if (Math.Round((double)(float)((double)numerator / (double)denominator)) == Math.Round((double)fmt.FrameRate))
+                                        ulong denominator = val & uint.MaxValue;
+                                        if (Math.Round((float)((double)numerator / denominator)) == Math.Round(fmt.FrameRate))
                                         {
                                             // Defaults to Progressive, so a type without an
                                             // interlace attribute is treated as progressive,
