@@ -53,9 +53,8 @@ namespace MFPlugin
             {
                 try
                 {
-                    uint bufcnt = 0;
                     hr = sample.GetBufferCount(out samples); 
-                    bufcnt = (uint)samples;
+                    uint bufcnt = (uint)samples;
                     if (hr == 0 && bufcnt > 0)
                     {
                         IMFMediaBuffer mbuf = null;
