@@ -136,9 +136,7 @@ internal class BackgroundQueue<T> : IDisposable
 				{
 					while (this.queue.Count > 0)
 					{
-						T empty;
-						empty = default(T);
-						T item = empty;
+						T item = default(T);
 						Queue<T> syncRoot = this.queue;
                         Monitor.Enter(syncRoot);
                         try
@@ -153,7 +151,7 @@ internal class BackgroundQueue<T> : IDisposable
                         {
                             Monitor.Exit(syncRoot);
                         }
-                        if ((object)item == null)
+                        if (item == null)
 						{
 							break;
 						}
