@@ -171,7 +171,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static Biquad CreateNotch(float sampleRate, float frequency, float q)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double alpha = Math.Sin(w0) / (2f * q);
             double b0 = 1.0 - alpha;
@@ -185,7 +185,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static Biquad CreateBandPass(float sampleRate, float frequency, float q)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double alpha = Math.Sin(w0) / (2f * q);
             double b0 = alpha;
@@ -198,7 +198,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static Biquad CreateBandPassSkirt(float sampleRate, float frequency, float q)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double sin = Math.Sin(w0);
             double alpha = sin / (2f * q);
@@ -220,7 +220,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static Biquad CreateLowShelf(float sampleRate, float frequency, float slope, float gain)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double sin = Math.Sin(w0);
             double A = Math.Pow(10.0, gain / 40f);
@@ -245,7 +245,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static Biquad CreateHighShelf(float sampleRate, float frequency, float slope, float gain)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double sin = Math.Sin(w0);
             double A = Math.Pow(10.0, gain / 40f);
@@ -262,7 +262,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public static Biquad CreateAllPass(float sampleRate, float frequency, float q)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double alpha = Math.Sin(w0) / (2f * q);
             double b1 = -2.0 * cos;
@@ -292,7 +292,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public void SetLowPassCoefficients(float sampleRate, float frequency, float q)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double alpha = Math.Sin(w0) / (2f * q);
             double b0 = (1.0 + cos) / 2.0;
@@ -307,7 +307,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public void SetHighPassCoefficients(float sampleRate, float frequency, float q)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double alpha = Math.Sin(w0) / (2f * q);
             double b0 = (1.0 - cos) / 2.0;
@@ -322,7 +322,7 @@ internal class Equalizer : bd
         [MethodImpl(MethodImplOptions.NoInlining)]
         public void SetPeakingCoefficients(float sampleRate, float frequency, float q, float gain)
         {
-            double w0 = 6.283185307179586 * frequency / sampleRate;
+            double w0 = 2 * Math.PI * frequency / sampleRate;
             double cos = Math.Cos(w0);
             double alpha = Math.Sin(w0) / (2f * q);
             double A = Math.Pow(10.0, gain / 40f);
