@@ -213,7 +213,7 @@ Public Class FAACEncoder
         Using ms As New IO.MemoryStream
             Dim n As Integer = 0
             ' n, len and the copy sizes are byte counts, as Buffer.BlockCopy requires.
-            Dim len As Integer = nSamples * 2
+            Dim len As Integer = nSamples * BYTES_PER_SAMPLE
 
             ' Input may span block boundaries. Each full block is encoded at once, and a partial
             ' block stays in m_ReadBuffer for the next call.

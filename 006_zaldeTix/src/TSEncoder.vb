@@ -238,7 +238,7 @@ Public Class TSEncoder
 
             Dim len As Integer = buf.CurrentLength
             ' Converts a 100 ns timestamp to the 90 kHz clock: 5,000,000 (0.5 s) becomes 45,000.
-            Dim ts As Long = CLng(CLng(f.Timestamp * 90000) / 10000000)
+            Dim ts As Long = CLng(f.Timestamp * 90000 / 10000000)
             Dim key As Integer = 0
 
             If f.KeyFrame Then

@@ -119,7 +119,7 @@ Public Class VCAACEncoder
 
             'We have enough samples collected to pass to the encoder
             'Convert to planar
-            VCUtils.ConvertToPlanar(m_TempBuffer, pos / 4, m_FixedBuffer, m_FixedSamplesPerChannel, m_Channels)
+            VCUtils.ConvertToPlanar(m_TempBuffer, pos / BytesPerSample, m_FixedBuffer, m_FixedSamplesPerChannel, m_Channels)
 
             'Set output pts
             m_Frame.PTS = ts
@@ -127,7 +127,7 @@ Public Class VCAACEncoder
             'Copy to input buffer
             Marshal.Copy(m_FixedBuffer, 0, m_Frame.Data(0), m_FixedBuffer.Length)
 
-            ' pos / 4 turns the byte offset into a float index. On the first nonzero result the
+            ' pos / BytesPerSample turns the byte offset into a float index. On the first nonzero result the
             ' loop stops without advancing pos, so that frame stays buffered.
             res = FF_EncodeFrame(m_Instance, FFStreamType.Audio, m_Frame)
             If res <> 0 Then
