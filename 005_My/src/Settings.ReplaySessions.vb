@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-' The replay part of the settings: the default frame rate of a new session, the recent session
+' The replay session settings: the default frame rate of a new session, the recent session
 ' folders, and the performance mode the replay decoders are built in. AppConfig names this class;
 ' a is its default instance.
 Namespace My

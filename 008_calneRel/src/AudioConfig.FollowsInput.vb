@@ -1,4 +1,4 @@
-' The replay part of AudioConfig.
+' Whether a player's audio follows its input's audio settings.
 Partial Public Class AudioConfig
 
     ''' <summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The audio configuration the audio settings edit; its members come with the audio jobs.
+''' The audio configuration the audio settings edit: the sample rate, and whether a player follows its input.
 ''' </summary>
 Public Class AudioConfig
 

@@ -1,4 +1,4 @@
-' The replay part of AudioFormat: the size of a 10 ms block, and the names the mixer reads.
+' AudioFormat's block size: the size of a 10 ms block, and the names the mixer reads.
 Partial Friend Class AudioFormat
 
     ''' <summary>

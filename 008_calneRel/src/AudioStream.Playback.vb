@@ -1,4 +1,4 @@
-' The replay part of AudioStream: the speed it plays at and its pause.
+' AudioStream's playback: the speed it plays at and its pause.
 Partial Public Class AudioStream
 
     ''' <summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' An input's audio stream, held by the audio settings; its members come with the audio jobs.
+''' An input's audio stream, held by the audio settings: its format, play speed and pause.
 ''' </summary>
 Public Class AudioStream
 

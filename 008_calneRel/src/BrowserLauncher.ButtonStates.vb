@@ -1,4 +1,4 @@
-' The replay part of the shared helpers: milliseconds and 100 ns ticks, and the button states the
+' Shared helpers: milliseconds and 100 ns ticks, and the button states the
 ' replay panel shows.
 Partial Friend Class BrowserLauncher
 

@@ -1,4 +1,4 @@
-' The replay part of ButtonTheme: the accent colour of the selected list button, and c, which
+' ButtonTheme's accent: the accent colour of the selected list button, and c, which
 ' gives a control's styled buttons the theme.
 Partial Friend Class ButtonTheme
 

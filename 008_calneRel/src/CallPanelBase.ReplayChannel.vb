@@ -1,4 +1,4 @@
-' The input base's part for the replay inputs: the channel an input shows (AttachChannel, bol.q),
+' The input base's members for the replay inputs: the channel an input shows (AttachChannel, bol.q),
 ' its file, speed and aspect ratio, its panel preview, and the members ReplayInput and
 ' ReplayPreviewInput override or call.
 Partial Friend Class CallPanelBase

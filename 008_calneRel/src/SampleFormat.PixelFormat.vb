@@ -1,7 +1,7 @@
 Imports PhoenixLibrary
 Imports SlimDX.Direct3D9
 
-' The call part of SampleFormat: a call decoder's surface format as a pixel format.
+' SampleFormat's pixel format: a call decoder's surface format as a pixel format.
 Partial Friend Class SampleFormat
 
     Public Const SquarePixels As Single = 1

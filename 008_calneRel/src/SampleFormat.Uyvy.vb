@@ -1,6 +1,6 @@
 Imports SlimDX.Direct3D9
 
-' The replay part of SampleFormat: the formats replay frames are read and decoded in.
+' SampleFormat's UYVY formats: the formats replay frames are read and decoded in.
 Partial Friend Class SampleFormat
 
     Public Shared ReadOnly UYVY As New Guid("59565955-0000-0010-8000-00AA00389B71")

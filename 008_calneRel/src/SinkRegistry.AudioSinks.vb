@@ -1,4 +1,4 @@
-' The replay part of SinkRegistry: the device resources (the replay recorder's master audio sink)
+' SinkRegistry's audio sinks: the device resources (the replay recorder's master audio sink)
 ' registered to receive the mix's audio (b adds, c removes, GetSinks lists).
 Partial Friend Class SinkRegistry
 

@@ -1,4 +1,4 @@
-' The call part of SinkRegistry: the outputs a source's frames are handed to, each frame to all;
+' SinkRegistry's frame sinks: the outputs a source's frames are handed to, each frame to all;
 ' ready once one is attached.
 Partial Friend Class SinkRegistry
 

@@ -1,4 +1,4 @@
-' The replay part of VideoFormatItem: the frame rates a replay session can record in, for the
+' VideoFormatItem's frame rates: the frame rates a replay session can record in, for the
 ' configuration's frame rate list.
 Partial Friend Class VideoFormatItem
 

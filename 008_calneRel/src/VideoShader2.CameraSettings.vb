@@ -1,4 +1,4 @@
-' The replay part of VideoShader2: each replay camera's colour settings, loaded from and saved to
+' VideoShader2's camera settings: each replay camera's colour settings, loaded from and saved to
 ' the session (AppState.Scheduler.t/v). Over the memory renderer the draws take no part in them.
 Partial Friend Class VideoShader2
 

@@ -1,4 +1,4 @@
-' The mix part of VideoShader2: the flag the mix sets on its own shader, and its release.
+' VideoShader2's render-target flag: the flag the mix sets on its own shader, and its release.
 Partial Friend Class VideoShader2
     Implements IDisposable
 

@@ -1,6 +1,6 @@
 Namespace calneRel
 ''' <summary>
-''' Audio channel group held by the audio settings; its members come with the audio jobs.
+''' Audio channel group held by the audio settings; it has no members of its own.
 ''' </summary>
 Public Class ChannelGroup
 

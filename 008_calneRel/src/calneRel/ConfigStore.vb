@@ -1,6 +1,6 @@
 Namespace calneRel
 ''' <summary>
-''' Settings store the settings window reads and writes; its members come with the jobs that store settings.
+''' Settings store the settings window reads and writes; it has no members of its own.
 ''' </summary>
 Public Class ConfigStore
 

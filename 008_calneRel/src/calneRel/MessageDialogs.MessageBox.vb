@@ -1,5 +1,5 @@
 Namespace calneRel
-' The replay part of the message helpers: a tooltip of the shared settings, and a question box.
+' More message helpers: a tooltip of the shared settings, and a question box.
 Partial Public Module MessageDialogs
 
     Public Function CreateToolTip() As ToolTip

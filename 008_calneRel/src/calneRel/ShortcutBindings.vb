@@ -1,6 +1,6 @@
 Namespace calneRel
 ''' <summary>
-''' Shortcut bindings shown by the settings window; its members come with the shortcut jobs.
+''' Shortcut bindings shown by the settings window; it has no members of its own.
 ''' </summary>
 Public Class ShortcutBindings
 
