@@ -9,7 +9,7 @@ Partial Class frmmain
     ''' </summary>
     Friend ReadOnly Alerts As New List(Of Alert) From {New LowVolumeAlert, New NotRecordingAlert, New FadeToBlackAlert}
 
-    Private Sub frmmain_LoadMixCall(sender As Object, e As EventArgs)
+    Private Sub frmmain_LoadAlerts(sender As Object, e As EventArgs)
         RefreshTimer.Start()
     End Sub
 
@@ -17,10 +17,10 @@ Partial Class frmmain
     ''' "Add Input" entries for the mix and video call inputs; an input whose making fails (its
     ''' edition or licence gate) is not added and the error is shown.
     ''' </summary>
-    Private Sub frmmain_LoadInputsMixCall()
+    Private Sub AddMixAndCallEntries()
         If AppState.Cache Is Nothing Then AppState.Cache = New ia
-        cmAddInput.Items.Add("Mix", Nothing, Sub() AddInputMixCall(Function() New MixInput(Guid.NewGuid)))
-        cmAddInput.Items.Add("Video Call", Nothing, Sub() AddInputMixCall(Function() NewHostCall()))
+        cmAddInput.Items.Add("Mix", Nothing, Sub() AddInputOrShowError(Function() New MixInput(Guid.NewGuid)))
+        cmAddInput.Items.Add("Video Call", Nothing, Sub() AddInputOrShowError(Function() NewHostCall()))
     End Sub
 
     ''' <summary>
@@ -30,7 +30,7 @@ Partial Class frmmain
         Return New VideoCall(Guid.NewGuid, Guid.NewGuid.ToString("N").Substring(0, 10), "Output", 0, True, CallProfile.Menu(1), Nothing, False, False, 0, False)
     End Function
 
-    Private Sub AddInputMixCall(ByVal make As Func(Of CallPanelBase))
+    Private Sub AddInputOrShowError(ByVal make As Func(Of CallPanelBase))
         Try
             AppState.Channels.AddInput(make(), True, True, True)
         Catch ex As Exception
@@ -38,7 +38,7 @@ Partial Class frmmain
         End Try
     End Sub
 
-    Private Sub RefreshTimer_TickMixCall(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
+    Private Sub RefreshTimer_TickAlerts(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
         UpdateAlerts()
         VideoCall.RefreshStatus()
     End Sub

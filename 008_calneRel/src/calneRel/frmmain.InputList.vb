@@ -11,7 +11,7 @@ Partial Class frmmain
         AppHost.StartInputs(Me)
         cmAddInput.Items.Add("Blank", Nothing, Sub() AppState.Channels.AddInput(New BlankSource(Guid.NewGuid), True, True, True))
         cmAddInput.Items.Add("SRT", Nothing, Sub() AddSrtInput())
-        frmmain_LoadInputsMixCall()
+        AddMixAndCallEntries()
     End Sub
 
     ''' <summary>

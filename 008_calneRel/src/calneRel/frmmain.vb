@@ -126,7 +126,7 @@ Partial Class frmmain
         frmmain_LoadInputs(sender, e)
         Shortcuts_Load(sender, e)
         frmmain_LoadSrt(sender, e)
-        frmmain_LoadMixCall(sender, e)
+        frmmain_LoadAlerts(sender, e)
         Me.Enabled = True
     End Sub
 
