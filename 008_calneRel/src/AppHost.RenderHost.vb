@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class AppHost
         MainForm = form
         AppState.Host = New hh(New Size(1920, 1080), 25)
         AppState.Buffer = New bf()
-        AppState.Channels = New mj(form.pInputHolder)
+        AppState.Channels = New InputSwitcher(form.pInputHolder)
         AppState.Host.Start()
     End Sub
 

@@ -5,7 +5,7 @@
 Friend Module AppState
     Friend Host As hh
     Friend Filters As rf()
-    Friend Channels As mj
+    Friend Channels As InputSwitcher
     Friend Clock As qzzzzzx
     Friend Mixer As mzzzzzo
     Friend Router As lzzzzzz

@@ -167,7 +167,7 @@ Partial Friend Class CallPanelBase
     ''' Preview (isOut set); the effect and duration are the mix's, which cuts here.
     ''' </summary>
     Protected Sub PlayTransition(ByVal input As CallPanelBase, ByVal effect As String, ByVal duration As Integer, ByVal isOut As Boolean)
-        Dim channels As mj = AppState.Channels
+        Dim channels As InputSwitcher = AppState.Channels
         If channels Is Nothing Then Return
         If isOut Then
             If channels.Preview IsNot Nothing AndAlso channels.Preview IsNot input Then channels.SetActive(channels.Preview)

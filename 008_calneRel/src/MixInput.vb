@@ -56,7 +56,7 @@ Friend Class MixInput
         ' The panel is built before subscribing below, so a queued refresh finds the combos
         ' already created.
         Me.CreatePanel()
-        AddHandler AppState.Channels.a, New mj.ClickHandler(AddressOf Me.OnInputsChanged)
+        AddHandler AppState.Channels.a, New InputSwitcher.ClickHandler(AddressOf Me.OnInputsChanged)
         Me._VideoType = calneRel.VideoType.Mix
         AppState.Channels.zzzzzzp(Me)
         Me.RefreshTitle()
@@ -572,7 +572,7 @@ Friend Class MixInput
         If AppState.Channels IsNot Nothing Then
             ' The mix is unregistered and unsubscribed before its textures are released.
             AppState.Channels.zzzzzzq(Me)
-            RemoveHandler AppState.Channels.a, New mj.ClickHandler(AddressOf Me.OnInputsChanged)
+            RemoveHandler AppState.Channels.a, New InputSwitcher.ClickHandler(AddressOf Me.OnInputsChanged)
         End If
 
         If Me.m_childATexture IsNot Nothing Then

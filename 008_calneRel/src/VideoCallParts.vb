@@ -101,7 +101,7 @@ Friend Class VideoCallVideo
     End Function
 
     Private Function FindSource() As CallPanelBase
-        Dim channels As mj = AppState.Channels
+        Dim channels As InputSwitcher = AppState.Channels
         If channels Is Nothing Then Return Nothing
         If m_Source = "Output" Then Return channels.Active
         If m_Source = "Preview" Then Return channels.Preview

@@ -82,7 +82,7 @@ Friend Class fr
     ''' then.
     ''' </summary>
     Private Function ProgramPicture() As Bitmap
-        Dim channels As mj = AppState.Channels
+        Dim channels As InputSwitcher = AppState.Channels
         If channels Is Nothing OrElse channels.Active Is Nothing Then Return Nothing
         Return channels.Active.GetPicture()
     End Function

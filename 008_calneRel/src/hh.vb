@@ -229,7 +229,7 @@ Partial Friend Class hh
     ''' Active input. An input that throws is skipped for this frame.
     ''' </summary>
     Public Sub RenderFrame()
-        Dim channels As mj = AppState.Channels
+        Dim channels As InputSwitcher = AppState.Channels
         If channels Is Nothing OrElse m_Lost Then Return
         Dim newActive As Boolean
         Dim newPreview As Boolean
@@ -272,7 +272,7 @@ Partial Friend Class hh
     ''' read, and the Active input's is the program sound (silence while none is Active), kept by
     ''' AppState.Renderer for the outputs and handed to the master sinks block by block.
     ''' </summary>
-    Private Sub ReadSound(ByVal channels As mj)
+    Private Sub ReadSound(ByVal channels As InputSwitcher)
         Dim renderer As fr = AppState.Renderer
         Dim buffer As bf = AppState.Buffer
         If renderer Is Nothing OrElse buffer Is Nothing Then Return

@@ -137,7 +137,7 @@ Public Class MixCallTests
         mix.AssignID(Guid.NewGuid)
         CType(Member(GetType(MixInput), "InitializeRendering"), Reflection.MethodInfo).Invoke(mix, Nothing)
         CType(Member(GetType(MixInput), "CreatePanel"), Reflection.MethodInfo).Invoke(mix, Nothing)
-        AddHandler AppState.Channels.a, CType([Delegate].CreateDelegate(GetType(mj.ClickHandler), mix, CType(Member(GetType(MixInput), "OnInputsChanged"), Reflection.MethodInfo)), mj.ClickHandler)
+        AddHandler AppState.Channels.a, CType([Delegate].CreateDelegate(GetType(InputSwitcher.ClickHandler), mix, CType(Member(GetType(MixInput), "OnInputsChanged"), Reflection.MethodInfo)), InputSwitcher.ClickHandler)
         CType(Member(GetType(CallPanelBase), "_VideoType"), Reflection.FieldInfo).SetValue(mix, VideoType.Mix)
         AppState.Channels.zzzzzzp(mix)
         mix.RefreshTitle()

@@ -158,7 +158,7 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub PlaylistItemDialogShowsAnItemAndOkWritesItBack()
-        If AppState.Channels Is Nothing Then AppState.Channels = New mj(Nothing)
+        If AppState.Channels Is Nothing Then AppState.Channels = New InputSwitcher(Nothing)
         Dim item As New PlaylistItem With {.Duration = New TimeSpan(0, 1, 30), .Position = TimeSpan.FromSeconds(-1), .Transition = TransitionEffect.Wipe,
                                            .TransitionDuration = TimeSpan.FromMilliseconds(750), .DisplayType = 1}
         Using f As New PlaylistItemDialog With {.Item = item}
@@ -242,7 +242,7 @@ Public Class ScreenTests
     ''' </summary>
     Private Shared Function ShortcutsPage(ParamArray shortcuts As calneRel.Shortcut()) As frmSettings
         Global.My.MySettings.Default.ShortcutsXML = ""
-        If AppState.Channels Is Nothing Then AppState.Channels = New mj(Nothing)
+        If AppState.Channels Is Nothing Then AppState.Channels = New InputSwitcher(Nothing)
         AppState.Bridge = New ShortcutManager()
         AppState.Bridge.ApplyTemplate(New ShortcutsTemplate With {.Name = "t", .Shortcuts = shortcuts})
         Dim f As New frmSettings With {.SelectedMenu = "Shortcuts"}

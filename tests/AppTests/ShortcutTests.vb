@@ -7,7 +7,7 @@ Imports calneRel.Scripting
 Public Class ShortcutTests
 
     Private Shared Function NewManager() As ShortcutManager
-        If AppState.Channels Is Nothing Then AppState.Channels = New mj(Nothing)
+        If AppState.Channels Is Nothing Then AppState.Channels = New InputSwitcher(Nothing)
         If AppState.Logger Is Nothing Then AppState.Logger = New rz
         AppState.Bridge = New ShortcutManager()
         Return AppState.Bridge

@@ -59,7 +59,7 @@ Public Class ShortcutInput
     ''' AppState.Bridge.GetInputHandle). Nothing when no input matches.
     ''' </summary>
     Friend Function b(ByVal forScript As Boolean) As CallPanelBase
-        Dim channels As mj = AppState.Channels
+        Dim channels As InputSwitcher = AppState.Channels
         If Key <> Guid.Empty Then Return channels.FindInput(Key)
         If Not String.IsNullOrEmpty(Title) Then Return channels.Inputs.FirstOrDefault(Function(input) String.Equals(input.DisplayTitle, Title, StringComparison.OrdinalIgnoreCase))
         Select Case Number

@@ -2,7 +2,7 @@
 ''' The input list's part for the mix inputs: each is registered with its index (Mix1, Mix2, …),
 ''' and inputs are found by number for a mix's stored preview and output.
 ''' </summary>
-Partial Friend Class mj
+Partial Friend Class InputSwitcher
 
     ''' <summary>
     ''' The most mix inputs the program holds at once.

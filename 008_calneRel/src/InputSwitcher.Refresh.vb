@@ -1,6 +1,6 @@
 ' The replay part of the input list: a second input shown in another input's panel, the loop and
 ' shortcut refreshes, the control that has the keys, and whether the list is closing.
-Partial Friend Class mj
+Partial Friend Class InputSwitcher
 
     Private m_Closing As Boolean
 

@@ -5,7 +5,7 @@ Imports System.Xml
 ''' number order with their panels in the input area, and which input is in Preview and which is
 ''' Active (on the output).
 ''' </summary>
-Partial Friend Class mj
+Partial Friend Class InputSwitcher
 
     Public Delegate Sub ClickHandler(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -191,7 +191,7 @@ Partial Friend Class mj
         Dim root As XmlNode = doc.CreateElement("state")
         doc.AppendChild(root)
         Dim node As XmlNode = doc.CreateElement("version")
-        node.InnerText = GetType(mj).Assembly.GetName.Version.ToString
+        node.InnerText = GetType(InputSwitcher).Assembly.GetName.Version.ToString
         root.AppendChild(node)
         Dim inputsNode As XmlNode = doc.CreateElement("inputs")
         For Each input As CallPanelBase In Me.Inputs
