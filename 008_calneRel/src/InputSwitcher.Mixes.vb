@@ -14,7 +14,7 @@ Partial Friend Class InputSwitcher
     ''' <summary>
     ''' Fails with MIX_MAXIMUM_REACHED when no further mix can be added.
     ''' </summary>
-    Public Sub zzzzzzs()
+    Public Sub CheckMixRoom()
         SyncLock m_Mixes
             If m_Mixes.Count >= MaxMixes Then Throw New calneRel.CALNERELException(calneRel.CALNERELError.MIX_MAXIMUM_REACHED, "MixInput", Nothing)
         End SyncLock
@@ -23,14 +23,14 @@ Partial Friend Class InputSwitcher
     ''' <summary>
     ''' Registers a mix and gives it the lowest free index.
     ''' </summary>
-    Public Sub zzzzzzp(ByVal mix As MixInput)
+    Public Sub AddMix(ByVal mix As MixInput)
         SyncLock m_Mixes
             m_Mixes.Add(mix)
         End SyncLock
         Me.IndexMixes()
     End Sub
 
-    Public Sub zzzzzzq(ByVal mix As MixInput)
+    Public Sub RemoveMix(ByVal mix As MixInput)
         SyncLock m_Mixes
             m_Mixes.Remove(mix)
         End SyncLock
@@ -50,15 +50,15 @@ Partial Friend Class InputSwitcher
     ''' <summary>
     ''' An input's title changed: its panel and the lists that show it are brought up to date.
     ''' </summary>
-    Public Sub zzi(ByVal input As CallPanelBase)
+    Public Sub UpdateTitle(ByVal input As CallPanelBase)
         input.RefreshTitle()
-        RaiseEvent a(Me, EventArgs.Empty)
+        RaiseEvent InputsChanged(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>
     ''' A mix's preview or output changed: the preview and output canvases show the new picture.
     ''' </summary>
-    Public Sub zz()
+    Public Sub RefreshCanvases()
         Dim form As calneRel.frmmain = AppHost.MainForm
         If form Is Nothing OrElse Not form.IsHandleCreated Then Return
         form.BeginInvoke(New MethodInvoker(AddressOf form.UpdateActive))
@@ -68,7 +68,7 @@ Partial Friend Class InputSwitcher
     ''' <summary>
     ''' The input with this number (from 1), or Nothing.
     ''' </summary>
-    Public Function zzzzd(ByVal number As Integer) As CallPanelBase
+    Public Function FindByNumber(ByVal number As Integer) As CallPanelBase
         Return Me.Inputs.FirstOrDefault(Function(input) input.Number = number)
     End Function
 

@@ -35,7 +35,7 @@ Partial Friend Class InputSwitcher
     ''' An input's loop setting changed: the list tells its listeners.
     ''' </summary>
     Public Sub UpdateLoop(ByVal input As CallPanelBase)
-        RaiseEvent a(Me, EventArgs.Empty)
+        RaiseEvent InputsChanged(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>

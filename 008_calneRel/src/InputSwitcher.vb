@@ -12,7 +12,7 @@ Partial Friend Class InputSwitcher
     ''' <summary>
     ''' Raised when an input is added or removed, or Preview or Active changes.
     ''' </summary>
-    Public Event a As ClickHandler
+    Public Event InputsChanged As ClickHandler
 
     Private ReadOnly m_Holder As Control
     Private ReadOnly m_Inputs As New List(Of CallPanelBase)
@@ -78,7 +78,7 @@ Partial Friend Class InputSwitcher
         If setPreview Then
             Me.SetPreview(input)
         ElseIf notify Then
-            RaiseEvent a(Me, EventArgs.Empty)
+            RaiseEvent InputsChanged(Me, EventArgs.Empty)
         End If
     End Sub
 
@@ -116,14 +116,14 @@ Partial Friend Class InputSwitcher
             m_Active = Nothing
             Me.UpdateForm(True)
         End If
-        RaiseEvent a(Me, EventArgs.Empty)
+        RaiseEvent InputsChanged(Me, EventArgs.Empty)
         input.Dispose()
     End Sub
 
     Public Sub SetPreview(ByVal input As CallPanelBase)
         m_Preview = input
         Me.UpdateForm(False)
-        RaiseEvent a(Me, EventArgs.Empty)
+        RaiseEvent InputsChanged(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>
@@ -132,7 +132,7 @@ Partial Friend Class InputSwitcher
     Public Sub SetActive(ByVal input As CallPanelBase)
         m_Active = input
         Me.UpdateForm(True)
-        RaiseEvent a(Me, EventArgs.Empty)
+        RaiseEvent InputsChanged(Me, EventArgs.Empty)
     End Sub
 
     Private Sub UpdateForm(ByVal active As Boolean)

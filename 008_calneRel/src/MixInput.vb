@@ -48,7 +48,7 @@ Friend Class MixInput
             Throw New calneRel.CALNERELException(calneRel.CALNERELError.FEATURE_NOT_SUPPORTED, "MixInput", Nothing)
         End If
 
-        AppState.Channels.zzzzzzs()
+        AppState.Channels.CheckMixRoom()
 
         Me.AssignID(inputKey)
 
@@ -56,9 +56,9 @@ Friend Class MixInput
         ' The panel is built before subscribing below, so a queued refresh finds the combos
         ' already created.
         Me.CreatePanel()
-        AddHandler AppState.Channels.a, New InputSwitcher.ClickHandler(AddressOf Me.OnInputsChanged)
+        AddHandler AppState.Channels.InputsChanged, New InputSwitcher.ClickHandler(AddressOf Me.OnInputsChanged)
         Me._VideoType = calneRel.VideoType.Mix
-        AppState.Channels.zzzzzzp(Me)
+        AppState.Channels.AddMix(Me)
         Me.RefreshTitle()
     End Sub
 
@@ -69,7 +69,7 @@ Friend Class MixInput
             ' Example: index 0 gives "Mix1". The name and the Channels update happen only when the
             ' index changes.
             Me._Title = "Mix" & (m_index + 1)
-            If AppState.Channels IsNot Nothing Then AppState.Channels.zzi(Me)
+            If AppState.Channels IsNot Nothing Then AppState.Channels.UpdateTitle(Me)
 
         End If
     End Sub
@@ -233,7 +233,7 @@ Friend Class MixInput
 
     Private Sub SwapInputsUI()
         Try
-            AppState.Channels.zz()
+            AppState.Channels.RefreshCanvases()
             Me.RefreshCombos()
 
         Catch ex As Exception
@@ -255,7 +255,7 @@ Friend Class MixInput
             If rebuild = True Then
                 Me.QueueUIUpdate()
             End If
-            AppState.Channels.zz()
+            AppState.Channels.RefreshCanvases()
         End If
     End Sub
 
@@ -265,7 +265,7 @@ Friend Class MixInput
             If rebuild = True Then
                 Me.QueueUIUpdate()
             End If
-            AppState.Channels.zz()
+            AppState.Channels.RefreshCanvases()
         End If
     End Sub
 
@@ -362,14 +362,14 @@ Friend Class MixInput
         ' A pending ID is cleared only when its source is found. An unresolved ID stays pending
         ' for the next call. Output is applied before preview.
         If Me.m_pendingOutputID > 0 Then
-            Dim oOutputInfo As CallPanelBase = AppState.Channels.zzzzd(Me.m_pendingOutputID)
+            Dim oOutputInfo As CallPanelBase = AppState.Channels.FindByNumber(Me.m_pendingOutputID)
             If oOutputInfo IsNot Nothing Then
                 Me.SetOutputInput(oOutputInfo, True)
                 Me.m_pendingOutputID = 0
             End If
         End If
         If Me.m_pendingPreviewID > 0 Then
-            Dim oPreviewInfo As CallPanelBase = AppState.Channels.zzzzd(Me.m_pendingPreviewID)
+            Dim oPreviewInfo As CallPanelBase = AppState.Channels.FindByNumber(Me.m_pendingPreviewID)
             If oPreviewInfo IsNot Nothing Then
                 Me.SetPreviewInput(oPreviewInfo, True)
                 Me.m_pendingPreviewID = 0
@@ -571,8 +571,8 @@ Friend Class MixInput
     Protected Overrides Sub DisposeEnd()
         If AppState.Channels IsNot Nothing Then
             ' The mix is unregistered and unsubscribed before its textures are released.
-            AppState.Channels.zzzzzzq(Me)
-            RemoveHandler AppState.Channels.a, New InputSwitcher.ClickHandler(AddressOf Me.OnInputsChanged)
+            AppState.Channels.RemoveMix(Me)
+            RemoveHandler AppState.Channels.InputsChanged, New InputSwitcher.ClickHandler(AddressOf Me.OnInputsChanged)
         End If
 
         If Me.m_childATexture IsNot Nothing Then
@@ -616,14 +616,14 @@ Friend Class MixInput
     End Sub
 
     Private Sub SelectAt(ByVal index As Integer) Implements ITransitionSelector.SelectAt
-        ' The zero-based index becomes the number zzzzd takes, so index 0 looks up 1. Stored IDs
+        ' The zero-based index becomes the number FindByNumber takes, so index 0 looks up 1. Stored IDs
         ' follow the same rule and must be above 0.
-        Dim i As CallPanelBase = AppState.Channels.zzzzd(index + 1)
+        Dim i As CallPanelBase = AppState.Channels.FindByNumber(index + 1)
         Me.SetOutputInput(i, True)
     End Sub
 
     Private Sub RemoveAt(ByVal index As Integer) Implements ITransitionSelector.RemoveAt
-        Dim i As CallPanelBase = AppState.Channels.zzzzd(index + 1)
+        Dim i As CallPanelBase = AppState.Channels.FindByNumber(index + 1)
         Me.SetPreviewInput(i, True)
     End Sub
 

@@ -45,7 +45,7 @@ Partial Friend Class ShortcutManager
         ' OnShortcutsChanged.
         LoadShortcuts()
 
-        AddHandler AppState.Channels.a, AddressOf OnShortcutsChanged
+        AddHandler AppState.Channels.InputsChanged, AddressOf OnShortcutsChanged
 
     End Sub
 

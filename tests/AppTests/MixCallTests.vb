@@ -133,13 +133,13 @@ Public Class MixCallTests
     ''' </summary>
     Private Shared Function StartMix() As MixInput
         Dim mix As MixInput = BehindGate(Of MixInput)(Guid.NewGuid)
-        AppState.Channels.zzzzzzs()
+        AppState.Channels.CheckMixRoom()
         mix.AssignID(Guid.NewGuid)
         CType(Member(GetType(MixInput), "InitializeRendering"), Reflection.MethodInfo).Invoke(mix, Nothing)
         CType(Member(GetType(MixInput), "CreatePanel"), Reflection.MethodInfo).Invoke(mix, Nothing)
-        AddHandler AppState.Channels.a, CType([Delegate].CreateDelegate(GetType(InputSwitcher.ClickHandler), mix, CType(Member(GetType(MixInput), "OnInputsChanged"), Reflection.MethodInfo)), InputSwitcher.ClickHandler)
+        AddHandler AppState.Channels.InputsChanged, CType([Delegate].CreateDelegate(GetType(InputSwitcher.ClickHandler), mix, CType(Member(GetType(MixInput), "OnInputsChanged"), Reflection.MethodInfo)), InputSwitcher.ClickHandler)
         CType(Member(GetType(CallPanelBase), "_VideoType"), Reflection.FieldInfo).SetValue(mix, VideoType.Mix)
-        AppState.Channels.zzzzzzp(mix)
+        AppState.Channels.AddMix(mix)
         mix.RefreshTitle()
         AppState.Channels.AddInput(mix, True, True, True)
         Return mix

@@ -70,7 +70,7 @@ Public Class ShortcutInput
             Case -4, -5, -6, -7
                 Return AppState.Bridge.GetInputHandle(-4 - Number)
         End Select
-        Return channels.zzzzd(Number)
+        Return channels.FindByNumber(Number)
     End Function
 
     <XmlIgnore()> Friend ReadOnly Property Command As CallPanelBase
