@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class AppHost
     Friend Shared Function OpenReplay(ByVal folder As String) As ReplayInput
         If AppState.Scheduler Is Nothing Then AppState.Scheduler = New sc
         If AppState.Buffer Is Nothing Then AppState.Buffer = New bf
-        If AppState.Cache Is Nothing Then AppState.Cache = New ia
+        If AppState.Cache Is Nothing Then AppState.Cache = New TransitionStore
         If AppState.Encoder Is Nothing Then AppState.Encoder = New gs
         If AppState.Logger Is Nothing Then AppState.Logger = New rz
         Dim input As New ReplayInput(Guid.NewGuid, folder)

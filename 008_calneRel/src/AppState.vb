@@ -15,7 +15,7 @@ Friend Module AppState
     Friend Bridge As ShortcutManager
     Friend Dispatcher As qd
     Friend Buffer As bf
-    Friend Cache As ia
+    Friend Cache As TransitionStore
     Friend Registry As rb
     Friend Resolver As qf
     Friend Monitor As nzzzzzg

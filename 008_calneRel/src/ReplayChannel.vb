@@ -912,7 +912,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub SetTransition(effect As calneRel.TransitionEffect)
-        _transition = AppState.Cache.e(effect)
+        _transition = AppState.Cache.CreateEffect(effect)
     End Sub
 
     Private Function GetSourceTexture() As calneRel.calneRelTexture

@@ -1,8 +1,8 @@
 ''' <summary>
-''' The type of AppState.Cache: the transition effects (e) and, for each transition button, the
+''' The type of AppState.Cache: the transition effects (CreateEffect) and, for each transition button, the
 ''' transition and duration it runs, chosen from the button's context menu.
 ''' </summary>
-Friend Class ia
+Friend Class TransitionStore
 
     ''' <summary>
     ''' The durations (ms) a transition button's menu offers.
@@ -15,7 +15,7 @@ Friend Class ia
     ''' <summary>
     ''' A new effect for the transition; Merge is drawn by its own class, and a cut needs none.
     ''' </summary>
-    Public Function e(ByVal effect As calneRel.TransitionEffect) As IDrawable
+    Public Function CreateEffect(ByVal effect As calneRel.TransitionEffect) As IDrawable
         If effect = calneRel.TransitionEffect.Cut Then Return Nothing
         If effect = calneRel.TransitionEffect.Merge Then Return New [if]
         Return New TransitionDrawable(effect)
@@ -25,7 +25,7 @@ Friend Class ia
     ''' Fills the button's menu with the effects (or, with durationOnly, none) and the durations;
     ''' a click stores the choice for the button.
     ''' </summary>
-    Public Sub i(ByVal menu As ContextMenuStrip, ByVal button As Control, ByVal durationOnly As Boolean)
+    Public Sub FillMenu(ByVal menu As ContextMenuStrip, ByVal button As Control, ByVal durationOnly As Boolean)
         m_Menus(menu) = button
         If Not durationOnly Then
             For Each effect As calneRel.TransitionEffect In [Enum].GetValues(GetType(calneRel.TransitionEffect))
@@ -33,8 +33,8 @@ Friend Class ia
                 menu.Items.Add(effect.ToString, Nothing, Sub()
                                                              Dim duration As Integer
                                                              Dim current As calneRel.TransitionEffect
-                                                             Me.l(button, current, duration)
-                                                             Me.p(button, chosen, duration)
+                                                             Me.GetTransition(button, current, duration)
+                                                             Me.StoreTransition(button, chosen, duration)
                                                          End Sub)
             Next
             menu.Items.Add(New ToolStripSeparator)
@@ -44,8 +44,8 @@ Friend Class ia
             menu.Items.Add(d & " ms", Nothing, Sub()
                                                    Dim duration As Integer
                                                    Dim current As calneRel.TransitionEffect = calneRel.TransitionEffect.Fade
-                                                   Me.l(button, current, duration)
-                                                   Me.p(button, current, chosen)
+                                                   Me.GetTransition(button, current, duration)
+                                                   Me.StoreTransition(button, current, chosen)
                                                End Sub)
         Next
     End Sub
@@ -53,7 +53,7 @@ Friend Class ia
     ''' <summary>
     ''' Forgets the menu and its button.
     ''' </summary>
-    Public Sub j(ByVal menu As ContextMenuStrip)
+    Public Sub ForgetMenu(ByVal menu As ContextMenuStrip)
         Dim button As Control = Nothing
         If m_Menus.TryGetValue(menu, button) Then
             m_Menus.Remove(menu)
@@ -65,7 +65,7 @@ Friend Class ia
     ''' The transition and duration stored for the button; both are left as passed while none is
     ''' stored.
     ''' </summary>
-    Public Sub l(ByVal button As Control, ByRef effect As calneRel.TransitionEffect, ByRef duration As Integer)
+    Public Sub GetTransition(ByVal button As Control, ByRef effect As calneRel.TransitionEffect, ByRef duration As Integer)
         Dim stored As KeyValuePair(Of calneRel.TransitionEffect, Integer)
         If button IsNot Nothing AndAlso m_Buttons.TryGetValue(button, stored) Then
             effect = stored.Key
@@ -73,7 +73,7 @@ Friend Class ia
         End If
     End Sub
 
-    Public Sub p(ByVal button As Control, ByVal effect As calneRel.TransitionEffect, ByVal duration As Integer)
+    Public Sub StoreTransition(ByVal button As Control, ByVal effect As calneRel.TransitionEffect, ByVal duration As Integer)
         If button IsNot Nothing Then m_Buttons(button) = New KeyValuePair(Of calneRel.TransitionEffect, Integer)(effect, duration)
     End Sub
 
