@@ -22,7 +22,7 @@ Friend Module AppState
     Friend Gate As kzzzzzt
     Friend Probe As lzzzzzq
     Friend Queue As jzzzzzk
-    Friend Theme As km
+    Friend Theme As ExternalController
     Friend Renderer As fr
     Friend Encoder As gs
     Friend Decoder As qv

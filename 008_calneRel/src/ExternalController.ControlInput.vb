@@ -1,6 +1,6 @@
 ' The replay part of AppState.Theme (ExternalController): the jog, shuttle and wheel input of a
 ' replay controller, passed on as ControlReceived (a device raises it through Receive).
-Partial Friend Class km
+Partial Friend Class ExternalController
 
     Public Delegate Sub ControlHandler(ByVal sender As Object, ByVal e As ExternalControlEventArgs)
 

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Theme.
 ''' </summary>
-Friend Class km
+Friend Class ExternalController
 
 End Class
