@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class AppHost
         If AppState.Scheduler Is Nothing Then AppState.Scheduler = New sc
         If AppState.Buffer Is Nothing Then AppState.Buffer = New bf
         If AppState.Cache Is Nothing Then AppState.Cache = New TransitionStore
-        If AppState.Encoder Is Nothing Then AppState.Encoder = New gs
+        If AppState.Encoder Is Nothing Then AppState.Encoder = New PanelDock
         If AppState.Logger Is Nothing Then AppState.Logger = New rz
         Dim input As New ReplayInput(Guid.NewGuid, folder)
         AppState.Channels.AddInput(input, True, True, True)

@@ -24,7 +24,7 @@ Friend Module AppState
     Friend Queue As jzzzzzk
     Friend Theme As ExternalController
     Friend Renderer As fr
-    Friend Encoder As gs
+    Friend Encoder As PanelDock
     Friend Decoder As qv
     Friend Sink As oo
     Friend Source As sn

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Encoder.
 ''' </summary>
-Friend Class gs
+Friend Class PanelDock
 
 End Class

@@ -1,5 +1,5 @@
 ' The replay part of AppState.Encoder: the docked panels under the main window's inputs.
-Partial Friend Class gs
+Partial Friend Class PanelDock
 
     ''' <summary>
     ''' A new docked panel in the main window, hidden until shown.
