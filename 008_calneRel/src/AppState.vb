@@ -13,7 +13,7 @@ Friend Module AppState
     Friend Logger As rz
     Friend Timer As oz
     Friend Bridge As ShortcutManager
-    Friend Dispatcher As qd
+    Friend Dispatcher As MultiCorderStatus
     Friend Buffer As bf
     Friend Cache As TransitionStore
     Friend Registry As rb

@@ -1,6 +1,6 @@
 ' The replay part of AppState.Dispatcher: whether the recorder of several cameras is running, which
 ' the replay may not record beside.
-Partial Friend Class qd
+Partial Friend Class MultiCorderStatus
 
     Public Property IsRunning As Boolean
 

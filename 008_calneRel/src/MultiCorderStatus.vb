@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Dispatcher.
 ''' </summary>
-Friend Class qd
+Friend Class MultiCorderStatus
 
 End Class
