@@ -4,7 +4,7 @@
 ''' </summary>
 Friend Module AppState
     Friend Host As hh
-    Friend Filters As rf()
+    Friend Filters As InputFilter()
     Friend Channels As InputSwitcher
     Friend Clock As qzzzzzx
     Friend Mixer As mzzzzzo

@@ -34,7 +34,7 @@ End Enum
 
 Friend Interface ICapability
     Function IsSupported() As Boolean
-    Sub Process(item As rf)
+    Sub Process(item As InputFilter)
 End Interface
 
 Friend Interface ILifecycle

@@ -475,7 +475,7 @@ Friend Class MixInput
                                         transitionFx.Detach(shader2)
                                     End If
 
-                                    rf.p(bottomGraphicsInfo, updatedMatrix, _AspectRatio, transitionFx, Me.m_topImageOpacity, False)
+                                    InputFilter.GetDrawMatrix(bottomGraphicsInfo, updatedMatrix, _AspectRatio, transitionFx, Me.m_topImageOpacity, False)
                                 End If
                                 If transitionFx.IsVisible() Then
 
@@ -488,12 +488,12 @@ Friend Class MixInput
                                         transitionFx.Unbind(shader)
                                     End If
 
-                                    rf.p(topGraphicsInfo, updatedMatrix, _AspectRatio, transitionFx, Me.m_topImageOpacity, True)
+                                    InputFilter.GetDrawMatrix(topGraphicsInfo, updatedMatrix, _AspectRatio, transitionFx, Me.m_topImageOpacity, True)
                                 End If
                             End If
                         Else
                             AppState.Host.p(tex2, AppState.Host.zw(bottomGraphicsInfo.zh, _AspectRatio)(255), shader2, mat2, hasChromaKey2)
-                            rf.p(bottomGraphicsInfo, updatedMatrix, _AspectRatio, Nothing, 255, False)
+                            InputFilter.GetDrawMatrix(bottomGraphicsInfo, updatedMatrix, _AspectRatio, Nothing, 255, False)
                         End If
 
                         If Me.m_fade Then
