@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class AppHost
         If AppState.Buffer Is Nothing Then AppState.Buffer = New bf
         If AppState.Cache Is Nothing Then AppState.Cache = New TransitionStore
         If AppState.Encoder Is Nothing Then AppState.Encoder = New PanelDock
-        If AppState.Logger Is Nothing Then AppState.Logger = New rz
+        If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger
         Dim input As New ReplayInput(Guid.NewGuid, folder)
         AppState.Channels.AddInput(input, True, True, True)
         input.ShowReplayWindow()

@@ -10,7 +10,7 @@ Friend Module AppState
     Friend Mixer As mzzzzzo
     Friend Router As lzzzzzz
     Friend Scheduler As sc
-    Friend Logger As rz
+    Friend Logger As TraceLogger
     Friend Timer As oz
     Friend Bridge As ShortcutManager
     Friend Dispatcher As MultiCorderStatus

@@ -190,7 +190,7 @@ Friend Class ChannelOutput
             Try
                 Me.TakeFrame()
             Catch ex As Exception
-                Logger.e("Replay.Camera", ex.ToString())
+                Logger.WriteLine("Replay.Camera", ex.ToString())
             End Try
             frames += 1
             Dim wait As Long = (frames * interval - clock.Elapsed.Ticks) \ TimeSpan.TicksPerMillisecond

@@ -209,7 +209,7 @@ Partial Class CodecSegmentReader
             _stream.Position() = sc.b
             Dim rb As Int32 = _stream.Read(_buffer, 0, sc.c)
             If rb <> sc.c Then
-                Logger.e("LengthMismatch", rb & "," & sc.c)
+                Logger.WriteLine("LengthMismatch", rb & "," & sc.c)
                 Return 0
             End If
 

@@ -237,7 +237,7 @@ Friend Class MixInput
             Me.RefreshCombos()
 
         Catch ex As Exception
-            Logger.e("MixInput.SwapInputsUI", ex.ToString)
+            Logger.WriteLine("MixInput.SwapInputsUI", ex.ToString)
         End Try
     End Sub
 
@@ -654,7 +654,7 @@ Friend Class MixInput
 
         Catch ex As Exception
 
-            Logger.e("MixInput.UpdateUI", ex.ToString)
+            Logger.WriteLine("MixInput.UpdateUI", ex.ToString)
         End Try
     End Sub
 #End Region

@@ -83,13 +83,13 @@ Class NdiRecorder
                 proc.StandardInput.WriteLine("<quit/>")
                 ' After 5000 ms without exiting, the helper is killed.
                 If Not proc.WaitForExit(5000) Then
-                    Logger.e("NDIRecord.ForceKill", Me.sourceName)
+                    Logger.WriteLine("NDIRecord.ForceKill", Me.sourceName)
                     proc.Kill()
                     proc.Close()
                 End If
             End If
         Catch ex As Exception
-            Logger.e("NDIRecord.CloseProcess", ex.ToString)
+            Logger.WriteLine("NDIRecord.CloseProcess", ex.ToString)
         End Try
     End Sub
 

@@ -156,7 +156,7 @@ Class PcmSegmentReader
                 ' A short read is only logged. The offset still advances by the recorded length,
                 ' so later entries land where they belong.
                 If rb <> sc.c Then
-                    Logger.e("LengthMismatch", rb & "," & sc.c)
+                    Logger.WriteLine("LengthMismatch", rb & "," & sc.c)
                 End If
                 ali += sc.c
                 rw += 1

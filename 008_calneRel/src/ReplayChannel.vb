@@ -497,12 +497,12 @@ Friend Class ReplayChannel
             args.h = m_RenderState.c
             [RaiseEvent](args)
         Catch ex As Exception
-            Logger.e("Replay_CurrentEventChanged", ex.ToString)
+            Logger.WriteLine("Replay_CurrentEventChanged", ex.ToString)
         End Try
     End Sub
 
     Private Sub VideoThread_ThreadException(sender As Object, e As ThreadExceptionEventArgs) Handles m_VideoThread.a
-        Logger.e("Replay.Decoder", e.Exception.ToString)
+        Logger.WriteLine("Replay.Decoder", e.Exception.ToString)
     End Sub
 
     Private Sub RenderState_Loading(sender As Object, e As System.EventArgs) Handles m_RenderState.Loading
@@ -635,7 +635,7 @@ Friend Class ReplayChannel
             End If
             Thread.Sleep(100)
         Catch ex As Exception
-            Logger.e("Replay.Decoder", ex.ToString)
+            Logger.WriteLine("Replay.Decoder", ex.ToString)
             Thread.Sleep(500)
         End Try
     End Sub
@@ -1009,7 +1009,7 @@ Friend Class ReplayChannel
         Try
             SeekTo(_position, True, False, False, -1)
         Catch ex As Exception
-            Logger.e("ReplayControllerRefreshPosition", ex.ToString)
+            Logger.WriteLine("ReplayControllerRefreshPosition", ex.ToString)
         End Try
     End Sub
 

@@ -1224,7 +1224,7 @@ Friend Class ReplayRecorder
             Next
             Me.FillListItem(found, info)
         Catch ex As Exception
-            Logger.e("Replay_UpdateListItem", ex.ToString())
+            Logger.WriteLine("Replay_UpdateListItem", ex.ToString())
         End Try
     End Sub
 
@@ -1425,7 +1425,7 @@ Friend Class ReplayRecorder
                 args.Item.Invoke()
             End If
         Catch ex As Exception
-            Logger.e("Replay.ThreadTasks", ex.ToString())
+            Logger.WriteLine("Replay.ThreadTasks", ex.ToString())
         End Try
     End Sub
 

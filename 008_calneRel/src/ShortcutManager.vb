@@ -283,7 +283,7 @@ Partial Friend Class ShortcutManager
                     _globalShortcuts = serializer.Deserialize(reader)
                 End Using
             Catch ex As Exception
-                Logger.e("LoadGlobalShortcutsError", ex.ToString)
+                Logger.WriteLine("LoadGlobalShortcutsError", ex.ToString)
 
             End Try
 

@@ -395,7 +395,7 @@ Partial Friend Class VideoCall
                 Return m_Links(a)
             End SyncLock
         Catch ex As Exception
-            Logger.e("VideoCall.GenerateLink", ex.ToString)
+            Logger.WriteLine("VideoCall.GenerateLink", ex.ToString)
         End Try
         Return ""
     End Function
@@ -419,7 +419,7 @@ Partial Friend Class VideoCall
     ''' </summary>
     Private Sub SetupSTUNServers()
         If Me.m_IsHost AndAlso WebRTCSession.SetSTUN(m_SessionBandwidthKey, m_CallPassword, m_IsLocalDirectConnection) = False Then
-            Logger.e("VideoCall", "Unable to configure STUN for " & m_CallPassword & " to " & m_IsLocalDirectConnection)
+            Logger.WriteLine("VideoCall", "Unable to configure STUN for " & m_CallPassword & " to " & m_IsLocalDirectConnection)
         End If
     End Sub
 
@@ -433,7 +433,7 @@ Partial Friend Class VideoCall
                                                          Dim uyvyMode As Boolean = False
                                                          If AppState.Host.Adapter.IsRadeon() Then
                                                              uyvyMode = True
-                                                             Logger.e("VideoCall", "UYVY Compatibility mode enabled for Radeon.")
+                                                             Logger.WriteLine("VideoCall", "UYVY Compatibility mode enabled for Radeon.")
                                                          End If
                                                          Me.m_VideoRenderer = New VideoCallRenderer(Me.m_VideoCodecName, False, uyvyMode)
                                                      End Sub))
@@ -730,7 +730,7 @@ Partial Friend Class VideoCall
                 e.Height = Me.m_LastFormat.Height
             End If
         Catch ex As Exception
-            Logger.e("VideoCall.Frame", ex.ToString)
+            Logger.WriteLine("VideoCall.Frame", ex.ToString)
             Thread.Sleep(200)
         End Try
     End Sub
@@ -1355,7 +1355,7 @@ Partial Friend Class VideoCall
         Try
             Me.m_TURNServers = WebRTCServer.GetServers(Me.CallPassword)
         Catch ex As Exception
-            Logger.e("VideoCall", "Could not retrieve TURN servers: " & ex.ToString)
+            Logger.WriteLine("VideoCall", "Could not retrieve TURN servers: " & ex.ToString)
         End Try
 
         ' In direct-connection mode only the first entry is offered, converted to STUN, so no

@@ -170,7 +170,7 @@ Class YouTubeStreamService
                         personalApi.EndBroadcast(autoBroadcastId)
                     End If
                 Catch ex As Exception
-                    Logger.e("YouTube.StopStream", ex.ToString())
+                    Logger.WriteLine("YouTube.StopStream", ex.ToString())
                 End Try
                 autoBroadcastId = ""
                 request.d = Me.m

@@ -8,7 +8,7 @@ Public Class ShortcutTests
 
     Private Shared Function NewManager() As ShortcutManager
         If AppState.Channels Is Nothing Then AppState.Channels = New InputSwitcher(Nothing)
-        If AppState.Logger Is Nothing Then AppState.Logger = New rz
+        If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger
         AppState.Bridge = New ShortcutManager()
         Return AppState.Bridge
     End Function

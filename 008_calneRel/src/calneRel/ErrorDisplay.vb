@@ -5,11 +5,11 @@ Namespace calneRel
 Public Module ErrorDisplay
 
     Public Sub Show(ByVal ex As Exception)
-        rz.Show(ex)
+        TraceLogger.Show(ex)
     End Sub
 
     Public Sub LogException(ByVal ex As Exception)
-        rz.Show(ex)
+        TraceLogger.Show(ex)
     End Sub
 
 End Module

@@ -28,7 +28,7 @@ Public Class frmYouTubeSettings
                 SettingsPanel.Enabled = True
             End If
         Catch ex As Exception
-            Logger.e("YouTube.UpdateLogin", ex.ToString)
+            Logger.WriteLine("YouTube.UpdateLogin", ex.ToString)
         End Try
     End Sub
 

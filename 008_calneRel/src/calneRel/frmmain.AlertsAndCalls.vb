@@ -34,7 +34,7 @@ Partial Class frmmain
         Try
             AppState.Channels.AddInput(make(), True, True, True)
         Catch ex As Exception
-            rz.Show(ex, "AddInput")
+            TraceLogger.Show(ex, "AddInput")
         End Try
     End Sub
 

@@ -7,13 +7,13 @@ Namespace calneRel
 Partial Class frmmain
 
     Private Sub Shortcuts_Load(sender As Object, e As EventArgs)
-        If AppState.Logger Is Nothing Then AppState.Logger = New rz
+        If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger
         AppState.Bridge = New ShortcutManager()
         AppState.Clock = New qzzzzzx
         Try
             AppState.Clock.Start()
         Catch ex As Exception
-            Logger.e("WebServer", ex.ToString)
+            Logger.WriteLine("WebServer", ex.ToString)
         End Try
     End Sub
 

@@ -53,7 +53,7 @@ Friend Class StreamSession
         Try
             a = api.GetCurrentUser()
         Catch ex As TwitterException
-            Logger.e("Twitter.Refresh", ex.Message)
+            Logger.WriteLine("Twitter.Refresh", ex.Message)
         End Try
     End Sub
 

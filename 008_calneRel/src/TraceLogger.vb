@@ -1,12 +1,12 @@
 ''' <summary>
 ''' The type of AppState.Logger.
 ''' </summary>
-Friend Class rz
+Friend Class TraceLogger
 
     ''' <summary>
     ''' Writes a tagged line to the trace log.
     ''' </summary>
-    Friend Sub e(ByVal tag As String, ByVal text As String)
+    Friend Sub WriteLine(ByVal tag As String, ByVal text As String)
         Trace.WriteLine(Date.Now.ToString("s") & " " & tag & ": " & text)
     End Sub
 
