@@ -9,7 +9,7 @@ Friend Module AppState
     Friend Clock As qzzzzzx
     Friend Mixer As mzzzzzo
     Friend Router As lzzzzzz
-    Friend Scheduler As sc
+    Friend Scheduler As ShaderSettingsXml
     Friend Logger As TraceLogger
     Friend Timer As oz
     Friend Bridge As ShortcutManager

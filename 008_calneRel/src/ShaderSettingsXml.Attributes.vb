@@ -1,10 +1,10 @@
 ' The replay part of AppState.Scheduler: a shader's settings to and from XML.
-Partial Friend Class sc
+Partial Friend Class ShaderSettingsXml
 
     ''' <summary>
     ''' Loads the shader's settings from the node's attributes (replacing them with replace set).
     ''' </summary>
-    Friend Sub t(ByVal shader As VideoShader2, ByVal node As Xml.XmlNode, ByVal replace As Boolean)
+    Friend Sub ReadSettings(ByVal shader As VideoShader2, ByVal node As Xml.XmlNode, ByVal replace As Boolean)
         If replace Then shader.Settings.Clear()
         If node Is Nothing OrElse node.Attributes Is Nothing Then Return
         For Each attribute As Xml.XmlAttribute In node.Attributes
@@ -15,7 +15,7 @@ Partial Friend Class sc
     ''' <summary>
     ''' Writes the shader's settings as attributes of the node.
     ''' </summary>
-    Friend Sub v(ByVal shader As VideoShader2, ByVal node As Xml.XmlNode)
+    Friend Sub WriteSettings(ByVal shader As VideoShader2, ByVal node As Xml.XmlNode)
         For Each pair As KeyValuePair(Of String, String) In shader.Settings
             Dim attribute As Xml.XmlAttribute = node.OwnerDocument.CreateAttribute(pair.Key)
             attribute.Value = pair.Value

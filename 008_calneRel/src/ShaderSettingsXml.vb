@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Scheduler.
 ''' </summary>
-Friend Class sc
+Friend Class ShaderSettingsXml
 
 End Class
