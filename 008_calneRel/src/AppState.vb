@@ -11,7 +11,7 @@ Friend Module AppState
     Friend Router As lzzzzzz
     Friend Scheduler As ShaderSettingsXml
     Friend Logger As TraceLogger
-    Friend Timer As oz
+    Friend Timer As ErrorMessageRewriter
     Friend Bridge As ShortcutManager
     Friend Dispatcher As MultiCorderStatus
     Friend Buffer As bf

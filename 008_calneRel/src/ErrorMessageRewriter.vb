@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The type of AppState.Timer: rewrites the built-in error texts; the built-in text stands.
 ''' </summary>
-Friend Class oz
+Friend Class ErrorMessageRewriter
 
     Friend Function GetErrorMessage(ByVal e As calneRel.CALNERELError, ByVal text As String) As String
         Return text
