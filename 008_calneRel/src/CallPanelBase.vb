@@ -3,8 +3,8 @@ Imports SlimDX.Direct3D9
 
 ''' <summary>
 ''' Base of every input: its key, number and title, the textures it renders into, its panel in the
-''' input list, and what the render loop and the input list call on it. VideoInput and fzzzzzo
-''' name this class too (project imports).
+''' input list, and what the render loop and the input list call on it. VideoInput
+''' names this class too (project import).
 ''' </summary>
 Partial Friend MustInherit Class CallPanelBase
     Implements IDisposable

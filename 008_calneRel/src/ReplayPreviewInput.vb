@@ -2,7 +2,7 @@
 ''' Only one instance may exist at a time. The constructor throws while _current is set.
 ''' </summary>
 Class ReplayPreviewInput
-    Inherits fzzzzzo
+    Inherits CallPanelBase
 
 
     Private _replayInput As ReplayInput
