@@ -6,7 +6,7 @@ Friend Module AppState
     Friend Host As hh
     Friend Filters As InputFilter()
     Friend Channels As InputSwitcher
-    Friend Clock As qzzzzzx
+    Friend Clock As WebServer
     Friend Mixer As mzzzzzo
     Friend Router As lzzzzzz
     Friend Scheduler As ShaderSettingsXml

@@ -156,7 +156,7 @@ Class YouTubeStreamService
     Private Function GetPort() As Integer
 
         ' Port passed to AuthTokens; 8088 is used when AppState.Clock is Nothing.
-        Return If(AppState.Clock IsNot Nothing, AppState.Clock.a, 8088)
+        Return If(AppState.Clock IsNot Nothing, AppState.Clock.Port, 8088)
     End Function
     Public Overrides Sub OnActiveChanged(request As ChannelRequest, active As Boolean)
         If active Then

@@ -104,7 +104,7 @@ Public Class ShortcutTests
     Public Sub WebApiRunsAFunctionAndRefusesAnUnknownOne()
         Dim f As frmmain = ShowMain()
         Dim manager As ShortcutManager = AppState.Bridge
-        Dim server As New qzzzzzx With {.a = 18088}
+        Dim server As New WebServer With {.Port = 18088}
         server.Start()
         Try
             Dim status As Integer
@@ -160,7 +160,7 @@ Public Class ShortcutTests
     <Fact>
     Public Sub InputsAreFoundByTitleAndThroughTheDynamicSlots()
         Dim f As frmmain = ShowMain()
-        Dim server As New qzzzzzx With {.a = 18090}
+        Dim server As New WebServer With {.Port = 18090}
         server.Start()
         Try
             Dim camera As New TitledSource(Guid.NewGuid, Color.Red, False, False) With {.DisplayTitle = "Camera"}
@@ -209,7 +209,7 @@ Public Class ShortcutTests
         Dim sc As calneRel.Shortcut = Make(vMixKeys.F7, "SetDynamicValue4", "button")
         sc.Title = "<b>"
         manager.ApplyTemplate(Template(sc))
-        Dim server As New qzzzzzx With {.a = 18089}
+        Dim server As New WebServer With {.Port = 18089}
         server.Start()
         Try
             Dim status As Integer

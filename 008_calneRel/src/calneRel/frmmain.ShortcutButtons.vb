@@ -9,7 +9,7 @@ Partial Class frmmain
     Private Sub Shortcuts_Load(sender As Object, e As EventArgs)
         If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger
         AppState.Bridge = New ShortcutManager()
-        AppState.Clock = New qzzzzzx
+        AppState.Clock = New WebServer
         Try
             AppState.Clock.Start()
         Catch ex As Exception

@@ -3,23 +3,23 @@ Imports System.Text
 Imports System.Threading
 
 ''' <summary>
-''' The type of AppState.Clock: the program's web server for the web remote and the API, on port a,
+''' The type of AppState.Clock: the program's web server for the web remote and the API, on Port,
 ''' bound to 127.0.0.1. "/api" runs a function from the query (Function, Input, Value, ...) or,
 ''' without one, returns the state XML; "/" is the button page, where "?id=" runs that shortcut;
 ''' "/buttonimage?id=" is a button's image.
 ''' </summary>
-Friend Class qzzzzzx
+Friend Class WebServer
 
     ''' <summary>
     ''' The port.
     ''' </summary>
-    Friend a As Integer = 8088
+    Friend Port As Integer = 8088
 
     Private _listener As HttpListener
 
     Friend Sub Start()
         _listener = New HttpListener()
-        _listener.Prefixes.Add("http://127.0.0.1:" & a & "/")
+        _listener.Prefixes.Add("http://127.0.0.1:" & Port & "/")
         _listener.Start()
         Dim t As New Thread(AddressOf Listen)
         t.IsBackground = True
