@@ -16,7 +16,7 @@ Friend Module AppState
     Friend Dispatcher As MultiCorderStatus
     Friend Buffer As bf
     Friend Cache As TransitionStore
-    Friend Registry As rb
+    Friend Registry As StreamSettingsStore
     Friend Resolver As qf
     Friend Monitor As nzzzzzg
     Friend Gate As kzzzzzt

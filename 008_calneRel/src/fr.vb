@@ -30,7 +30,7 @@ Friend Class fr
 
     Default Public ReadOnly Property Item(index As Integer) As fr
         Get
-            If index < 0 OrElse index >= rb.StreamCount Then Return Nothing
+            If index < 0 OrElse index >= StreamSettingsStore.StreamCount Then Return Nothing
             Return Me
         End Get
     End Property

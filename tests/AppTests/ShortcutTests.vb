@@ -137,7 +137,7 @@ Public Class ShortcutTests
     Public Sub SrtOutputFunctionsStartAndStopTheOutput()
         Dim file As String = Path.Combine(Path.GetTempPath(), "srt-" & Guid.NewGuid().ToString("N") & ".xml")
         SrtManager.ListenAddress = IPAddress.Loopback
-        AppState.Registry = New rb(file)
+        AppState.Registry = New StreamSettingsStore(file)
         Dim f As frmmain = ShowMain()
         Try
             Dim d As New NameValueCollection

@@ -18,7 +18,7 @@ Public MustInherit Class ProgramOutputTests
     ''' </summary>
     Public Sub New()
         SrtManager.ListenAddress = IPAddress.Loopback
-        AppState.Registry = New rb(_file)
+        AppState.Registry = New StreamSettingsStore(_file)
         AppState.Renderer = New fr(New Size(64, 36), 25, 48000, 2)
         _form = New frmmain()
         AppHost.MainForm = _form
@@ -194,7 +194,7 @@ Public Class SrtTests
         timer.Stop()
 
         Assert.Equal({"H264 4000 128", "HEVC 6000 192"}, shown.ToArray())
-        Dim item As SettingItem = New rb(_file).GetStreamSetting(0)
+        Dim item As SettingItem = New StreamSettingsStore(_file).GetStreamSetting(0)
         Assert.Equal(SRTVideoCodec.HEVC, item.VideoCodec)
         Assert.Equal(6000000, item.VideoBandwidth)
         Assert.Equal(192000, item.AudioBandwidth)

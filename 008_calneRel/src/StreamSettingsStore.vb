@@ -5,7 +5,7 @@ Imports System.Xml.Serialization
 ''' The type of AppState.Registry: the stream settings store. It keeps one SettingItem per SRT
 ''' output slot in an XML file and hands out copies.
 ''' </summary>
-Friend Class rb
+Friend Class StreamSettingsStore
 
     Public Const StreamCount As Integer = 4
 
