@@ -7,8 +7,8 @@ Friend Module AppState
     Friend Filters As InputFilter()
     Friend Channels As InputSwitcher
     Friend Clock As WebServer
-    Friend Mixer As mzzzzzo
-    Friend Router As lzzzzzz
+    Friend Mixer As AppMixer
+    Friend Router As AppRouter
     Friend Scheduler As ShaderSettingsXml
     Friend Logger As TraceLogger
     Friend Timer As ErrorMessageRewriter
@@ -17,21 +17,21 @@ Friend Module AppState
     Friend Buffer As bf
     Friend Cache As TransitionStore
     Friend Registry As StreamSettingsStore
-    Friend Resolver As qf
-    Friend Monitor As nzzzzzg
-    Friend Gate As kzzzzzt
-    Friend Probe As lzzzzzq
-    Friend Queue As jzzzzzk
+    Friend Resolver As AppResolver
+    Friend Monitor As AppMonitor
+    Friend Gate As AppGate
+    Friend Probe As AppProbe
+    Friend Queue As AppQueue
     Friend Theme As ExternalController
     Friend Renderer As fr
     Friend Encoder As PanelDock
-    Friend Decoder As qv
-    Friend Sink As oo
-    Friend Source As sn
+    Friend Decoder As AppDecoder
+    Friend Sink As AppSink
+    Friend Source As AppSource
     Friend Layout As i
     Friend Profile As DataSourceCollection
-    Friend Bundle As ozzzzzr
-    Friend Session As sj
+    Friend Bundle As AppBundle
+    Friend Session As AppSession
     Friend Channel As SrtManager
     Friend Root As r
 End Module

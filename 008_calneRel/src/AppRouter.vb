@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Router.
 ''' </summary>
-Friend Class lzzzzzz
+Friend Class AppRouter
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Session.
 ''' </summary>
-Friend Class sj
+Friend Class AppSession
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Gate.
 ''' </summary>
-Friend Class kzzzzzt
+Friend Class AppGate
 
 End Class

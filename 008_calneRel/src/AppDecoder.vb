@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Decoder.
 ''' </summary>
-Friend Class qv
+Friend Class AppDecoder
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Monitor.
 ''' </summary>
-Friend Class nzzzzzg
+Friend Class AppMonitor
 
 End Class

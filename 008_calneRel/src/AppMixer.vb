@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Mixer.
 ''' </summary>
-Friend Class mzzzzzo
+Friend Class AppMixer
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Source.
 ''' </summary>
-Friend Class sn
+Friend Class AppSource
 
 End Class

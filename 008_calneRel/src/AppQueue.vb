@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Queue.
 ''' </summary>
-Friend Class jzzzzzk
+Friend Class AppQueue
 
 End Class

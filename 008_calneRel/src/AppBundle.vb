@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Bundle.
 ''' </summary>
-Friend Class ozzzzzr
+Friend Class AppBundle
 
 End Class

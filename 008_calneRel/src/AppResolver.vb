@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Resolver.
 ''' </summary>
-Friend Class qf
+Friend Class AppResolver
 
 End Class

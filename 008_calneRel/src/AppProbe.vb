@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Probe.
 ''' </summary>
-Friend Class lzzzzzq
+Friend Class AppProbe
 
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Sink.
 ''' </summary>
-Friend Class oo
+Friend Class AppSink
 
 End Class
