@@ -71,7 +71,7 @@ Partial Friend Class ShortcutManager
     Protected Sub NotifyUpdate()
         ' Does nothing until the host and its zb member exist.
         If AppState.Host IsNot Nothing AndAlso AppState.Host.zb IsNot Nothing Then
-            AppState.Host.zb.e()
+            AppState.Host.zb.MarkChanged()
         End If
     End Sub
 
@@ -632,7 +632,7 @@ Partial Friend Class ShortcutManager
 
             ' Live thumbnails come from the host on every request and are never cached here.
             If sc.DisplayType = ShortcutDisplay.Thumbnail Then
-                data = AppState.Host.zb.b(sc.ID)
+                data = AppState.Host.zb.GetThumbnail(sc.ID)
 
             End If
         End If

@@ -336,14 +336,14 @@ Partial Friend Class hh
 End Class
 
 ''' <summary>
-''' Counts shortcut changes (e), so a web remote can see that its button page is out of date, and
-''' gives a shortcut's live thumbnail (b).
+''' Counts shortcut changes (MarkChanged), so a web remote can see that its button page is out of
+''' date, and gives a shortcut's live thumbnail (GetThumbnail).
 ''' </summary>
 Friend Class WebRemoteState
 
     Friend Version As Integer
 
-    Friend Sub e()
+    Friend Sub MarkChanged()
         Threading.Interlocked.Increment(Version)
     End Sub
 
@@ -351,7 +351,7 @@ Friend Class WebRemoteState
     ''' The JPEG thumbnail of the shortcut's input as it is now, or Nothing when the shortcut's
     ''' input has no picture.
     ''' </summary>
-    Friend Function b(ByVal id As Guid) As Byte()
+    Friend Function GetThumbnail(ByVal id As Guid) As Byte()
         Dim sc As calneRel.Shortcut = AppState.Bridge.FindById(id.ToString)
         Dim input As CallPanelBase = If(sc Is Nothing OrElse sc.Input Is Nothing, Nothing, sc.Input.b(False))
         Using frame As Bitmap = If(input Is Nothing, Nothing, input.GetPicture())
