@@ -98,7 +98,7 @@ Partial Friend Class ShortcutManager
         Dim done As Boolean = True
         Select Case fn
             Case ShortcutFunction.SetDynamicInput1, ShortcutFunction.SetDynamicInput2, ShortcutFunction.SetDynamicInput3, ShortcutFunction.SetDynamicInput4
-                If Not String.IsNullOrEmpty(value) AndAlso ShortcutInput.Parse(value).b(False) Is Nothing Then Return False
+                If Not String.IsNullOrEmpty(value) AndAlso ShortcutInput.Parse(value).GetInput(False) Is Nothing Then Return False
                 SetInput(fn - ShortcutFunction.SetDynamicInput1, value)
                 NotifyUpdate()
             Case ShortcutFunction.SetDynamicValue1, ShortcutFunction.SetDynamicValue2, ShortcutFunction.SetDynamicValue3, ShortcutFunction.SetDynamicValue4
@@ -138,7 +138,7 @@ Partial Friend Class ShortcutManager
                 calls(0).ToggleUserInterface()
             Case ShortcutFunction.VideoCallAudioSource, ShortcutFunction.VideoCallVideoSource
                 ' Carried out by the video call given as the input.
-                Dim target As VideoCall = TryCast(If(sc.Input Is Nothing, Nothing, sc.Input.b(False)), VideoCall)
+                Dim target As VideoCall = TryCast(If(sc.Input Is Nothing, Nothing, sc.Input.GetInput(False)), VideoCall)
                 If target Is Nothing Then Return False
                 If fn = ShortcutFunction.VideoCallAudioSource Then target.SelectAudioSource(value) Else target.SelectVideoSource(value)
             Case Else

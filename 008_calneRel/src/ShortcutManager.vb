@@ -81,7 +81,7 @@ Partial Friend Class ShortcutManager
     Public Function GetInputHandle(ByVal index As Integer) As CallPanelBase
         Dim input As ShortcutInput = _inputs(index)
         If input IsNot Nothing Then
-            Return input.b(False)
+            Return input.GetInput(False)
         End If
         Return Nothing
     End Function
@@ -785,7 +785,7 @@ Partial Friend Class ShortcutManager
             item.SubItems.Add("")
         End If
         If attribute.ShowInput Then
-            item.SubItems.Add(sc.Input.c(sc.GetInputByNumber))
+            item.SubItems.Add(sc.Input.GetDisplayName(sc.GetInputByNumber))
         Else
             item.SubItems.Add("")
         End If

@@ -353,7 +353,7 @@ Friend Class WebRemoteState
     ''' </summary>
     Friend Function GetThumbnail(ByVal id As Guid) As Byte()
         Dim sc As calneRel.Shortcut = AppState.Bridge.FindById(id.ToString)
-        Dim input As CallPanelBase = If(sc Is Nothing OrElse sc.Input Is Nothing, Nothing, sc.Input.b(False))
+        Dim input As CallPanelBase = If(sc Is Nothing OrElse sc.Input Is Nothing, Nothing, sc.Input.GetInput(False))
         Using frame As Bitmap = If(input Is Nothing, Nothing, input.GetPicture())
             If frame Is Nothing Then Return Nothing
             Using thumb As New Bitmap(ShortcutManager.ThumbnailWidth, ShortcutManager.ThumbnailHeight), ms As New IO.MemoryStream

@@ -58,7 +58,7 @@ Public Class ShortcutInput
     ''' number, -1 the output and 0 the preview; a dynamic input through
     ''' AppState.Bridge.GetInputHandle). Nothing when no input matches.
     ''' </summary>
-    Friend Function b(ByVal forScript As Boolean) As CallPanelBase
+    Friend Function GetInput(ByVal forScript As Boolean) As CallPanelBase
         Dim channels As InputSwitcher = AppState.Channels
         If Key <> Guid.Empty Then Return channels.FindInput(Key)
         If Not String.IsNullOrEmpty(Title) Then Return channels.Inputs.FirstOrDefault(Function(input) String.Equals(input.DisplayTitle, Title, StringComparison.OrdinalIgnoreCase))
@@ -75,20 +75,20 @@ Public Class ShortcutInput
 
     <XmlIgnore()> Friend ReadOnly Property Command As CallPanelBase
         Get
-            Return b(False)
+            Return GetInput(False)
         End Get
     End Property
 
     <XmlIgnore()> Public ReadOnly Property Name As String
         Get
-            Return c(True)
+            Return GetDisplayName(True)
         End Get
     End Property
 
     ''' <summary>
     ''' The text shown in lists: by number ("Input 3", "Output", "Dynamic1") or by title.
     ''' </summary>
-    Public Function c(ByVal byNumber As Boolean) As String
+    Public Function GetDisplayName(ByVal byNumber As Boolean) As String
         If Not byNumber AndAlso Not String.IsNullOrEmpty(Title) Then Return Title
         If Key <> Guid.Empty OrElse Not String.IsNullOrEmpty(Title) Then Return ToString()
         Select Case Number
