@@ -45,7 +45,7 @@ Partial Friend Class ShortcutManager
     ''' </summary>
     Private Sub zzzk()
         For Each sc As Shortcut In _importedShortcuts.Concat(_globalShortcuts)
-            Dim button As ActionButton = sc.a
+            Dim button As ActionButton = sc.Button
             If button IsNot Nothing AndAlso Not button.IsDisposed Then
                 button.Text = sc(False) & vbCrLf & sc.DisplayDescription1 & vbCrLf & sc.DisplayDescription2
             End If
@@ -148,7 +148,7 @@ Partial Friend Class ShortcutManager
                 done = replay IsNot Nothing AndAlso replay.ExecuteShortcutAction(fn, value, sc.ReplayChannel)
         End Select
 
-        If done AndAlso flash AndAlso sc.a IsNot Nothing Then StartFlash(sc.a, 200)
+        If done AndAlso flash AndAlso sc.Button IsNot Nothing Then StartFlash(sc.Button, 200)
         Return done
     End Function
 

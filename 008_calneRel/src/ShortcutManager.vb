@@ -654,7 +654,7 @@ Partial Friend Class ShortcutManager
         button.Text &= vbCrLf & sc.DisplayDescription1 & vbCrLf & sc.DisplayDescription2
         button.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 14, FontStyle.Bold)
         button.Tag = sc
-        sc.a = button
+        sc.Button = button
         AddHandler button.MouseClick, AddressOf Me.OnButtonClick
         panel.Controls.Add(button)
     End Sub

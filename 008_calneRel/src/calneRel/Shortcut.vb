@@ -42,7 +42,7 @@ Public Class Shortcut
     ''' <summary>
     ''' The desktop button drawn for this shortcut, if any.
     ''' </summary>
-    <XmlIgnore()> Public a As ActionButton
+    <XmlIgnore()> Public Button As ActionButton
 
     ''' <summary>
     ''' The value the function runs with: the one a request or controller gave, else the stored
@@ -113,7 +113,7 @@ Public Class Shortcut
     Public Function Clone() As Shortcut
         Dim copy As Shortcut = CType(Me.MemberwiseClone(), Shortcut)
         copy.ID = Guid.NewGuid()
-        copy.a = Nothing
+        copy.Button = Nothing
         If Input IsNot Nothing Then copy.Input = ShortcutInput.Parse(Input.ToString)
         Return copy
     End Function
