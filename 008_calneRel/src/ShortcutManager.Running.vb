@@ -15,7 +15,7 @@ Partial Friend Class ShortcutManager
     ''' Adds a shortcut to the imported (profile) or the global list; save also stores the global
     ''' list in the settings and refreshes the buttons.
     ''' </summary>
-    Private Sub zzzd(ByVal sc As Shortcut, ByVal imported As Boolean, ByVal save As Boolean)
+    Private Sub AddShortcut(ByVal sc As Shortcut, ByVal imported As Boolean, ByVal save As Boolean)
         If imported Then
             _importedShortcuts.Add(sc)
         Else
@@ -30,7 +30,7 @@ Partial Friend Class ShortcutManager
     ''' <summary>
     ''' Lays the desktop buttons out again after the shortcuts changed.
     ''' </summary>
-    Private Sub zzze()
+    Private Sub RelayoutButtons()
         Dim panel As FlowLayoutPanel = _buttonPanel
         If panel Is Nothing OrElse panel.IsDisposed Then Return
         If panel.InvokeRequired Then
@@ -43,7 +43,7 @@ Partial Friend Class ShortcutManager
     ''' <summary>
     ''' Inputs changed: the button captions may name them, so they are written again.
     ''' </summary>
-    Private Sub zzzk()
+    Private Sub UpdateButtonCaptions()
         For Each sc As Shortcut In _importedShortcuts.Concat(_globalShortcuts)
             Dim button As ActionButton = sc.Button
             If button IsNot Nothing AndAlso Not button.IsDisposed Then
@@ -55,7 +55,7 @@ Partial Friend Class ShortcutManager
     ''' <summary>
     ''' Inputs changed: cached button images are dropped so they are read again.
     ''' </summary>
-    Private Sub zzzl()
+    Private Sub ClearImageCache()
         SyncLock _imageCache
             _imageCache.Clear()
         End SyncLock

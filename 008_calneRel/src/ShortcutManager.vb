@@ -54,15 +54,15 @@ Partial Friend Class ShortcutManager
         ByVal e As EventArgs
     )
 
-        zzzk()
-        zzzl()
+        UpdateButtonCaptions()
+        ClearImageCache()
         NotifyUpdate()
     End Sub
 
 
     ' shortcut events
     Friend Sub RefreshAll()
-        zzze()
+        RelayoutButtons()
         NotifyUpdate()
         StartupHelper.a()
         ResetHelper.c()
@@ -318,7 +318,7 @@ Partial Friend Class ShortcutManager
             imported = True
         End If
 
-        zzzd(copy, imported, False)
+        AddShortcut(copy, imported, False)
 
         Dim sourceIndex As Integer
         Dim flag As Boolean = False
@@ -888,7 +888,7 @@ Partial Friend Class ShortcutManager
 
 
         For Each newsc As Shortcut In template.Shortcuts
-            zzzd(newsc, False, False)
+            AddShortcut(newsc, False, False)
         Next
 
 
