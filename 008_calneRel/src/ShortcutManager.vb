@@ -42,14 +42,14 @@ Partial Friend Class ShortcutManager
     Public Sub New()
 
         ' Shortcuts are loaded before the handler is attached, so loading does not trigger
-        ' OnShortcutsChanged.
+        ' OnInputsChanged.
         LoadShortcuts()
 
-        AddHandler AppState.Channels.InputsChanged, AddressOf OnShortcutsChanged
+        AddHandler AppState.Channels.InputsChanged, AddressOf OnInputsChanged
 
     End Sub
 
-    Private Sub OnShortcutsChanged(
+    Private Sub OnInputsChanged(
         ByVal sender As Object,
         ByVal e As EventArgs
     )
