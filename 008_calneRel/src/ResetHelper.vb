@@ -6,7 +6,7 @@ Friend NotInheritable Class ResetHelper
 
     Friend Shared Event ControllersChanged As EventHandler
 
-    Friend Shared Sub c()
+    Friend Shared Sub RaiseControllersChanged()
         RaiseEvent ControllersChanged(Nothing, EventArgs.Empty)
     End Sub
 

@@ -64,8 +64,8 @@ Partial Friend Class ShortcutManager
     Friend Sub RefreshAll()
         RelayoutButtons()
         NotifyUpdate()
-        StartupHelper.a()
-        ResetHelper.c()
+        StartupHelper.RaiseShortcutsChanged()
+        ResetHelper.RaiseControllersChanged()
     End Sub
     ' shortcut events used by app
     Protected Sub NotifyUpdate()

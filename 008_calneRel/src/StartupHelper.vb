@@ -5,7 +5,7 @@ Friend NotInheritable Class StartupHelper
 
     Friend Shared Event ShortcutsChanged As EventHandler
 
-    Friend Shared Sub a()
+    Friend Shared Sub RaiseShortcutsChanged()
         RaiseEvent ShortcutsChanged(Nothing, EventArgs.Empty)
     End Sub
 
