@@ -15,7 +15,7 @@ Partial Friend Class BrowserLauncher
     ''' <summary>
     ''' The text cut to at most maxLength characters; Nothing gives "".
     ''' </summary>
-    Friend Shared Function w(ByVal text As String, ByVal maxLength As Integer) As String
+    Friend Shared Function Truncate(ByVal text As String, ByVal maxLength As Integer) As String
         If text Is Nothing Then Return ""
         If text.Length <= maxLength Then Return text
         Return text.Substring(0, maxLength)

@@ -521,9 +521,9 @@ Partial Friend Class ShortcutManager
 
 
         Dim text As String =
-        "<strong>" & HttpUtility.HtmlEncode(BrowserLauncher.w(sc(False), 14)) & "</strong><br />" &
-        HttpUtility.HtmlEncode(BrowserLauncher.w(sc.DisplayDescription1, 14)) & "<br />" &
-        HttpUtility.HtmlEncode(BrowserLauncher.w(sc.DisplayDescription2, 14))
+        "<strong>" & HttpUtility.HtmlEncode(BrowserLauncher.Truncate(sc(False), 14)) & "</strong><br />" &
+        HttpUtility.HtmlEncode(BrowserLauncher.Truncate(sc.DisplayDescription1, 14)) & "<br />" &
+        HttpUtility.HtmlEncode(BrowserLauncher.Truncate(sc.DisplayDescription2, 14))
 
         Select Case sc.DisplayType
             Case ShortcutDisplay.Colour
