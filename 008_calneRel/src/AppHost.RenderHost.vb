@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class AppHost
     ''' </summary>
     Friend Shared Sub StartInputs(ByVal form As calneRel.frmmain)
         MainForm = form
-        AppState.Host = New hh(New Size(1920, 1080), 25)
+        AppState.Host = New RenderHost(New Size(1920, 1080), 25)
         AppState.Buffer = New bf()
         AppState.Channels = New InputSwitcher(form.pInputHolder)
         AppState.Host.Start()
@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class AppHost
     Friend Shared Sub b(ByVal o As Object)
         Dim disposable As IDisposable = TryCast(o, IDisposable)
         If disposable Is Nothing Then Return
-        Dim host As hh = AppState.Host
+        Dim host As RenderHost = AppState.Host
         If host Is Nothing Then
             disposable.Dispose()
         Else

@@ -3,7 +3,7 @@
 ''' an empty array.
 ''' </summary>
 Friend Module AppState
-    Friend Host As hh
+    Friend Host As RenderHost
     Friend Filters As InputFilter()
     Friend Channels As InputSwitcher
     Friend Clock As WebServer

@@ -10,7 +10,7 @@ Partial Friend Class CallPanelBase
     ''' <summary>
     ''' The render host the input draws on.
     ''' </summary>
-    Protected edj As hh
+    Protected edj As RenderHost
     ''' <summary>
     ''' The speed slider of the input's panel, where it has one.
     ''' </summary>

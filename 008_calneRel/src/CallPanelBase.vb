@@ -150,7 +150,7 @@ Partial Friend MustInherit Class CallPanelBase
     ''' has none.
     ''' </summary>
     Public Function GetPicture() As Bitmap
-        Dim host As hh = AppState.Host
+        Dim host As RenderHost = AppState.Host
         If host Is Nothing Then Return Nothing
         SyncLock host
             If Me.Texture Is Nothing Then Return Nothing

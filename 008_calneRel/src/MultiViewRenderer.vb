@@ -77,7 +77,7 @@ Friend Class MultiViewRenderer
     End Sub
 
     Private Sub Draw()
-        Dim host As hh = AppState.Host
+        Dim host As RenderHost = AppState.Host
         If host Is Nothing Then Return
         host.zx(m_Picture.PrimarySurface)
         Try
@@ -96,7 +96,7 @@ Friend Class MultiViewRenderer
     ''' <summary>
     ''' Draws the texture in cell index, as a matrix over the whole picture.
     ''' </summary>
-    Private Sub DrawCell(ByVal host As hh, ByVal index As Integer, ByVal texture As calneRel.calneRelTexture)
+    Private Sub DrawCell(ByVal host As RenderHost, ByVal index As Integer, ByVal texture As calneRel.calneRelTexture)
         If texture Is Nothing Then Return
         Dim rows As Integer = Me.Rows
         Dim column As Integer = index Mod m_Columns

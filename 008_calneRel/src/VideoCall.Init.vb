@@ -34,7 +34,7 @@ Partial Friend Class VideoCall
         Me.m_SessionBandwidthKey = GetServerKey()
         SetupLogger()
 
-        Dim host As hh = AppState.Host
+        Dim host As RenderHost = AppState.Host
         Me.m_ClientSize = New Size(host.PresentParameters.BackBufferWidth, host.PresentParameters.BackBufferHeight)
         Me._TextureHasChanged(host.CreateColorTexture(Color.Black), SlimDX.Direct3D9.Format.A8R8G8B8)
         Me.m_VideoDecimate = New WebRTCDecimator(host.n.Duration)

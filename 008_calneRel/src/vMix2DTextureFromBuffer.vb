@@ -11,7 +11,7 @@ Imports SlimDX.Direct3D9
 Friend Class vMix2DTextureFromBuffer
     Implements IDisposable
 
-    Private ReadOnly m_Host As hh
+    Private ReadOnly m_Host As RenderHost
     Private ReadOnly m_FrameRate As VideoFormatItem
     Private ReadOnly m_Size As Size
     Private ReadOnly m_MediaType As Guid
@@ -28,7 +28,7 @@ Friend Class vMix2DTextureFromBuffer
     ''' Frames of size (the shown part), pitch bytes a row of luma. The deinterlacing and shader take
     ''' no part over memory buffers.
     ''' </summary>
-    Public Sub New(ByVal host As hh, ByVal frameRate As VideoFormatItem, ByVal size As Size, ByVal deinterlace As calneRel.DeinterlaceType, ByVal shader As Object, ByVal mediaType As Guid, ByVal pitch As Integer)
+    Public Sub New(ByVal host As RenderHost, ByVal frameRate As VideoFormatItem, ByVal size As Size, ByVal deinterlace As calneRel.DeinterlaceType, ByVal shader As Object, ByVal mediaType As Guid, ByVal pitch As Integer)
         m_Host = host
         m_FrameRate = frameRate
         m_Size = size

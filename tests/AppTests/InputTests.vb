@@ -76,7 +76,7 @@ Public Class InputTests
 
     <Fact>
     Public Sub HostDrawBlendsTextureIntoTargetWherePlaced()
-        Using host As New hh(New Size(64, 36), 25)
+        Using host As New RenderHost(New Size(64, 36), 25)
             Dim target As calneRelTexture = host.CreateColorTexture(Color.Black)
             Dim red As calneRelTexture = host.CreateColorTexture(Color.Red)
             Dim half As New SlimDX.Matrix With {.M11 = 0.5F, .M22 = 0.5F, .M33 = 1, .M44 = 1}

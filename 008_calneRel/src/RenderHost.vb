@@ -7,7 +7,7 @@ Imports SlimDX.Direct3D9
 ''' and runs the render loop that calls each input's Render once a frame and hands the Preview
 ''' and Active inputs' new frames to the main window.
 ''' </summary>
-Partial Friend Class hh
+Partial Friend Class RenderHost
     Implements IDisposable
 
     ''' <summary>

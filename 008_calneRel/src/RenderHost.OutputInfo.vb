@@ -1,6 +1,6 @@
 ' The replay part of the render host: the shader factory, the output frame rate, the audio latency
 ' and the full-range flag the replay channels and cameras use.
-Partial Friend Class hh
+Partial Friend Class RenderHost
 
     Private m_ShaderCache As ShaderCache
 
@@ -57,7 +57,7 @@ Partial Friend Class hh
     ''' <summary>
     ''' The host an input draws on (the replay preview input keeps it).
     ''' </summary>
-    Public ReadOnly Property s As hh
+    Public ReadOnly Property s As RenderHost
         Get
             Return Me
         End Get

@@ -4,7 +4,7 @@ Imports SlimDX.Direct3D9
 ''' The render host's part for inputs drawn from other inputs (the mix): render-target textures and
 ''' copies of an input, the draw levels by aspect ratio, and the adapter.
 ''' </summary>
-Partial Friend Class hh
+Partial Friend Class RenderHost
 
     ''' <summary>
     ''' A render-target texture of the output size.
