@@ -1591,7 +1591,7 @@ Friend Class ReplayChannel
         For row = 0 To source.ImageSize.Height - 1
             Dim sourcePtr As New IntPtr(source.Pointer.ToInt64() + source.Height * row)
             Dim targetPtr As New IntPtr(target.Pointer.ToInt64() + source.Height * slot + target.Height * row)
-            ap.RtlMoveMemory(targetPtr, sourcePtr, CUInt(source.Height))
+            NativeMethods.RtlMoveMemory(targetPtr, sourcePtr, CUInt(source.Height))
         Next
     End Sub
 

@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Memory copies between unmanaged buffers.
 ''' </summary>
-Friend NotInheritable Class ap
+Friend NotInheritable Class NativeMethods
 
     Public Shared Sub RtlMoveMemory(ByVal destination As IntPtr, ByVal source As IntPtr, ByVal length As UInteger)
         If length = 0 Then Return
