@@ -23,7 +23,7 @@ Friend Module AppState
     Friend Probe As AppProbe
     Friend Queue As AppQueue
     Friend Theme As ExternalController
-    Friend Renderer As fr
+    Friend Renderer As ProgramRenderer
     Friend Encoder As PanelDock
     Friend Decoder As AppDecoder
     Friend Sink As AppSink

@@ -273,7 +273,7 @@ Partial Friend Class RenderHost
     ''' AppState.Renderer for the outputs and handed to the master sinks block by block.
     ''' </summary>
     Private Sub ReadSound(ByVal channels As InputSwitcher)
-        Dim renderer As fr = AppState.Renderer
+        Dim renderer As ProgramRenderer = AppState.Renderer
         Dim buffer As bf = AppState.Buffer
         If renderer Is Nothing OrElse buffer Is Nothing Then Return
         m_Frames += 1

@@ -10,14 +10,14 @@ Friend Class SrtSession
     Implements IDisposable
 
     Private _settings As SRTSettings
-    Private _renderer As fr
+    Private _renderer As ProgramRenderer
     Private _output As SrtOutput
     Private _encoder As TSEncoder
     Private _srt As SRTSendReceive
     Private _thread As Thread
     Private _running As Boolean
 
-    Public Sub New(renderer As fr, settings As SRTSettings, output As SrtOutput)
+    Public Sub New(renderer As ProgramRenderer, settings As SRTSettings, output As SrtOutput)
         Start(renderer, settings, output)
     End Sub
 
@@ -37,7 +37,7 @@ Friend Class SrtSession
     ''' <summary>
     ''' The encoder and connection are made again with the new settings.
     ''' </summary>
-    Public Sub ChangeStreamSettings(renderer As fr, settings As SRTSettings, output As SrtOutput)
+    Public Sub ChangeStreamSettings(renderer As ProgramRenderer, settings As SRTSettings, output As SrtOutput)
         StopSession()
         Start(renderer, settings, output)
     End Sub
@@ -57,7 +57,7 @@ Friend Class SrtSession
     ''' The video is not capped: the encoder's pictures may exceed the video bandwidth, so the
     ''' connection is opened without a bandwidth limit. Encoders work in system memory.
     ''' </summary>
-    Private Sub Start(renderer As fr, settings As SRTSettings, output As SrtOutput)
+    Private Sub Start(renderer As ProgramRenderer, settings As SRTSettings, output As SrtOutput)
         _settings = settings
         _renderer = renderer
         _output = output

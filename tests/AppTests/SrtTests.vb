@@ -19,7 +19,7 @@ Public MustInherit Class ProgramOutputTests
     Public Sub New()
         SrtManager.ListenAddress = IPAddress.Loopback
         AppState.Registry = New StreamSettingsStore(_file)
-        AppState.Renderer = New fr(New Size(64, 36), 25, 48000, 2)
+        AppState.Renderer = New ProgramRenderer(New Size(64, 36), 25, 48000, 2)
         _form = New frmmain()
         AppHost.MainForm = _form
         _form.Show()

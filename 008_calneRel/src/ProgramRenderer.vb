@@ -6,7 +6,7 @@ Imports zaldeTix
 ''' format (size, frame rate, sample rate, channels). Every output slot sends the program output,
 ''' so each index gives this renderer.
 ''' </summary>
-Friend Class fr
+Friend Class ProgramRenderer
 
     Public ReadOnly Size As Size
     Public ReadOnly FrameRate As Integer
@@ -28,7 +28,7 @@ Friend Class fr
         m_Sound = New Single(sampleRate * channels - 1) {}
     End Sub
 
-    Default Public ReadOnly Property Item(index As Integer) As fr
+    Default Public ReadOnly Property Item(index As Integer) As ProgramRenderer
         Get
             If index < 0 OrElse index >= StreamSettingsStore.StreamCount Then Return Nothing
             Return Me
