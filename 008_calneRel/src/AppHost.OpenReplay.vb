@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class AppHost
     ''' </summary>
     Friend Shared Function OpenReplay(ByVal folder As String) As ReplayInput
         If AppState.Scheduler Is Nothing Then AppState.Scheduler = New ShaderSettingsXml
-        If AppState.Buffer Is Nothing Then AppState.Buffer = New bf
+        If AppState.Buffer Is Nothing Then AppState.Buffer = New ProgramAudio
         If AppState.Cache Is Nothing Then AppState.Cache = New TransitionStore
         If AppState.Encoder Is Nothing Then AppState.Encoder = New PanelDock
         If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger

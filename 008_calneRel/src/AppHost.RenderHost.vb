@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class AppHost
     Friend Shared Sub StartInputs(ByVal form As calneRel.frmmain)
         MainForm = form
         AppState.Host = New RenderHost(New Size(1920, 1080), 25)
-        AppState.Buffer = New bf()
+        AppState.Buffer = New ProgramAudio()
         AppState.Channels = New InputSwitcher(form.pInputHolder)
         AppState.Host.Start()
     End Sub

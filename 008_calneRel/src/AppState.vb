@@ -14,7 +14,7 @@ Friend Module AppState
     Friend Timer As ErrorMessageRewriter
     Friend Bridge As ShortcutManager
     Friend Dispatcher As MultiCorderStatus
-    Friend Buffer As bf
+    Friend Buffer As ProgramAudio
     Friend Cache As TransitionStore
     Friend Registry As StreamSettingsStore
     Friend Resolver As AppResolver

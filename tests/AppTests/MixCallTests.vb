@@ -10,11 +10,11 @@ Public Class MixCallTests
         End While
     End Sub
 
-    Private Shared Function Levels(ByVal left As Single, ByVal right As Single) As bf
+    Private Shared Function Levels(ByVal left As Single, ByVal right As Single) As ProgramAudio
         Dim level As New ChannelLevels
         level.Peak(0) = left
         level.Peak(1) = right
-        Dim buffer As New bf
+        Dim buffer As New ProgramAudio
         buffer.Audio.Levels = New AudioLevels With {.Channels = {level}}
         Return buffer
     End Function
@@ -59,7 +59,7 @@ Public Class MixCallTests
 
     <Fact>
     Public Sub LowVolumeAlertRaisedAfterQuietPollsAndClearedByALevelAtTheThreshold()
-        Dim saved As bf = AppState.Buffer
+        Dim saved As ProgramAudio = AppState.Buffer
         Try
             Dim alert As New LowVolumeAlert With {.ChannelIndex = 0, .Threshold = 0.1F, .NumSecondsToProcess = 3}
             AppState.Buffer = Levels(0.05F, 0.02F)
@@ -78,10 +78,10 @@ Public Class MixCallTests
 
     <Fact>
     Public Sub LowVolumeAlertKeepsItsCountOverAGapInTheLevels()
-        Dim saved As bf = AppState.Buffer
+        Dim saved As ProgramAudio = AppState.Buffer
         Try
             Dim alert As New LowVolumeAlert With {.ChannelIndex = 1, .Threshold = 0.1F, .NumSecondsToProcess = 2}
-            Dim quiet As bf = Levels(0.05F, 0.02F)
+            Dim quiet As ProgramAudio = Levels(0.05F, 0.02F)
             quiet.Audio.Levels.Channels = {New ChannelLevels, quiet.Audio.Levels.Channels(0)}
             AppState.Buffer = quiet
             Assert.False(alert.Process())

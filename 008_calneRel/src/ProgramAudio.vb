@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The type of AppState.Buffer.
 ''' </summary>
-Friend Class bf
+Friend Class ProgramAudio
 
     ''' <summary>
     ''' The audio channel new inputs' audio goes to.

@@ -1,6 +1,6 @@
 ' The replay part of AppState.Buffer: the audio output the replay players play to, and the audio
 ' engine whose mixer hands the master and bus audio to its sinks.
-Partial Friend Class bf
+Partial Friend Class ProgramAudio
 
     Friend ReadOnly a As New AudioOutput()
 
