@@ -2,7 +2,7 @@
 ' engine whose mixer hands the master and bus audio to its sinks.
 Partial Friend Class ProgramAudio
 
-    Friend ReadOnly a As New AudioOutput()
+    Friend ReadOnly AudioOutput As New AudioOutput()
 
     Friend ReadOnly Audio As New AudioEngine()
 

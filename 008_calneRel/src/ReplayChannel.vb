@@ -735,7 +735,7 @@ Friend Class ReplayChannel
         ' The audio buffer covers AppState.Host.g plus the decode buffer. Example: 8 frames of
         ' 400000 ticks add 3200000.
         _audioBufferTicks = AppState.Host.g + _bufferFrames * _recorder.FrameDurationTicks
-        _player = New cq(AppState.Buffer.a, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
+        _player = New cq(AppState.Buffer.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
         _player.a.g = False
         _player.a.p(_session.f())
         DirectCast(_player, AudioConfig).c = True
