@@ -4,8 +4,8 @@ Friend Class MixInput
     Inherits EmptyVideoSource
     Implements ITransitionSelector, ILifecycle
 
-    Private m_childATexture As nz
-    Private m_childBTexture As nz
+    Private m_childATexture As InputCopy
+    Private m_childBTexture As InputCopy
     Private m_transition As IDrawable
     Private m_matrix As New calneRel.MatrixPosition
     Private m_shader As VideoShader2 = AppState.Host.cdo.a()
@@ -183,8 +183,8 @@ Friend Class MixInput
         Dim tex As calneRel.calneRelTexture = AppState.Host.zp()
         Me._TextureHasChanged(tex, SlimDX.Direct3D9.Format.A8R8G8B8)
 
-        Me.m_childATexture = AppState.Host.zo()
-        Me.m_childBTexture = AppState.Host.zo()
+        Me.m_childATexture = AppState.Host.CreateInputCopy()
+        Me.m_childBTexture = AppState.Host.CreateInputCopy()
 
         ' This source stands in for an empty preview or output during Render.
         Me.m_blankInfo = New BlankSource(Guid.NewGuid)
@@ -209,7 +209,7 @@ Friend Class MixInput
     ''' Nothing is drawn until a texture exists.
     ''' </summary>
     Public Function RenderPreview(ByVal content As SlimDX.Direct3D9.Viewport) As SlimDX.Direct3D9.Viewport
-        Dim childA As nz = Me.m_childATexture
+        Dim childA As InputCopy = Me.m_childATexture
         Dim bt As calneRel.calneRelTexture
         If childA IsNot Nothing Then
             bt = childA.Texture
@@ -422,13 +422,13 @@ Friend Class MixInput
             ' draw.
             If topGraphicsInfo Is Nothing Then topGraphicsInfo = Me.m_blankInfo
             If bottomGraphicsInfo Is Nothing Then bottomGraphicsInfo = Me.m_blankInfo
-            Dim v As nz = Me.m_childATexture
-            Dim t As nz = Me.m_childBTexture
+            Dim v As InputCopy = Me.m_childATexture
+            Dim t As InputCopy = Me.m_childBTexture
             Dim transitionFx As IDrawable = Me.m_transition
 
             If v IsNot Nothing AndAlso t IsNot Nothing Then
-                AppState.Host.zz(calneRel.OutputType.RenderTarget, Nothing, v.a, topGraphicsInfo, Nothing, renderViewport)
-                AppState.Host.zz(calneRel.OutputType.RenderTarget, Nothing, t.a, bottomGraphicsInfo, Nothing, renderViewport)
+                AppState.Host.zz(calneRel.OutputType.RenderTarget, Nothing, v.Target, topGraphicsInfo, Nothing, renderViewport)
+                AppState.Host.zz(calneRel.OutputType.RenderTarget, Nothing, t.Target, bottomGraphicsInfo, Nothing, renderViewport)
                 ' The copies take the source's zg, so code reading them sees the same value as the
                 ' source.
                 v.zg = topGraphicsInfo.zg

@@ -16,8 +16,8 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' A copy of an input in a render target of the output size, filled by zz.
     ''' </summary>
-    Public Function zo() As nz
-        Return New nz(Me.zp())
+    Public Function CreateInputCopy() As InputCopy
+        Return New InputCopy(Me.zp())
     End Function
 
     ''' <summary>
@@ -59,20 +59,20 @@ Partial Friend Class RenderHost
 End Class
 
 ''' <summary>
-''' A copy of another input's picture in a render target (a), drawn from as an input itself.
+''' A copy of another input's picture in a render target (Target), drawn from as an input itself.
 ''' </summary>
-Friend Class nz
+Friend Class InputCopy
     Inherits CallPanelBase
 
-    Public ReadOnly a As calneRelTexture
+    Public ReadOnly Target As calneRelTexture
 
     Public Sub New(ByVal target As calneRelTexture)
-        Me.a = target
+        Me.Target = target
         Me.vTextures(0) = target
     End Sub
 
     Protected Overrides Sub DisposeEnd()
-        Me.a.Dispose()
+        Me.Target.Dispose()
         MyBase.DisposeEnd()
     End Sub
 End Class
