@@ -452,7 +452,7 @@ Friend Class MixInput
 
                 If tex IsNot Nothing AndAlso shader IsNot Nothing AndAlso tex2 IsNot Nothing AndAlso shader2 IsNot Nothing Then
                     Try
-                        AppState.Host.zx(Me.RenderTargets(0).PrimarySurface)
+                        AppState.Host.OpenTarget(Me.RenderTargets(0).PrimarySurface)
 
                         ' The transition is drawn only while fading and an effect is set.
                         ' Otherwise only the output is drawn, at full strength 255.
@@ -508,9 +508,9 @@ Friend Class MixInput
                             End If
                         End If
                     Finally
-                        ' Always runs, even when drawing throws, and closes what the zx call
+                        ' Always runs, even when drawing throws, and closes what the OpenTarget call
                         ' opened.
-                        AppState.Host.zy()
+                        AppState.Host.CloseTarget()
 
                     End Try
                 End If

@@ -79,7 +79,7 @@ Friend Class MultiViewRenderer
     Private Sub Draw()
         Dim host As RenderHost = AppState.Host
         If host Is Nothing Then Return
-        host.zx(m_Picture.PrimarySurface)
+        host.OpenTarget(m_Picture.PrimarySurface)
         Try
             Me.DrawCell(host, 0, If(m_First Is Nothing, Nothing, m_First.OutputTexture))
             Me.DrawCell(host, 1, If(m_Second Is Nothing, Nothing, m_Second.OutputTexture))
@@ -88,7 +88,7 @@ Friend Class MultiViewRenderer
                 If output IsNot Nothing AndAlso output.Source.Input IsNot Nothing Then Me.DrawCell(host, index + 2, output.Source.Input.Texture)
             Next
         Finally
-            host.zy()
+            host.CloseTarget()
         End Try
         m_Display.PresentTexture(m_Picture)
     End Sub

@@ -34,7 +34,7 @@ Partial Friend Class RenderHost
     ''' </summary>
     Public Sub zz(ByVal type As calneRel.OutputType, ByVal surface As Surface, ByVal target As calneRelTexture, ByVal input As CallPanelBase, ByVal shader As VideoShader2, ByRef viewport As Viewport)
         viewport = New Viewport(0, 0, target.Width, target.Height)
-        Me.zx(target.PrimarySurface)
+        Me.OpenTarget(target.PrimarySurface)
         Try
             m_Device.ColorFill(target.PrimarySurface, New SlimDX.Color4(Color.Black))
             Dim saved As Viewport = m_Device.Viewport
@@ -42,7 +42,7 @@ Partial Friend Class RenderHost
             If input.Texture IsNot Nothing Then Me.p(input.Texture, m_Levels(255), input.VideoShader, input.PrimaryMatrix, input.j)
             m_Device.Viewport = saved
         Finally
-            Me.zy()
+            Me.CloseTarget()
         End Try
     End Sub
 

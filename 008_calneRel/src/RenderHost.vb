@@ -120,14 +120,14 @@ Partial Friend Class RenderHost
     End Function
 
     ''' <summary>
-    ''' Opens surface as the target of the draws that follow, until zy.
+    ''' Opens surface as the target of the draws that follow, until CloseTarget.
     ''' </summary>
-    Public Sub zx(ByVal surface As Surface)
+    Public Sub OpenTarget(ByVal surface As Surface)
         Threading.Monitor.Enter(Me)
         m_Target = surface
     End Sub
 
-    Public Sub zy()
+    Public Sub CloseTarget()
         m_Target = Nothing
         Threading.Monitor.Exit(Me)
     End Sub

@@ -932,9 +932,9 @@ Friend Class ReplayChannel
     ''' <remarks></remarks>
     Public Sub RenderFrame(progress As Single)
         Try
-            ' zx is always paired with zy in Finally, including on the early return and on
+            ' OpenTarget is always paired with CloseTarget in Finally, including on the early return and on
             ' exceptions.
-            AppState.Host.zx(_outputTexture.PrimarySurface)
+            AppState.Host.OpenTarget(_outputTexture.PrimarySurface)
             Dim shader As VideoShader2
             Dim secondShader As VideoShader2 = _recorder.VideoShaders(_selectedAngles(1))
             shader = _recorder.VideoShaders(_selectedAngles(0))
@@ -982,7 +982,7 @@ Friend Class ReplayChannel
                 AppState.Host.p(sourceTexture, AppState.Host.zv()(255), shader, _matrix.Matrix, False)
             End If
         Finally
-            AppState.Host.zy()
+            AppState.Host.CloseTarget()
         End Try
     End Sub
 

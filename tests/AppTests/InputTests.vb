@@ -80,11 +80,11 @@ Public Class InputTests
             Dim target As calneRelTexture = host.CreateColorTexture(Color.Black)
             Dim red As calneRelTexture = host.CreateColorTexture(Color.Red)
             Dim half As New SlimDX.Matrix With {.M11 = 0.5F, .M22 = 0.5F, .M33 = 1, .M44 = 1}
-            host.zx(target.PrimarySurface)
+            host.OpenTarget(target.PrimarySurface)
             Try
                 host.p(red, host.zv()(128), Nothing, half, False)
             Finally
-                host.zy()
+                host.CloseTarget()
             End Try
             Using frame As Bitmap = target.ToBitmap()
                 Assert.Equal(Color.FromArgb(255, 128, 0, 0).ToArgb(), frame.GetPixel(32, 18).ToArgb())
