@@ -159,7 +159,7 @@ Partial Friend MustInherit Class CallPanelBase
     End Function
 
     ''' <summary>
-    ''' Places the input's texture when it is drawn into another picture (AppState.Host.p): the
+    ''' Places the input's texture when it is drawn into another picture (AppState.Host.DrawTexture): the
     ''' identity fills the target.
     ''' </summary>
     Public Property PrimaryMatrix As SlimDX.Matrix = New SlimDX.Matrix With {.M11 = 1, .M22 = 1, .M33 = 1, .M44 = 1}

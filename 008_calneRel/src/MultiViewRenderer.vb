@@ -104,7 +104,7 @@ Friend Class MultiViewRenderer
         Dim matrix As New SlimDX.Matrix With {.M11 = 1.0F / m_Columns, .M22 = 1.0F / rows, .M33 = 1, .M44 = 1}
         matrix.M41 = -1 + (2 * column + 1) / m_Columns
         matrix.M42 = 1 - CSng((2 * row + 1) / rows)
-        host.p(texture, 1, Nothing, matrix, False)
+        host.DrawTexture(texture, 1, Nothing, matrix, False)
     End Sub
 
     Private Sub Display_MouseClicked(ByVal sender As Object, ByVal e As MouseEventArgs) Handles m_Display.MouseClicked

@@ -138,7 +138,7 @@ Partial Friend Class RenderHost
     ''' matrix as a unit quad: M11 and M22 scale it, M41 and M42 move it, in viewport halves.
     ''' The shader and chroma key take no part over memory buffers.
     ''' </summary>
-    Public Sub p(ByVal texture As calneRelTexture, ByVal opacity As Single, ByVal shader As Object, ByVal matrix As SlimDX.Matrix, ByVal key As Boolean)
+    Public Sub DrawTexture(ByVal texture As calneRelTexture, ByVal opacity As Single, ByVal shader As Object, ByVal matrix As SlimDX.Matrix, ByVal key As Boolean)
         Dim target As Surface = m_Target
         If target Is Nothing OrElse texture Is Nothing OrElse opacity <= 0 Then Return
         Dim locked As SlimDX.DataRectangle = target.LockRectangle(LockFlags.None)

@@ -138,7 +138,7 @@ Friend Class [if]
     Public Sub c(ByVal aspect As calneRel.InputAspectRatioType)
         If m_Source Is Nothing OrElse m_Target Is Nothing Then Return
         Dim levels As Single() = AppState.Host.zw(m_Source.zh, aspect)
-        AppState.Host.p(m_Source.Texture, levels(255 - CInt(m_Opacity)), m_Source.VideoShader, m_SourceTransform, m_Source.j)
-        AppState.Host.p(m_Target.Texture, levels(CInt(m_Opacity)), m_Target.VideoShader, m_TargetTransform, m_Target.j)
+        AppState.Host.DrawTexture(m_Source.Texture, levels(255 - CInt(m_Opacity)), m_Source.VideoShader, m_SourceTransform, m_Source.j)
+        AppState.Host.DrawTexture(m_Target.Texture, levels(CInt(m_Opacity)), m_Target.VideoShader, m_TargetTransform, m_Target.j)
     End Sub
 End Class
