@@ -215,7 +215,7 @@ Friend Class MixInput
             bt = childA.Texture
             If bt IsNot Nothing Then
                 AppState.Host.Device.Viewport = Me.GetPreviewViewport(content)
-                AppState.Host.DrawTexture(bt, AppState.Host.zv()(255), Me.m_shader, Me.m_matrix.Matrix, False)
+                AppState.Host.DrawTexture(bt, AppState.Host.DrawLevels()(255), Me.m_shader, Me.m_matrix.Matrix, False)
             End If
         End If
 
@@ -471,7 +471,7 @@ Friend Class MixInput
                                         ' Attach and Detach bracket the draw so the shader is left
                                         ' as it was found.
                                         transitionFx.Attach(shader2)
-                                        AppState.Host.DrawTexture(tex2, AppState.Host.zw(bottomGraphicsInfo.zh, _AspectRatio)(leftTexture), shader2, transitionFx.GetTransform(), hasChromaKey2)
+                                        AppState.Host.DrawTexture(tex2, AppState.Host.DrawLevelsFor(bottomGraphicsInfo.zh, _AspectRatio)(leftTexture), shader2, transitionFx.GetTransform(), hasChromaKey2)
                                         transitionFx.Detach(shader2)
                                     End If
 
@@ -484,7 +484,7 @@ Friend Class MixInput
                                         ' Bind and Unbind bracket the draw in the same way for the
                                         ' preview's shader.
                                         transitionFx.Bind(shader)
-                                        AppState.Host.DrawTexture(tex, AppState.Host.zw(topGraphicsInfo.zh, _AspectRatio)(rightTexture), shader, transitionFx.GetProjection(), hasChromaKey)
+                                        AppState.Host.DrawTexture(tex, AppState.Host.DrawLevelsFor(topGraphicsInfo.zh, _AspectRatio)(rightTexture), shader, transitionFx.GetProjection(), hasChromaKey)
                                         transitionFx.Unbind(shader)
                                     End If
 
@@ -492,7 +492,7 @@ Friend Class MixInput
                                 End If
                             End If
                         Else
-                            AppState.Host.DrawTexture(tex2, AppState.Host.zw(bottomGraphicsInfo.zh, _AspectRatio)(255), shader2, mat2, hasChromaKey2)
+                            AppState.Host.DrawTexture(tex2, AppState.Host.DrawLevelsFor(bottomGraphicsInfo.zh, _AspectRatio)(255), shader2, mat2, hasChromaKey2)
                             InputFilter.GetDrawMatrix(bottomGraphicsInfo, updatedMatrix, _AspectRatio, Nothing, 255, False)
                         End If
 

@@ -22,9 +22,9 @@ Partial Friend Class RenderHost
 
     ''' <summary>
     ''' The draw levels for an input of the given aspect ratio on an output of the other: the
-    ''' pictures are placed by their matrices here, so the levels are those of zv.
+    ''' pictures are placed by their matrices here, so the levels are those of DrawLevels.
     ''' </summary>
-    Public Function zw(ByVal inputAspect As calneRel.InputAspectRatioType, ByVal outputAspect As calneRel.InputAspectRatioType) As Single()
+    Public Function DrawLevelsFor(ByVal inputAspect As calneRel.InputAspectRatioType, ByVal outputAspect As calneRel.InputAspectRatioType) As Single()
         Return m_Levels
     End Function
 

@@ -115,7 +115,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' Opacity for each of the 256 draw levels: level 255 draws at full strength, 0 not at all.
     ''' </summary>
-    Public Function zv() As Single()
+    Public Function DrawLevels() As Single()
         Return m_Levels
     End Function
 

@@ -954,7 +954,7 @@ Friend Class ReplayChannel
                     output = outputs(_selectedAngles(0))
                     If output IsNot Nothing Then
                         texture = output.e()
-                        If texture IsNot Nothing Then AppState.Host.DrawTexture(texture, AppState.Host.zv()(255), output.d(), _matrix.Matrix, False)
+                        If texture IsNot Nothing Then AppState.Host.DrawTexture(texture, AppState.Host.DrawLevels()(255), output.d(), _matrix.Matrix, False)
                     End If
                 End If
                 Return
@@ -965,7 +965,7 @@ Friend Class ReplayChannel
                 transition.Draw(progress, Nothing, _matrix.Matrix, Nothing, _matrix.Matrix)
                 If transition.IsEnabled() Then
                     transition.Attach(shader)
-                    AppState.Host.DrawTexture(sourceTexture, AppState.Host.zv()(transition.GetIndex()), shader, transition.GetTransform(), False)
+                    AppState.Host.DrawTexture(sourceTexture, AppState.Host.DrawLevels()(transition.GetIndex()), shader, transition.GetTransform(), False)
                     transition.Detach(shader)
                 End If
                 ' The second angle is drawn from the extra texture with its own shader, index and
@@ -974,12 +974,12 @@ Friend Class ReplayChannel
                     Dim extra As calneRel.calneRelTexture = _decoder.h.ExtraTextures(0)
                     If extra IsNot Nothing Then
                         transition.Bind(secondShader)
-                        AppState.Host.DrawTexture(extra, AppState.Host.zv()(transition.GetTotal()), secondShader, transition.GetProjection(), False)
+                        AppState.Host.DrawTexture(extra, AppState.Host.DrawLevels()(transition.GetTotal()), secondShader, transition.GetProjection(), False)
                         transition.Unbind(secondShader)
                     End If
                 End If
             Else
-                AppState.Host.DrawTexture(sourceTexture, AppState.Host.zv()(255), shader, _matrix.Matrix, False)
+                AppState.Host.DrawTexture(sourceTexture, AppState.Host.DrawLevels()(255), shader, _matrix.Matrix, False)
             End If
         Finally
             AppState.Host.CloseTarget()

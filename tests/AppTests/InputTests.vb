@@ -82,7 +82,7 @@ Public Class InputTests
             Dim half As New SlimDX.Matrix With {.M11 = 0.5F, .M22 = 0.5F, .M33 = 1, .M44 = 1}
             host.OpenTarget(target.PrimarySurface)
             Try
-                host.DrawTexture(red, host.zv()(128), Nothing, half, False)
+                host.DrawTexture(red, host.DrawLevels()(128), Nothing, half, False)
             Finally
                 host.CloseTarget()
             End Try
