@@ -180,7 +180,7 @@ Friend Class MixInput
     Private Sub InitializeRendering()
         Me.e(True)
         VideoShader.zn = True
-        Dim tex As calneRel.calneRelTexture = AppState.Host.zp()
+        Dim tex As calneRel.calneRelTexture = AppState.Host.CreateRenderTarget()
         Me._TextureHasChanged(tex, SlimDX.Direct3D9.Format.A8R8G8B8)
 
         Me.m_childATexture = AppState.Host.CreateInputCopy()

@@ -9,7 +9,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' A render-target texture of the output size.
     ''' </summary>
-    Public Function zp() As calneRelTexture
+    Public Function CreateRenderTarget() As calneRelTexture
         Return New calneRelTexture(m_Device, m_PresentParameters.BackBufferWidth, m_PresentParameters.BackBufferHeight, 1, Usage.RenderTarget, Format.A8R8G8B8, Pool.Default)
     End Function
 
@@ -17,7 +17,7 @@ Partial Friend Class RenderHost
     ''' A copy of an input in a render target of the output size, filled by zz.
     ''' </summary>
     Public Function CreateInputCopy() As InputCopy
-        Return New InputCopy(Me.zp())
+        Return New InputCopy(Me.CreateRenderTarget())
     End Function
 
     ''' <summary>
