@@ -427,8 +427,8 @@ Friend Class MixInput
             Dim transitionFx As IDrawable = Me.m_transition
 
             If v IsNot Nothing AndAlso t IsNot Nothing Then
-                AppState.Host.zz(calneRel.OutputType.RenderTarget, Nothing, v.Target, topGraphicsInfo, Nothing, renderViewport)
-                AppState.Host.zz(calneRel.OutputType.RenderTarget, Nothing, t.Target, bottomGraphicsInfo, Nothing, renderViewport)
+                AppState.Host.DrawInput(calneRel.OutputType.RenderTarget, Nothing, v.Target, topGraphicsInfo, Nothing, renderViewport)
+                AppState.Host.DrawInput(calneRel.OutputType.RenderTarget, Nothing, t.Target, bottomGraphicsInfo, Nothing, renderViewport)
                 ' The copies take the source's zg, so code reading them sees the same value as the
                 ' source.
                 v.zg = topGraphicsInfo.zg

@@ -14,7 +14,7 @@ Partial Friend Class RenderHost
     End Function
 
     ''' <summary>
-    ''' A copy of an input in a render target of the output size, filled by zz.
+    ''' A copy of an input in a render target of the output size, filled by DrawInput.
     ''' </summary>
     Public Function CreateInputCopy() As InputCopy
         Return New InputCopy(Me.CreateRenderTarget())
@@ -32,7 +32,7 @@ Partial Friend Class RenderHost
     ''' Draws the input's picture into the target (cleared to black first) over all of it, and
     ''' gives the viewport drawn in.
     ''' </summary>
-    Public Sub zz(ByVal type As calneRel.OutputType, ByVal surface As Surface, ByVal target As calneRelTexture, ByVal input As CallPanelBase, ByVal shader As VideoShader2, ByRef viewport As Viewport)
+    Public Sub DrawInput(ByVal type As calneRel.OutputType, ByVal surface As Surface, ByVal target As calneRelTexture, ByVal input As CallPanelBase, ByVal shader As VideoShader2, ByRef viewport As Viewport)
         viewport = New Viewport(0, 0, target.Width, target.Height)
         Me.OpenTarget(target.PrimarySurface)
         Try
