@@ -42,7 +42,7 @@ Partial Friend Class InputSwitcher
     ''' The inputs' names changed: the shortcut store and web remote see new shortcut pages.
     ''' </summary>
     Public Sub RefreshShortcuts()
-        If AppState.Host IsNot Nothing Then AppState.Host.zb.MarkChanged()
+        If AppState.Host IsNot Nothing Then AppState.Host.WebRemote.MarkChanged()
     End Sub
 
 End Class

@@ -13,7 +13,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' What the web remote is told of shortcut changes and live thumbnails.
     ''' </summary>
-    Friend zb As New WebRemoteState
+    Friend WebRemote As New WebRemoteState
 
     Private ReadOnly m_Direct3D As Direct3DEx
     Private ReadOnly m_Device As Device

@@ -69,9 +69,9 @@ Partial Friend Class ShortcutManager
     End Sub
     ' shortcut events used by app
     Protected Sub NotifyUpdate()
-        ' Does nothing until the host and its zb member exist.
-        If AppState.Host IsNot Nothing AndAlso AppState.Host.zb IsNot Nothing Then
-            AppState.Host.zb.MarkChanged()
+        ' Does nothing until the host and its WebRemote member exist.
+        If AppState.Host IsNot Nothing AndAlso AppState.Host.WebRemote IsNot Nothing Then
+            AppState.Host.WebRemote.MarkChanged()
         End If
     End Sub
 
@@ -632,7 +632,7 @@ Partial Friend Class ShortcutManager
 
             ' Live thumbnails come from the host on every request and are never cached here.
             If sc.DisplayType = ShortcutDisplay.Thumbnail Then
-                data = AppState.Host.zb.GetThumbnail(sc.ID)
+                data = AppState.Host.WebRemote.GetThumbnail(sc.ID)
 
             End If
         End If
