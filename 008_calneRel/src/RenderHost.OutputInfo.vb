@@ -7,7 +7,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' Makes the shaders inputs draw through (a()).
     ''' </summary>
-    Public ReadOnly Property cdo As ShaderCache
+    Public ReadOnly Property Shaders As ShaderCache
         Get
             If m_ShaderCache Is Nothing Then m_ShaderCache = New ShaderCache()
             Return m_ShaderCache
@@ -84,7 +84,7 @@ Partial Friend Class RenderHost
 End Class
 
 ''' <summary>
-''' Makes VideoShader2s (AppState.Host.cdo).
+''' Makes VideoShader2s (AppState.Host.Shaders).
 ''' </summary>
 Friend Class ShaderCache
     Public Function a() As VideoShader2
