@@ -17,7 +17,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' The device decoders make their textures on.
     ''' </summary>
-    Public ReadOnly Property cdh As SlimDX.Direct3D9.Device
+    Public ReadOnly Property DecoderDevice As SlimDX.Direct3D9.Device
         Get
             Return Me.Device
         End Get
