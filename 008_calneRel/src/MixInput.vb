@@ -166,7 +166,7 @@ Friend Class MixInput
             ' A duration of 0 or less, or 10000 or more, falls back to 500.
             If duration <= 0 Or duration >= 10000 Then duration = 500
 
-            Me.m_topImageOpacityRatePerFrame = BrowserLauncher.zzz(duration, AppState.Host.n)
+            Me.m_topImageOpacityRatePerFrame = BrowserLauncher.zzz(duration, AppState.Host.FrameRate)
             ' A cut uses a rate of 255, so the first rendered frame reaches 255 and swaps at once.
             ' The duration is ignored for cuts.
             If transition = calneRel.TransitionEffect.Cut Then Me.m_topImageOpacityRatePerFrame = 255

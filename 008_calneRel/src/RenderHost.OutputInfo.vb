@@ -26,7 +26,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' The output frame rate (b: frame duration in 100 ns units).
     ''' </summary>
-    Public ReadOnly Property n As VideoFormatItem
+    Public ReadOnly Property FrameRate As VideoFormatItem
         Get
             Return VideoFormatItem.FromInterval(m_FrameInterval.Ticks, False)
         End Get

@@ -786,10 +786,10 @@ Friend Class ReplayChannel
             If Not highPerformance Then AppConfig.a.HighPerformanceMode = True
             isCodec = False
             If _session.d.e = calneRel.Replay.ReplayFileFormat.VMXAVI Then isCodec = True
-            _decoder = New hzzzzzf(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.c(frameDuration, interlaced), width, AppState.Host.n, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
+            _decoder = New hzzzzzf(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.c(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
             AppConfig.a.HighPerformanceMode = highPerformance
             ' The decoder rate is speed times this factor, and SetSpeed reapplies it.
-            _rateFactor = CSng(AppState.Host.n.b * _decoder.g / frameDuration)
+            _rateFactor = CSng(AppState.Host.FrameRate.b * _decoder.g / frameDuration)
             _decoder.m = CSng(_speed * _rateFactor)
             texture = _decoder.h
             ' The output texture copies the decoded texture's size and format as a default-pool

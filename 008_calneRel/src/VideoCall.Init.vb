@@ -37,7 +37,7 @@ Partial Friend Class VideoCall
         Dim host As RenderHost = AppState.Host
         Me.m_ClientSize = New Size(host.PresentParameters.BackBufferWidth, host.PresentParameters.BackBufferHeight)
         Me._TextureHasChanged(host.CreateColorTexture(Color.Black), SlimDX.Direct3D9.Format.A8R8G8B8)
-        Me.m_VideoDecimate = New WebRTCDecimator(host.n.Duration)
+        Me.m_VideoDecimate = New WebRTCDecimator(host.FrameRate.Duration)
         Me.m_AudioRender = New DirectSoundSource
         Me.Audio = New vMixAudioEngineInputSource(AppState.Buffer.ChannelType, "Call", Me.OutputFormat.SampleRate)
         Me.Audio.SetFormat(Me.OutputFormat)
