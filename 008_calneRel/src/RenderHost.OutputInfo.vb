@@ -35,14 +35,14 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' The audio output's latency in 100 ns units: two 10 ms blocks.
     ''' </summary>
-    Public ReadOnly Property g As Integer
+    Public ReadOnly Property AudioLatency As Integer
         Get
             Return 200000
         End Get
     End Property
 
     Public Function GetAudioLatency() As Integer
-        Return Me.g
+        Return Me.AudioLatency
     End Function
 
     ''' <summary>

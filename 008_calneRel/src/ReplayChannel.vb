@@ -412,9 +412,9 @@ Friend Class ReplayChannel
 
     Private Sub WriteSilence()
         ' Zeroed blocks are written two per pass, counting 100000 ticks each, until
-        ' AppState.Host.g is covered. Example: 400000 writes 4 blocks.
+        ' AppState.Host.AudioLatency is covered. Example: 400000 writes 4 blocks.
         Dim silence(_blockSize - 1) As Byte
-        Dim limit As Integer = AppState.Host.g
+        Dim limit As Integer = AppState.Host.AudioLatency
         Dim offset As Integer = 0
         Do While offset < limit
             WriteAudio(silence)
@@ -535,7 +535,7 @@ Friend Class ReplayChannel
                             stream.Flush()
                             m_RenderState.zd()
                             ' The flushed stream is refilled with zeroed blocks covering
-                            ' AppState.Host.g before new audio arrives.
+                            ' AppState.Host.AudioLatency before new audio arrives.
                             WriteSilence()
                         End If
                         If request.c Then _decoder.k()
@@ -732,9 +732,9 @@ Friend Class ReplayChannel
     End Sub
 
     Private Sub CreatePlayer()
-        ' The audio buffer covers AppState.Host.g plus the decode buffer. Example: 8 frames of
+        ' The audio buffer covers AppState.Host.AudioLatency plus the decode buffer. Example: 8 frames of
         ' 400000 ticks add 3200000.
-        _audioBufferTicks = AppState.Host.g + _bufferFrames * _recorder.FrameDurationTicks
+        _audioBufferTicks = AppState.Host.AudioLatency + _bufferFrames * _recorder.FrameDurationTicks
         _player = New cq(AppState.Buffer.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
         _player.a.g = False
         _player.a.p(_session.f())
