@@ -48,7 +48,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' Whether pictures are drawn in full range (0-255) rather than video range.
     ''' </summary>
-    Public ReadOnly Property c As Boolean
+    Public ReadOnly Property IsFullRange As Boolean
         Get
             Return False
         End Get

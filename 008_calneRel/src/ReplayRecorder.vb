@@ -297,7 +297,7 @@ Friend Class ReplayRecorder
             If shaderNodes IsNot Nothing And shaderNodes.Count > index Then
                 AppState.Scheduler.ReadSettings(Me.m_VideoShaders(index), shaderNodes.Item(index), True)
             End If
-            If AppState.Host.c Then
+            If AppState.Host.IsFullRange Then
                 Me.m_VideoShaders(index).n = True
             Else
                 Me.m_VideoShaders(index).n = False
