@@ -323,7 +323,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' True while the output is faded to black.
     ''' </summary>
-    Friend k As Boolean
+    Friend FadedToBlack As Boolean
 
     ''' <summary>
     ''' True while the output is being recorded.

@@ -12,7 +12,7 @@ Friend Class FadeToBlackAlert
     ''' Alert state mirrors shared application state, read on every call.
     ''' </summary>
     Protected Overrides Function ProcessInternal() As Boolean
-        Return AppState.Host.k
+        Return AppState.Host.FadedToBlack
     End Function
 End Class
 

@@ -26,10 +26,10 @@ Public Class MixCallTests
         Dim f As New frmmain()
         f.Show()
         Try
-            AppState.Host.k = True
+            AppState.Host.FadedToBlack = True
             WaitFor(Function() f.tAlert.Text.Contains("FADE TO BLACK"))
             Assert.Equal("FADE TO BLACK", f.tAlert.Text)
-            AppState.Host.k = False
+            AppState.Host.FadedToBlack = False
             WaitFor(Function() f.tAlert.Text = "")
             Assert.Equal("", f.tAlert.Text)
         Finally
