@@ -66,7 +66,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' The Direct3D 9Ex device where the host has one; the memory device is a plain one.
     ''' </summary>
-    Public ReadOnly Property a As SlimDX.Direct3D9.Device
+    Public ReadOnly Property DeviceEx As SlimDX.Direct3D9.Device
         Get
             Return Nothing
         End Get

@@ -23,8 +23,8 @@ Class ReplayDisplay
         m_Control = host
 
         ' Uses a D3D9Ex target when that device exists, otherwise a plain D3D9 target.
-        If AppState.Host.a IsNot Nothing Then
-            _target = New D3D9ExRenderTarget(host, "Replay", AppState.Host.a, _size, True, SlimDX.Direct3D9.Format.X8R8G8B8)
+        If AppState.Host.DeviceEx IsNot Nothing Then
+            _target = New D3D9ExRenderTarget(host, "Replay", AppState.Host.DeviceEx, _size, True, SlimDX.Direct3D9.Format.X8R8G8B8)
         Else
             _target = New D3D9RenderTarget(host, "Replay", AppState.Host.Device, AppState.Host.cdd, _size, True)
         End If
