@@ -75,7 +75,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' The output's present parameters, for render targets on other windows.
     ''' </summary>
-    Public ReadOnly Property cdd As SlimDX.Direct3D9.PresentParameters
+    Public ReadOnly Property WindowPresentParameters As SlimDX.Direct3D9.PresentParameters
         Get
             Return Me.PresentParameters
         End Get

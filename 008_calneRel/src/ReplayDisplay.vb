@@ -26,7 +26,7 @@ Class ReplayDisplay
         If AppState.Host.DeviceEx IsNot Nothing Then
             _target = New D3D9ExRenderTarget(host, "Replay", AppState.Host.DeviceEx, _size, True, SlimDX.Direct3D9.Format.X8R8G8B8)
         Else
-            _target = New D3D9RenderTarget(host, "Replay", AppState.Host.Device, AppState.Host.cdd, _size, True)
+            _target = New D3D9RenderTarget(host, "Replay", AppState.Host.Device, AppState.Host.WindowPresentParameters, _size, True)
         End If
     End Sub
 
