@@ -57,7 +57,7 @@ Partial Friend Class RenderHost
     ''' <summary>
     ''' The host an input draws on (the replay preview input keeps it).
     ''' </summary>
-    Public ReadOnly Property s As RenderHost
+    Public ReadOnly Property Host As RenderHost
         Get
             Return Me
         End Get

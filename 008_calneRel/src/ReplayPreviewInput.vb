@@ -32,7 +32,7 @@ Class ReplayPreviewInput
         ' Set last, so GetCurrent never returns a half-built instance.
         _current = Me
 
-        edj = AppState.Host.s
+        edj = AppState.Host.Host
 
     End Sub
 
