@@ -8,7 +8,7 @@ Partial Friend Class VideoShader2
     Friend ReadOnly Settings As New Dictionary(Of String, String)
 
     ''' <summary>
-    ''' Set where the host draws in full range (AppState.Host.c).
+    ''' Set where the host draws in full range (AppState.Host.IsFullRange).
     ''' </summary>
     Friend n As Boolean
 
