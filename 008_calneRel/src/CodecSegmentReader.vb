@@ -123,7 +123,7 @@ Partial Class CodecSegmentReader
 
         SyncLock _segmentLock
 
-            Dim pb As hzzzzzo = _segmentIndex.a(pos, _previewMode)
+            Dim pb As SegmentInfo = _segmentIndex.a(pos, _previewMode)
 
             If pb IsNot Nothing Then
                 If Not pb.cim = _activeFileName Then

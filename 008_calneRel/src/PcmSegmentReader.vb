@@ -53,7 +53,7 @@ Class PcmSegmentReader
 
         SyncLock _segmentLock
 
-            Dim pa As hzzzzzo = _segmentIndex.a(pos, _previewMode)
+            Dim pa As SegmentInfo = _segmentIndex.a(pos, _previewMode)
 
             If (pa IsNot Nothing) Then
                 If (pa.cim <> _activeFileName) Then

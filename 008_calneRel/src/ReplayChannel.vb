@@ -71,7 +71,7 @@ Friend Class ReplayChannel
     Private _refreshRequested As Boolean
     Public _isEnabled As Boolean = False
 
-    Public Delegate Sub ReplayEventHandler(sender As Object, e As fzzzzzq)
+    Public Delegate Sub ReplayEventHandler(sender As Object, e As ReplayEventArgs)
 
     Public Event EventRaised As ReplayEventHandler
 
@@ -248,7 +248,7 @@ Friend Class ReplayChannel
                     clip.cid = point
                     SeekToOffset(BrowserLauncher.zi(clip.cid - _recorder.OldestSegmentTicks))
                 End If
-                Dim args As New fzzzzzq(fzzzzzr.j)
+                Dim args As New ReplayEventArgs(ReplayChange.j)
                 args.h = clip
                 [RaiseEvent](args)
             End If
@@ -267,7 +267,7 @@ Friend Class ReplayChannel
     Private Sub SetPoint(isOut As Boolean)
         Dim clip As ChannelInfo = GetSelectedClip()
         If clip IsNot Nothing Then
-            Dim args As fzzzzzq
+            Dim args As ReplayEventArgs
             ' The point is taken from _position, the last decoded frame, not from the display
             ' position.
             Dim position As Long = _position
@@ -279,7 +279,7 @@ Friend Class ReplayChannel
                 If position < 0 Then position = 0
                 clip.cid = position
             End If
-            args = New fzzzzzq(fzzzzzr.j)
+            args = New ReplayEventArgs(ReplayChange.j)
             args.h = clip
             [RaiseEvent](args)
         End If
@@ -294,7 +294,7 @@ Friend Class ReplayChannel
         If clip IsNot Nothing Then
             ' Zero is stored as -1; other values become a percentage, so 0.5 becomes 50.
             If value = 0 Then clip.c(-1) Else clip.c(CInt(value * 100))
-            Dim args As New fzzzzzq(fzzzzzr.j)
+            Dim args As New ReplayEventArgs(ReplayChange.j)
             args.h = clip
             [RaiseEvent](args)
         End If
@@ -397,7 +397,7 @@ Friend Class ReplayChannel
         End If
     End Sub
 
-    Private Sub WriteAudioBlocks(frame As gzzzzze)
+    Private Sub WriteAudioBlocks(frame As LastFrame)
         If frame IsNot Nothing AndAlso frame.Forward IsNot Nothing Then
             For Each block In frame.Forward
                 WriteAudio(block.Data)
@@ -474,7 +474,7 @@ Friend Class ReplayChannel
         If ChannelNumber >= _recorder.SlotCount Then newAngle = 0
         If _angle <> newAngle Then
             _angle = newAngle
-            [RaiseEvent](New fzzzzzq(fzzzzzr.c))
+            [RaiseEvent](New ReplayEventArgs(ReplayChange.c))
             ' While paused, changing the angle re-seeks the source (or this channel) to redraw the
             ' current frame.
             If Not _playing And syncothers Then
@@ -493,7 +493,7 @@ Friend Class ReplayChannel
 
     Private Sub RenderState_CurrentEventChanged(sender As Object, e As System.EventArgs) Handles m_RenderState.CurrentEventChanged
         Try
-            Dim args As New fzzzzzq(fzzzzzr.e)
+            Dim args As New ReplayEventArgs(ReplayChange.e)
             args.h = m_RenderState.c
             [RaiseEvent](args)
         Catch ex As Exception
@@ -506,11 +506,11 @@ Friend Class ReplayChannel
     End Sub
 
     Private Sub RenderState_Loading(sender As Object, e As System.EventArgs) Handles m_RenderState.Loading
-        RaiseStatusFlag(fzzzzzr.g, m_RenderState.a)
+        RaiseStatusFlag(ReplayChange.g, m_RenderState.a)
     End Sub
 
     Private Sub RenderState_Refresh(sender As Object, e As System.EventArgs) Handles m_RenderState.RefreshRequested
-        [RaiseEvent](New fzzzzzq(fzzzzzr.f))
+        [RaiseEvent](New ReplayEventArgs(ReplayChange.f))
     End Sub
 
     ''' <summary>
@@ -572,7 +572,7 @@ Friend Class ReplayChannel
                     ' A channel linked to this one reads its angle in the same pass as the
                     ' secondary angle.
                     If linkedFrom IsNot Nothing Then secondary = linkedFrom._angle
-                    Dim frame As gzzzzze = BuildAudioFrame(primary, secondary, _session.chj)
+                    Dim frame As LastFrame = BuildAudioFrame(primary, secondary, _session.chj)
                     If frame IsNot Nothing Then
                         ' The names cross here. frame.Count holds the primary angle and goes into
                         ' layout.Index, which TryAdvanceFrame copies into _selectedAngles(0).
@@ -582,7 +582,7 @@ Friend Class ReplayChannel
                         If m_RenderState.i() Then m_RenderState.s(frame.Time, layout)
                         If m_RenderState.x() Then layout.Enabled = True
                         m_RenderState.ze(frame, layout.OffsetX)
-                        Dim args As New fzzzzzq(fzzzzzr.d)
+                        Dim args As New ReplayEventArgs(ReplayChange.d)
                         args.i = m_RenderState.i()
                         [RaiseEvent](args)
                         _decoder.b(frame, layout, _reverse)
@@ -661,20 +661,20 @@ Friend Class ReplayChannel
     ''' Raise an event
     ''' </summary>
     ''' <remarks></remarks>
-    Protected Sub [RaiseEvent](e As fzzzzzq)
+    Protected Sub [RaiseEvent](e As ReplayEventArgs)
         RaiseEvent EventRaised(Me, e)
     End Sub
 
-    Protected Sub RaiseStatus(type As fzzzzzr)
-        RaiseEvent EventRaised(Me, New fzzzzzq(type))
+    Protected Sub RaiseStatus(type As ReplayChange)
+        RaiseEvent EventRaised(Me, New ReplayEventArgs(type))
     End Sub
 
-    Protected Sub RaiseStatusFlag(type As fzzzzzr, flag As Boolean)
-        RaiseEvent EventRaised(Me, New fzzzzzq(type, flag))
+    Protected Sub RaiseStatusFlag(type As ReplayChange, flag As Boolean)
+        RaiseEvent EventRaised(Me, New ReplayEventArgs(type, flag))
     End Sub
 
-    Protected Sub RaiseStatusValue(type As fzzzzzr, value As Integer)
-        RaiseEvent EventRaised(Me, New fzzzzzq(type, value))
+    Protected Sub RaiseStatusValue(type As ReplayChange, value As Integer)
+        RaiseEvent EventRaised(Me, New ReplayEventArgs(type, value))
     End Sub
 
     Public ReadOnly Property ActiveStreamIndex As Integer
@@ -824,7 +824,7 @@ Friend Class ReplayChannel
             If applyRenderer Then m_RenderState.zk(CSng(_speed))
             UpdatePlayerRate()
             RefreshDisplay()
-            If notify Then RaiseStatus(fzzzzzr.k)
+            If notify Then RaiseStatus(ReplayChange.k)
         End If
     End Sub
 
@@ -882,7 +882,7 @@ Friend Class ReplayChannel
                     End If
                     If layout.Opacity > 0 AndAlso layout.Opacity <> _speed Then SetSpeed(layout.Opacity, True, False)
                     If layout.Enabled AndAlso Not m_RenderState.i() AndAlso Not m_RenderState.a Then PlayIfAllowed()
-                    If layout.Visible Then RaiseStatusFlag(fzzzzzr.h, False)
+                    If layout.Visible Then RaiseStatusFlag(ReplayChange.h, False)
                     Dim audio As cq = _player
                     ' Audio runs only while playing and the stream has data in h; otherwise it is
                     ' paused.
@@ -1061,7 +1061,7 @@ Friend Class ReplayChannel
             Dim stream As AudioStream = GetAudioStream()
             If stream IsNot Nothing Then stream.d()
             SetFramesPerStep(1)
-            RaiseStatus(fzzzzzr.i)
+            RaiseStatus(ReplayChange.i)
         End If
     End Sub
 
@@ -1085,20 +1085,20 @@ Friend Class ReplayChannel
 
     Private Sub ResetRenderer(playing As Boolean)
         m_RenderState.z(playing)
-        RaiseStatus(fzzzzzr.f)
+        RaiseStatus(ReplayChange.f)
     End Sub
 
     Public Sub Pause()
         _playing = False
         Dim stream As AudioStream = GetAudioStream()
         If stream IsNot Nothing Then stream.d()
-        RaiseStatus(fzzzzzr.i)
+        RaiseStatus(ReplayChange.i)
     End Sub
 
     Public Sub StartPlayback(frames As Integer)
         SetFramesPerStep(frames)
         _playing = True
-        RaiseStatus(fzzzzzr.i)
+        RaiseStatus(ReplayChange.i)
     End Sub
 
     Public Sub PlayNormal()
@@ -1251,7 +1251,7 @@ Friend Class ReplayChannel
         _eventsText = eventsLabel
         _clipProgress = progress
         _clipName = clipLabel
-        Dim args As New fzzzzzq(fzzzzzr.b)
+        Dim args As New ReplayEventArgs(ReplayChange.b)
         args.b = _displayPosition
         args.c = progress
         args.d = remaining
@@ -1382,7 +1382,7 @@ Friend Class ReplayChannel
         End Get
     End Property
 
-    Public Sub ReleaseBuffer(index As Integer, buffer As hzzzzzo)
+    Public Sub ReleaseBuffer(index As Integer, buffer As SegmentInfo)
         ' Only readers whose current buffer b is this exact object close their segment.
         If Object.ReferenceEquals(buffer, _videoReaders(index).CurrentSegment) Then _videoReaders(index).CloseSegment()
         If Object.ReferenceEquals(buffer, _audioReaders(index).CurrentSegment) Then _audioReaders(index).CloseSegment()
@@ -1492,7 +1492,7 @@ Friend Class ReplayChannel
     ''' Read the next video frames and audio blocks for the given angles
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function BuildAudioFrame(primary As Integer, secondary As Integer, audioSource As calneRel.Replay.ReplayAudioSource) As gzzzzze
+    Public Function BuildAudioFrame(primary As Integer, secondary As Integer, audioSource As calneRel.Replay.ReplayAudioSource) As LastFrame
         Dim backward As Boolean = _reverse
         ' Both cursors are pulled up to the oldest segment together. This keeps video and audio in
         ' step and never reads material the recorder no longer holds.
@@ -1500,7 +1500,7 @@ Friend Class ReplayChannel
             _videoPosition = _recorder.OldestSegmentTicks
             _audioPosition = _recorder.OldestSegmentTicks
         End If
-        Dim frame As New gzzzzze
+        Dim frame As New LastFrame
         Dim primaryReady As Boolean = False
         Dim secondaryReady As Boolean = False
         Dim angleReady(7) As Boolean

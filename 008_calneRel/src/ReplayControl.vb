@@ -184,7 +184,7 @@ Partial Friend Class ReplayControl
     Private _isAutoPlay As Boolean
     Private _isLive As Boolean = False
     Private _playbackSpeed As Double = 1.0
-    Private _host As gzzzzzu
+    Private _host As ReplayRecorder
     Private _channelMode As ReplayChannelMode = ReplayChannelMode.AB
     Private _actionHandler1 As ActionHandler1
     Private _actionHandler2 As ActionHandler2
@@ -237,7 +237,7 @@ Partial Friend Class ReplayControl
     Private _eventsA As ChannelInfo()
     Private _eventsB As ChannelInfo()
 
-    Sub New(ByVal recorder As gzzzzzu)
+    Sub New(ByVal recorder As ReplayRecorder)
 
         ' Field initializers run right after this call and before InitializeComponent. That means
         ' _toolTip and the -1L tick values are already set when the steps below run.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' What a replay channel reports to its input (fzzzzzr).
+''' What a replay channel reports to its input.
 ''' </summary>
 Friend Enum ReplayChange
     ''' <summary>Position, progress and clip text changed (b).</summary>
@@ -35,7 +35,7 @@ Friend Enum ReplayChange
 End Enum
 
 ''' <summary>
-''' A replay channel's notification (fzzzzzq): the kind and, for Info, the display values; the
+''' A replay channel's notification: the kind and, for Info, the display values; the
 ''' channel sets them under their short names b to i.
 ''' </summary>
 Friend Class ReplayEventArgs

@@ -132,7 +132,7 @@ Friend Class SegmentIndex
 End Class
 
 ''' <summary>
-''' One segment of a slot (hzzzzzo): its data file cim in the session folder, with a video and an
+''' One segment of a slot: its data file cim in the session folder, with a video and an
 ''' audio index file beside it (b(isAudio)); cik is its start on the session clock, cij the time it
 ''' started; e is set once its files are deleted.
 ''' </summary>

@@ -8,7 +8,7 @@ Friend MustInherit Class SegmentReader
 
     Protected _segmentLock As New LockObject
     Protected _segmentIndex As SegmentIndex
-    Protected _currentSegment As hzzzzzo
+    Protected _currentSegment As SegmentInfo
     Protected _currentPosition As Int64 = 0
 
     Protected _ownedSegment As CachedSegment
@@ -69,7 +69,7 @@ Friend MustInherit Class SegmentReader
 
             x = _segmentIndex.b - 1
 
-            Dim pv As hzzzzzo
+            Dim pv As SegmentInfo
 
             Dim bt As String
 
@@ -139,7 +139,7 @@ Friend MustInherit Class SegmentReader
         End Get
     End Property
 
-    Public ReadOnly Property CurrentSegment As hzzzzzo
+    Public ReadOnly Property CurrentSegment As SegmentInfo
         Get
             Return _currentSegment
         End Get
@@ -147,7 +147,7 @@ Friend MustInherit Class SegmentReader
 
     Public Function GetTimeAt(ByVal pos As Int64) As Date
 
-        Dim pv As hzzzzzo = _segmentIndex.a(pos, False)
+        Dim pv As SegmentInfo = _segmentIndex.a(pos, False)
 
         Return GetTime(pv, pos)
 
@@ -163,7 +163,7 @@ Friend MustInherit Class SegmentReader
     ''' Positions are 100 ns ticks relative to the segment start. Example: 25,000,000 ticks past cik
     ''' adds 2500 ms. No segment gives Date.MinValue.
     ''' </summary>
-    Private Function GetTime(ByVal pv As hzzzzzo, ByVal FrameID As Int64) As Date
+    Private Function GetTime(ByVal pv As SegmentInfo, ByVal FrameID As Int64) As Date
 
         If pv IsNot Nothing Then
             FrameID -= pv.cik

@@ -297,7 +297,7 @@ Friend Class gzzzzzw
     ''' <summary>
     ''' The frame just read, with the transition offset it is drawn at.
     ''' </summary>
-    Public Sub ze(ByVal frame As gzzzzze, ByVal offset As Single)
+    Public Sub ze(ByVal frame As LastFrame, ByVal offset As Single)
         If frame IsNot Nothing Then m_LastFrameTime = frame.Time
     End Sub
 

@@ -88,7 +88,7 @@ Friend Class hzzzzzf
     ''' read where nothing is recorded takes its place too (v keeps the picture shown), so the
     ''' decoder thread waits once the places are full instead of reading on.
     ''' </summary>
-    Public Sub b(ByVal frame As gzzzzze, ByVal layout As OverlayLayout, ByVal reverse As Boolean)
+    Public Sub b(ByVal frame As LastFrame, ByVal layout As OverlayLayout, ByVal reverse As Boolean)
         If frame Is Nothing Then Return
         Dim queued As New QueuedFrame With {.Layout = layout, .Time = frame.Time}
         queued.Primary = Me.ToPixels(frame.Current)
