@@ -31,7 +31,7 @@ Friend Class ReplayChannel
     Private _activeStreamIndex As Integer = 0
     Private _decoder As hzzzzzf
     Private _rateFactor As Single
-    Private WithEvents m_RenderState As gzzzzzw
+    Private WithEvents m_RenderState As ReplayPlayState
     Private _bufferFrames As Integer
 
     Private _speed As Double = 1
@@ -84,7 +84,7 @@ Friend Class ReplayChannel
         CreateReaders()
         CreateDecoder()
         CreatePlayer()
-        m_RenderState = New gzzzzzw(_recorder, Me)
+        m_RenderState = New ReplayPlayState(_recorder, Me)
         UpdateRendererBuffer()
     End Sub
 
@@ -432,7 +432,7 @@ Friend Class ReplayChannel
         If m_RenderState IsNot Nothing Then m_RenderState.d()
     End Sub
 
-    Public ReadOnly Property ActiveRenderer As gzzzzzw
+    Public ReadOnly Property ActiveRenderer As ReplayPlayState
         Get
             Return m_RenderState
         End Get
@@ -523,14 +523,14 @@ Friend Class ReplayChannel
         ' spin.
         Try
             If _recorder IsNot Nothing Then
-                Dim renderState As gzzzzzw = m_RenderState
-                Dim request As gzzzzzv = renderState.e()
+                Dim renderState As ReplayPlayState = m_RenderState
+                Dim request As SeekRequest = renderState.e()
                 Dim stream As cu = CType(GetAudioStream(), cu)
                 If request IsNot Nothing Then
                     ' Flushing and refilling with silence happen only when no decoded frames were
                     ' still owed.
                     If _framesToDecode <= 0 Then
-                        If request.b Then
+                        If request.FlushAudio Then
                             CType(stream, AudioStream).d()
                             stream.Flush()
                             m_RenderState.zd()
@@ -538,7 +538,7 @@ Friend Class ReplayChannel
                             ' AppState.Host.AudioLatency before new audio arrives.
                             WriteSilence()
                         End If
-                        If request.c Then _decoder.k()
+                        If request.FlushFrames Then _decoder.k()
                     End If
                     ' After a request, five more passes stay in the fast path before the loop
                     ' counts as idle.
@@ -548,7 +548,7 @@ Friend Class ReplayChannel
                     ' for example, l = 3 gives 5.
                     If _playing And _speed > 0 Then
                         _framesToDecode = 0
-                    ElseIf request.c Then
+                    ElseIf request.FlushFrames Then
                         _framesToDecode = 1
                     Else
                         _framesToDecode = _decoder.l + 1 + 1

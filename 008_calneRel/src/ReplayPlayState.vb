@@ -5,7 +5,7 @@
 ''' each out point, repeats, loops, and reports the end (x). Events: CurrentEventChanged when
 ''' another event starts, Loading, RefreshRequested when playing the events ends.
 ''' </summary>
-Friend Class gzzzzzw
+Friend Class ReplayPlayState
 
     Public Event CurrentEventChanged As EventHandler
     Public Event Loading As EventHandler
@@ -13,7 +13,7 @@ Friend Class gzzzzzw
 
     Private ReadOnly m_Recorder As ReplayRecorder
     Private ReadOnly m_Channel As ReplayChannel
-    Private ReadOnly m_Requests As New Queue(Of gzzzzzv)
+    Private ReadOnly m_Requests As New Queue(Of SeekRequest)
     Private ReadOnly m_Lock As New LockObject
 
     Private m_Position As Long
@@ -92,7 +92,7 @@ Friend Class gzzzzzw
             If angle >= 0 Then m_PendingAngle = angle
             If speed > 0 Then m_PendingSpeed = speed
             If Not keepLive AndAlso m_Channel(0) Then m_LeaveLive = True
-            m_Requests.Enqueue(New gzzzzzv With {.a = position, .b = flushAudio, .c = flushFrames})
+            m_Requests.Enqueue(New SeekRequest With {.Position = position, .FlushAudio = flushAudio, .FlushFrames = flushFrames})
         End SyncLock
     End Sub
 
@@ -100,18 +100,18 @@ Friend Class gzzzzzw
     ''' The next request, its position already given to the channel's read cursors; Nothing while
     ''' there is none or the state is paused.
     ''' </summary>
-    Public Function e() As gzzzzzv
+    Public Function e() As SeekRequest
         SyncLock m_Lock
             If m_Paused OrElse m_Requests.Count = 0 Then Return Nothing
-            Dim request As gzzzzzv = m_Requests.Dequeue()
+            Dim request As SeekRequest = m_Requests.Dequeue()
             ' Requests that follow at once replace this one: only the last position is read.
             While m_Requests.Count > 0
-                Dim later As gzzzzzv = m_Requests.Dequeue()
-                later.b = later.b Or request.b
-                later.c = later.c Or request.c
+                Dim later As SeekRequest = m_Requests.Dequeue()
+                later.FlushAudio = later.FlushAudio Or request.FlushAudio
+                later.FlushFrames = later.FlushFrames Or request.FlushFrames
                 request = later
             End While
-            m_Channel.SetPositionFloor(request.a)
+            m_Channel.SetPositionFloor(request.Position)
             Return request
         End SyncLock
     End Function
@@ -377,7 +377,7 @@ Friend Class gzzzzzw
             m_Angle = angle
             If speed > 0 Then m_Speed = speed
             m_Finished = False
-            m_Requests.Enqueue(New gzzzzzv With {.a = playable(0).InPoint, .b = True, .c = True})
+            m_Requests.Enqueue(New SeekRequest With {.Position = playable(0).InPoint, .FlushAudio = True, .FlushFrames = True})
             m_Position = playable(0).InPoint
             m_Playing = True
             m_PendingAngle = If(playable(0).Camera >= 0 OrElse playable(0).Cameras.Any(Function(x) x), playable(0).a(), angle)
@@ -402,10 +402,10 @@ Friend Class gzzzzzw
 End Class
 
 ''' <summary>
-''' A seek request (gzzzzzv): position a, flush the audio (b) and the decoded frames (c).
+''' A seek request: the position, and whether to flush the audio and the decoded frames.
 ''' </summary>
-Friend Class gzzzzzv
-    Public a As Long
-    Public b As Boolean
-    Public c As Boolean
+Friend Class SeekRequest
+    Public Position As Long
+    Public FlushAudio As Boolean
+    Public FlushFrames As Boolean
 End Class
