@@ -186,12 +186,12 @@ Friend MustInherit Class CameraStream
             Dim offset As Long = m_Data.Position
             m_Data.Write(data, 0, data.Length)
             m_Data.Flush()
-            Dim entry As New gzzzzzi With {.a = time, .b = offset, .c = data.Length}
+            Dim entry As New IndexEntry With {.Timestamp = time, .Offset = offset, .Length = data.Length}
             Dim indexFile As FileStream = If(isAudio, m_AudioIndexFile, m_VideoIndexFile)
-            Dim bytes(gzzzzzi.Size - 1) As Byte
-            BitConverter.GetBytes(entry.a).CopyTo(bytes, 0)
-            BitConverter.GetBytes(entry.b).CopyTo(bytes, 8)
-            BitConverter.GetBytes(entry.c).CopyTo(bytes, 16)
+            Dim bytes(IndexEntry.Size - 1) As Byte
+            BitConverter.GetBytes(entry.Timestamp).CopyTo(bytes, 0)
+            BitConverter.GetBytes(entry.Offset).CopyTo(bytes, 8)
+            BitConverter.GetBytes(entry.Length).CopyTo(bytes, 16)
             indexFile.Write(bytes, 0, bytes.Length)
             indexFile.Flush()
             If isAudio Then

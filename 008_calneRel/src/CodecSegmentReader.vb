@@ -196,24 +196,24 @@ Partial Class CodecSegmentReader
 
             If Not EnsurePosition(pos) Then Return 0
 
-            If _activeSegment.c(_activeIndex).a <> pos AndAlso Not LoadPosition(pos) Then Return 0
+            If _activeSegment.c(_activeIndex).Timestamp <> pos AndAlso Not LoadPosition(pos) Then Return 0
 
             If _activeSegment Is Nothing Then Return 0
 
             Dim rw As Int32 = _activeIndex
 
-            Dim entries As gzzzzzi() = _activeSegment.c
+            Dim entries As IndexEntry() = _activeSegment.c
             Dim ali As Int32 = 0
-            Dim sc As gzzzzzi = entries(rw)
-            _currentPosition = sc.a
-            _stream.Position() = sc.b
-            Dim rb As Int32 = _stream.Read(_buffer, 0, sc.c)
-            If rb <> sc.c Then
-                Logger.WriteLine("LengthMismatch", rb & "," & sc.c)
+            Dim sc As IndexEntry = entries(rw)
+            _currentPosition = sc.Timestamp
+            _stream.Position() = sc.Offset
+            Dim rb As Int32 = _stream.Read(_buffer, 0, sc.Length)
+            If rb <> sc.Length Then
+                Logger.WriteLine("LengthMismatch", rb & "," & sc.Length)
                 Return 0
             End If
 
-            ali += sc.c
+            ali += sc.Length
             rw += 1
             sc = entries(rw)
 

@@ -138,27 +138,27 @@ Class PcmSegmentReader
 
             If Not EnsurePosition(pos) Then Return 0
 
-            If _activeSegment.c(_activeIndex).a <> pos AndAlso Not LoadPosition(pos) Then Return 0
+            If _activeSegment.c(_activeIndex).Timestamp <> pos AndAlso Not LoadPosition(pos) Then Return 0
 
             If _activeSegment Is Nothing Then Return 0
 
             Dim rw As Int32 = _activeIndex
 
-            Dim entries As gzzzzzi() = _activeSegment.c
+            Dim entries As IndexEntry() = _activeSegment.c
             Dim ali As Int32 = 0
-            Dim sc As gzzzzzi = entries(rw)
+            Dim sc As IndexEntry = entries(rw)
 
-            _currentPosition = sc.a
+            _currentPosition = sc.Timestamp
 
-            Do Until sc.a <> _currentPosition
-                _stream.Position() = sc.b
-                Dim rb As Int32 = _stream.Read(_buffer, ali, sc.c)
+            Do Until sc.Timestamp <> _currentPosition
+                _stream.Position() = sc.Offset
+                Dim rb As Int32 = _stream.Read(_buffer, ali, sc.Length)
                 ' A short read is only logged. The offset still advances by the recorded length,
                 ' so later entries land where they belong.
-                If rb <> sc.c Then
-                    Logger.WriteLine("LengthMismatch", rb & "," & sc.c)
+                If rb <> sc.Length Then
+                    Logger.WriteLine("LengthMismatch", rb & "," & sc.Length)
                 End If
-                ali += sc.c
+                ali += sc.Length
                 rw += 1
                 sc = entries(rw)
             Loop
@@ -167,8 +167,8 @@ Class PcmSegmentReader
                 rw = _activeIndex - 1
                 If rw > 0 Then
                     sc = entries(rw)
-                    Dim cat As Int64 = sc.a
-                    While sc.a = cat
+                    Dim cat As Int64 = sc.Timestamp
+                    While sc.Timestamp = cat
                         rw -= 1
                         ' Reaching index 0 stops the walk there, even if index 0 is part of the
                         ' group.

@@ -106,14 +106,14 @@ Friend Class ReplayExporter
             Dim index As CachedSegment = m_Recorder.TempFiles.a(segment.b(isAudio), isAudio, False)
             Try
                 Using data As New FileStream(segment.c(), FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete)
-                    Dim entries As gzzzzzi() = index.c
+                    Dim entries As IndexEntry() = index.c
                     For i As Integer = 0 To index.d - 1
-                        Dim entry As gzzzzzi = entries(i)
-                        If entry.a < inPoint OrElse entry.a > outPoint Then Continue For
-                        Dim bytes(entry.c - 1) As Byte
-                        data.Position = entry.b
+                        Dim entry As IndexEntry = entries(i)
+                        If entry.Timestamp < inPoint OrElse entry.Timestamp > outPoint Then Continue For
+                        Dim bytes(entry.Length - 1) As Byte
+                        data.Position = entry.Offset
                         data.Read(bytes, 0, bytes.Length)
-                        target.Add(New KeyValuePair(Of Long, Byte())(entry.a, bytes))
+                        target.Add(New KeyValuePair(Of Long, Byte())(entry.Timestamp, bytes))
                     Next
                 End Using
             Finally

@@ -160,13 +160,13 @@ Friend Class SegmentInfo
 End Class
 
 ''' <summary>
-''' One index entry (gzzzzzi): a frame or audio block at timestamp a, stored at offset b of the
-''' data file, c bytes long.
+''' One index entry: a frame or audio block at Timestamp, stored at Offset of the data file,
+''' Length bytes long.
 ''' </summary>
-Friend Structure gzzzzzi
-    Public a As Long
-    Public b As Long
-    Public c As Integer
+Friend Structure IndexEntry
+    Public Timestamp As Long
+    Public Offset As Long
+    Public Length As Integer
 
     Friend Const Size As Integer = 20
 End Structure
@@ -178,7 +178,7 @@ End Structure
 ''' </summary>
 Friend Class CachedSegment
 
-    Private m_Entries As gzzzzzi() = New gzzzzzi(63) {}
+    Private m_Entries As IndexEntry() = New IndexEntry(63) {}
     Private m_Count As Integer
     Friend ReadOnly FilePath As String
     Friend References As Integer
@@ -187,7 +187,7 @@ Friend Class CachedSegment
         Me.FilePath = filePath
     End Sub
 
-    Public ReadOnly Property c As gzzzzzi()
+    Public ReadOnly Property c As IndexEntry()
         Get
             Return m_Entries
         End Get
@@ -205,10 +205,10 @@ Friend Class CachedSegment
     ''' </summary>
     Public ReadOnly Property Length As Long
         Get
-            Dim entries As gzzzzzi() = m_Entries
+            Dim entries As IndexEntry() = m_Entries
             Dim count As Integer = m_Count
             If count = 0 Then Return 0
-            Return entries(count - 1).a
+            Return entries(count - 1).Timestamp
         End Get
     End Property
 
@@ -218,26 +218,26 @@ Friend Class CachedSegment
     ''' the last.
     ''' </summary>
     Public Function b(ByVal pos As Long) As Integer
-        Dim entries As gzzzzzi() = m_Entries
+        Dim entries As IndexEntry() = m_Entries
         Dim count As Integer = m_Count
-        If count = 0 OrElse pos < entries(0).a OrElse pos > entries(count - 1).a Then Return -1
+        If count = 0 OrElse pos < entries(0).Timestamp OrElse pos > entries(count - 1).Timestamp Then Return -1
         Dim low As Integer = 0
         Dim high As Integer = count - 1
         While low < high
             Dim middle As Integer = (low + high + 1) \ 2
-            If entries(middle).a <= pos Then low = middle Else high = middle - 1
+            If entries(middle).Timestamp <= pos Then low = middle Else high = middle - 1
         End While
-        Dim ts As Long = entries(low).a
-        While low > 0 AndAlso entries(low - 1).a = ts
+        Dim ts As Long = entries(low).Timestamp
+        While low > 0 AndAlso entries(low - 1).Timestamp = ts
             low -= 1
         End While
         Return low
     End Function
 
-    Friend Sub Append(ByVal entry As gzzzzzi)
+    Friend Sub Append(ByVal entry As IndexEntry)
         SyncLock Me
             If m_Count + 1 >= m_Entries.Length Then
-                Dim larger As gzzzzzi() = New gzzzzzi(m_Entries.Length * 2 - 1) {}
+                Dim larger As IndexEntry() = New IndexEntry(m_Entries.Length * 2 - 1) {}
                 Array.Copy(m_Entries, larger, m_Count)
                 m_Entries = larger
             End If
@@ -251,8 +251,8 @@ Friend Class CachedSegment
         If File.Exists(filePath) Then
             Using stream As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete)
                 Using reader As New BinaryReader(stream)
-                    While stream.Length - stream.Position >= gzzzzzi.Size
-                        result.Append(New gzzzzzi With {.a = reader.ReadInt64(), .b = reader.ReadInt64(), .c = reader.ReadInt32()})
+                    While stream.Length - stream.Position >= IndexEntry.Size
+                        result.Append(New IndexEntry With {.Timestamp = reader.ReadInt64(), .Offset = reader.ReadInt64(), .Length = reader.ReadInt32()})
                     End While
                 End Using
             End Using

@@ -103,16 +103,16 @@ Public Class AudioTests
             Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
             Dim segment As SegmentInfo = session(session.GetAudioSlot()).d(0)
             Dim index As CachedSegment = CachedSegment.Load(segment.b(True))
-            Dim blocks As gzzzzzi() = index.c.Take(index.d).ToArray()
+            Dim blocks As IndexEntry() = index.c.Take(index.d).ToArray()
             Assert.True(blocks.Length >= 100, "blocks: " & blocks.Length)
             Dim data As Byte() = File.ReadAllBytes(segment.c())
             Dim peaks As Single() = blocks.Select(Function(b)
-                                                      Dim samples(b.c \ 4 - 1) As Single
-                                                      System.Buffer.BlockCopy(data, CInt(b.b), samples, 0, b.c)
+                                                      Dim samples(b.Length \ 4 - 1) As Single
+                                                      System.Buffer.BlockCopy(data, CInt(b.Offset), samples, 0, b.Length)
                                                       Return Peak(samples)
                                                   End Function).ToArray()
             ' 10 ms blocks of 48 kHz stereo floats.
-            Assert.All(blocks, Sub(b) Assert.Equal(480 * 2 * 4, b.c))
+            Assert.All(blocks, Sub(b) Assert.Equal(480 * 2 * 4, b.Length))
             Assert.True(peaks.Count(Function(p) p > 0.49F AndAlso p < 0.51F) > blocks.Length \ 2, String.Join(" ", peaks))
             AppState.Channels.RemoveInput(input)
         End Using

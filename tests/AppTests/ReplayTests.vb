@@ -73,7 +73,7 @@ Public Class ReplayTests
             Assert.True(frames.d >= 10, "frames recorded: " & frames.d)
             Dim clips As ChannelInfo() = session.Events.GetAll(0)
             Assert.Single(clips)
-            Assert.True(clips(0).InPoint >= frames.c(0).a AndAlso clips(0).OutPoint > clips(0).InPoint, clips(0).InPoint & "-" & clips(0).OutPoint)
+            Assert.True(clips(0).InPoint >= frames.c(0).Timestamp AndAlso clips(0).OutPoint > clips(0).InPoint, clips(0).InPoint & "-" & clips(0).OutPoint)
         Finally
             f.Close()
         End Try
