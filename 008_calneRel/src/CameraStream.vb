@@ -218,7 +218,7 @@ Friend MustInherit Class CameraStream
         For y As Integer = 0 To height - 1
             Marshal.Copy(IntPtr.Add(frame.Pointer, y * m_Pitch), row, 0, Math.Min(m_Pitch, width * 4))
             For x As Integer = 0 To width - 2 Step 2
-                hzzzzze.ToUYVY(row, x * 4, uyvy, (y * width + x) * 2)
+                CodecHelpers.ToUYVY(row, x * 4, uyvy, (y * width + x) * 2)
             Next
         Next
         Dim handle As GCHandle = GCHandle.Alloc(uyvy, GCHandleType.Pinned)

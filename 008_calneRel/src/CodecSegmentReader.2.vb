@@ -6,7 +6,7 @@ Partial Class CodecSegmentReader
     ''' for its composite frame).
     ''' </summary>
     Public Function a(ByVal size As Size) As FrameInfo
-        Return hzzzzze.NewFrame(size)
+        Return CodecHelpers.NewFrame(size)
     End Function
 
 End Class

@@ -42,7 +42,7 @@ Partial Class CodecSegmentReader
 
             Dim ss As Size = Channel.Session.d.cht
 
-            _codec = hzzzzze.c(ss, segid)
+            _codec = CodecHelpers.CreateCodec(ss, segid)
 
             _frame = a(ss)
 

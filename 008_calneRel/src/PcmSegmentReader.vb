@@ -197,7 +197,7 @@ Class PcmSegmentReader
             sample.Timestamp = _currentPosition
 
             ' Index carries the byte count, not a position.
-            sample.Data = hzzzzze.b(_buffer, bytes)
+            sample.Data = CodecHelpers.CopyFirst(_buffer, bytes)
 
             sample.Index = bytes
             sample.Stride = 16

@@ -1348,7 +1348,7 @@ Friend Class ReplayChannel
             codecReader = DirectCast(_syncVideoReader, CodecSegmentReader)
             ' The composite frame's memory is released with FreeHGlobal in DisposeInternal.
             _compositeFrame = codecReader.a(_session.d.cht)
-            hzzzzze.e(_compositeFrame.Pointer, _compositeFrame.Width)
+            CodecHelpers.FillBlack(_compositeFrame.Pointer, _compositeFrame.Width)
         Else
             _syncVideoReader = New PcmSegmentReader(_recorder, _session(0), _session.d.b, False, 0, previousRGB)
             _syncAudioReader = New PcmSegmentReader(_recorder, _session(0), 100000, True, 0, IntPtr.Zero)

@@ -161,8 +161,8 @@ Friend Class hzzzzzf
                 Dim s As Integer = x * 2
                 Dim u As Integer = row(s) - 128
                 Dim v As Integer = row(s + 2) - 128
-                hzzzzze.PutPixel(pixels, d + x * 4, row(s + 1), u, v)
-                hzzzzze.PutPixel(pixels, d + x * 4 + 4, row(s + 3), u, v)
+                CodecHelpers.PutPixel(pixels, d + x * 4, row(s + 1), u, v)
+                CodecHelpers.PutPixel(pixels, d + x * 4 + 4, row(s + 3), u, v)
             Next
         Next
         Return pixels

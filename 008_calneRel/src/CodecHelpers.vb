@@ -3,19 +3,19 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Helpers of the replay readers and writers around the codec (qzzzzzo) and UYVY pictures.
 ''' </summary>
-Friend NotInheritable Class hzzzzze
+Friend NotInheritable Class CodecHelpers
 
     ''' <summary>
     ''' A codec for pictures of the size; segid (the reader's frame step) is not needed by it.
     ''' </summary>
-    Public Shared Function c(ByVal size As Size, ByVal segid As Integer) As IntPtr
+    Public Shared Function CreateCodec(ByVal size As Size, ByVal segid As Integer) As IntPtr
         Return qzzzzzo.CodecCreate(size.Width, size.Height)
     End Function
 
     ''' <summary>
     ''' The first count bytes of buffer as a new array.
     ''' </summary>
-    Public Shared Function b(ByVal buffer As Byte(), ByVal count As Integer) As Byte()
+    Public Shared Function CopyFirst(ByVal buffer As Byte(), ByVal count As Integer) As Byte()
         Dim result(count - 1) As Byte
         System.Buffer.BlockCopy(buffer, 0, result, 0, count)
         Return result
@@ -24,7 +24,7 @@ Friend NotInheritable Class hzzzzze
     ''' <summary>
     ''' Fills count bytes at pointer with black UYVY (U and V 128, Y 16).
     ''' </summary>
-    Public Shared Sub e(ByVal pointer As IntPtr, ByVal count As Integer)
+    Public Shared Sub FillBlack(ByVal pointer As IntPtr, ByVal count As Integer)
         If pointer = IntPtr.Zero OrElse count <= 0 Then Return
         Dim black(count - 1) As Byte
         For i As Integer = 0 To count - 1
@@ -44,7 +44,7 @@ Friend NotInheritable Class hzzzzze
         frame.ClipRect = frame.ActiveRect
         frame.FieldOrder = calneRel.FieldOrder.Progressive
         frame.Pointer = Marshal.AllocHGlobal(frame.Width)
-        e(frame.Pointer, frame.Width)
+        FillBlack(frame.Pointer, frame.Width)
         Return frame
     End Function
 
