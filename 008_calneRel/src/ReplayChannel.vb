@@ -728,7 +728,7 @@ Friend Class ReplayChannel
         ' The interval is clamped to 100..2000 ms, so 50 becomes 100.
         If interval < 100 Then interval = 100 'don't go below 100ms
         If interval > 2000 Then interval = 2000
-        m_RenderState.g(hzzzzzc.a(_session.chp), BrowserLauncher.zh(interval), _session.ad)
+        m_RenderState.g(TransitionNames.ToEffect(_session.chp), BrowserLauncher.zh(interval), _session.ad)
     End Sub
 
     Private Sub CreatePlayer()
