@@ -9,7 +9,7 @@ Friend Class ReplayChannel
 
     Const MaxDecodeCacheVideoFrames As Integer = 5
 
-    Private WithEvents m_VideoThread As mzzzzzx
+    Private WithEvents m_VideoThread As LoopingWorker
     Private _videoReaders(8) As SegmentReader
     Private _audioReaders(8) As SegmentReader
     Private _syncVideoReader As SegmentReader
@@ -387,7 +387,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub StartThread()
-        If m_VideoThread Is Nothing Then m_VideoThread = New mzzzzzx(AddressOf DecoderThread)
+        If m_VideoThread Is Nothing Then m_VideoThread = New LoopingWorker(AddressOf DecoderThread)
     End Sub
 
     Public Sub StopThread()
@@ -501,7 +501,7 @@ Friend Class ReplayChannel
         End Try
     End Sub
 
-    Private Sub VideoThread_ThreadException(sender As Object, e As ThreadExceptionEventArgs) Handles m_VideoThread.a
+    Private Sub VideoThread_ThreadException(sender As Object, e As ThreadExceptionEventArgs) Handles m_VideoThread.ExceptionThrown
         Logger.WriteLine("Replay.Decoder", e.Exception.ToString)
     End Sub
 

@@ -2,14 +2,14 @@ Imports System.Threading
 
 ''' <summary>
 ''' A worker thread that calls its delegate over and over until disposed (the replay decoder loop).
-''' An exception from the delegate is reported through event a and the loop goes on.
+''' An exception from the delegate is reported through ExceptionThrown and the loop goes on.
 ''' </summary>
-Friend Class mzzzzzx
+Friend Class LoopingWorker
     Implements IDisposable
 
     Public Delegate Sub ExceptionHandler(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
 
-    Public Event a As ExceptionHandler
+    Public Event ExceptionThrown As ExceptionHandler
 
     Private ReadOnly m_Work As ThreadStart
     Private ReadOnly m_Thread As Thread
@@ -26,7 +26,7 @@ Friend Class mzzzzzx
             Try
                 m_Work.Invoke()
             Catch ex As Exception
-                RaiseEvent a(Me, New ThreadExceptionEventArgs(ex))
+                RaiseEvent ExceptionThrown(Me, New ThreadExceptionEventArgs(ex))
                 Thread.Sleep(100)
             End Try
         End While
