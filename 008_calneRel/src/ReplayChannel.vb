@@ -29,7 +29,7 @@ Friend Class ReplayChannel
     Private _syncAngle As Integer = 0
     Private _framesPerStep As Integer = 1
     Private _activeStreamIndex As Integer = 0
-    Private _decoder As hzzzzzf
+    Private _decoder As DecodedFrameQueue
     Private _rateFactor As Single
     Private WithEvents m_RenderState As ReplayPlayState
     Private _bufferFrames As Integer
@@ -456,7 +456,7 @@ Friend Class ReplayChannel
         End Get
     End Property
 
-    Public ReadOnly Property Decoder As hzzzzzf
+    Public ReadOnly Property Decoder As DecodedFrameQueue
         Get
             Return _decoder
         End Get
@@ -538,7 +538,7 @@ Friend Class ReplayChannel
                             ' AppState.Host.AudioLatency before new audio arrives.
                             WriteSilence()
                         End If
-                        If request.FlushFrames Then _decoder.k()
+                        If request.FlushFrames Then _decoder.Clear()
                     End If
                     ' After a request, five more passes stay in the fast path before the loop
                     ' counts as idle.
@@ -551,18 +551,18 @@ Friend Class ReplayChannel
                     ElseIf request.FlushFrames Then
                         _framesToDecode = 1
                     Else
-                        _framesToDecode = _decoder.l + 1 + 1
+                        _framesToDecode = _decoder.Count + 1 + 1
                     End If
                 ElseIf _idleCount > 0 Then
                     _idleCount -= 1
                     ' While idle with frames still held by the decoder, the pass sleeps 10 ms and
                     ' skips reading.
-                    If _decoder.l > 0 Then
+                    If _decoder.Count > 0 Then
                         Thread.Sleep(10)
                         Return
                     End If
                 End If
-                If _decoder.j > 0 Then
+                If _decoder.FreeCount > 0 Then
                     Dim linkedFrom As ReplayChannel = _linkedFrom
                     Dim layout As OverlayLayout = renderState.b()
                     ' A negative Flags value leaves the angle unchanged.
@@ -585,7 +585,7 @@ Friend Class ReplayChannel
                         Dim args As New ReplayEventArgs(ReplayChange.d)
                         args.i = m_RenderState.i()
                         [RaiseEvent](args)
-                        _decoder.b(frame, layout, _reverse)
+                        _decoder.Enqueue(frame, layout, _reverse)
                         ' In data mode, audio comes from the loaded data stream instead of the
                         ' recording. On entry the stream is flushed once and the rate is forced to
                         ' 1.
@@ -786,12 +786,12 @@ Friend Class ReplayChannel
             If Not highPerformance Then AppConfig.a.HighPerformanceMode = True
             isCodec = False
             If _session.d.e = calneRel.Replay.ReplayFileFormat.VMXAVI Then isCodec = True
-            _decoder = New hzzzzzf(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.c(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
+            _decoder = New DecodedFrameQueue(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.c(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
             AppConfig.a.HighPerformanceMode = highPerformance
             ' The decoder rate is speed times this factor, and SetSpeed reapplies it.
-            _rateFactor = CSng(AppState.Host.FrameRate.b * _decoder.g / frameDuration)
-            _decoder.m = CSng(_speed * _rateFactor)
-            texture = _decoder.h
+            _rateFactor = CSng(AppState.Host.FrameRate.b * _decoder.OutputFramesPerFrame / frameDuration)
+            _decoder.Rate = CSng(_speed * _rateFactor)
+            texture = _decoder.Texture
             ' The output texture copies the decoded texture's size and format as a default-pool
             ' render target.
             _outputTexture = New calneRel.calneRelTexture(AppState.Host.Device, texture.Width, texture.Height, 1, SlimDX.Direct3D9.Usage.RenderTarget, texture.Format, SlimDX.Direct3D9.Pool.Default)
@@ -820,7 +820,7 @@ Friend Class ReplayChannel
             If newSpeed <> 1 Then SetFramesPerStep(1)
             _speed = newSpeed
             ' _decoder is Nothing only before CreateDecoder runs.
-            If _decoder IsNot Nothing Then _decoder.m = CSng(_speed * _rateFactor)
+            If _decoder IsNot Nothing Then _decoder.Rate = CSng(_speed * _rateFactor)
             If applyRenderer Then m_RenderState.zk(CSng(_speed))
             UpdatePlayerRate()
             RefreshDisplay()
@@ -864,13 +864,13 @@ Friend Class ReplayChannel
             RenderFrame(0)
             Return False
         End If
-        Dim frameDecoder As hzzzzzf = _decoder
-        If frameDecoder.f() Then
+        Dim frameDecoder As DecodedFrameQueue = _decoder
+        If frameDecoder.CanDraw() Then
             ' Decoding happens only while frames are owed or playback is running.
             If _recorder IsNot Nothing AndAlso (_framesToDecode > 0 Or _playing) Then
-                If frameDecoder.v(_framesToDecode > 0) Then
-                    _position = frameDecoder.i
-                    Dim layout As OverlayLayout = frameDecoder.a()
+                If frameDecoder.ShowNext(_framesToDecode > 0) Then
+                    _position = frameDecoder.FrameTime
+                    Dim layout As OverlayLayout = frameDecoder.CurrentLayout()
                     ' A non-negative OffsetX means the layout carries both angles; otherwise the
                     ' renderer takes the decoder's u.
                     If layout.OffsetX >= 0 Then
@@ -878,7 +878,7 @@ Friend Class ReplayChannel
                         _selectedAngles(1) = layout.Count
                         m_RenderState.q(layout.OffsetX, layout.Scale)
                     Else
-                        m_RenderState.r(frameDecoder.u())
+                        m_RenderState.r(frameDecoder.GetFrameTime())
                     End If
                     If layout.Opacity > 0 AndAlso layout.Opacity <> _speed Then SetSpeed(layout.Opacity, True, False)
                     If layout.Enabled AndAlso Not m_RenderState.i() AndAlso Not m_RenderState.a Then PlayIfAllowed()
@@ -917,8 +917,8 @@ Friend Class ReplayChannel
 
     Private Function GetSourceTexture() As calneRel.calneRelTexture
         Dim linked As ReplayChannel = _linkedTo
-        If linked IsNot Nothing Then Return linked.Decoder.h.ExtraTextures(0)
-        Return _decoder.h
+        If linked IsNot Nothing Then Return linked.Decoder.Texture.ExtraTextures(0)
+        Return _decoder.Texture
     End Function
 
     Private Function IsLinkedOrActive() As Boolean
@@ -971,7 +971,7 @@ Friend Class ReplayChannel
                 ' The second angle is drawn from the extra texture with its own shader, index and
                 ' projection.
                 If transition.IsVisible() Then
-                    Dim extra As calneRel.calneRelTexture = _decoder.h.ExtraTextures(0)
+                    Dim extra As calneRel.calneRelTexture = _decoder.Texture.ExtraTextures(0)
                     If extra IsNot Nothing Then
                         transition.Bind(secondShader)
                         AppState.Host.DrawTexture(extra, AppState.Host.DrawLevels()(transition.GetTotal()), secondShader, transition.GetProjection(), False)

@@ -2,13 +2,13 @@ Imports System.Runtime.InteropServices
 Imports SlimDX.Direct3D9
 
 ''' <summary>
-''' A replay channel's decoded-frame queue (ReplayChannel.Decoder): b queues the frames read for
+''' A replay channel's decoded-frame queue (ReplayChannel.Decoder): Enqueue queues the frames read for
 ''' the two angles (converted from UYVY to the 32-bit texture layout at once, since the readers
-''' reuse their frame memory), v takes the next one into the texture h (second angle into
-''' h.ExtraTextures(0)) when it is owed or due at the rate m, setting its time i and layout a().
-''' j is the number of free places, l the number queued, k drops them all.
+''' reuse their frame memory), ShowNext takes the next one into Texture (second angle into
+''' Texture.ExtraTextures(0)) when it is owed or due at Rate, setting its FrameTime and CurrentLayout.
+''' FreeCount is the number of free places, Count the number queued, Clear drops them all.
 ''' </summary>
-Friend Class hzzzzzf
+Friend Class DecodedFrameQueue
     Implements IDisposable
 
     Private Class QueuedFrame
@@ -29,15 +29,15 @@ Friend Class hzzzzzf
     ''' <summary>
     ''' Recorded frames shown per output frame: the speed times the rate factor.
     ''' </summary>
-    Public m As Single = 1
+    Public Rate As Single = 1
     ''' <summary>
-    ''' The time of the frame in h.
+    ''' The time of the frame in Texture.
     ''' </summary>
-    Public i As Long
+    Public FrameTime As Long
     ''' <summary>
     ''' Output frames per recorded frame at normal speed, for the rate factor.
     ''' </summary>
-    Public ReadOnly g As Integer = 1
+    Public ReadOnly OutputFramesPerFrame As Integer = 1
 
     Public Sub New(ByVal device As Device, ByVal size As Size, ByVal format As SampleFormat, ByVal rate As VideoFormatItem, ByVal width As Integer, ByVal outputRate As VideoFormatItem, ByVal bufferFrames As Integer, ByVal deinterlace As calneRel.DeinterlaceType, ByVal shader As VideoShader2, ByVal flag As Boolean, ByVal order As calneRel.FieldOrder, ByVal extraTextures As Integer, ByVal isCodec As Boolean)
         m_Size = size
@@ -50,13 +50,13 @@ Friend Class hzzzzzf
         m_Layout = New OverlayLayout With {.Flags = -1, .OffsetX = -1}
     End Sub
 
-    Public ReadOnly Property h As calneRel.calneRelTexture
+    Public ReadOnly Property Texture As calneRel.calneRelTexture
         Get
             Return m_Texture
         End Get
     End Property
 
-    Public ReadOnly Property l As Integer
+    Public ReadOnly Property Count As Integer
         Get
             SyncLock m_Queue
                 Return m_Queue.Count
@@ -66,17 +66,17 @@ Friend Class hzzzzzf
 
     Public ReadOnly Property BufferCount As Integer
         Get
-            Return Me.l
+            Return Me.Count
         End Get
     End Property
 
-    Public ReadOnly Property j As Integer
+    Public ReadOnly Property FreeCount As Integer
         Get
-            Return m_Capacity - Me.l
+            Return m_Capacity - Me.Count
         End Get
     End Property
 
-    Public Sub k()
+    Public Sub Clear()
         SyncLock m_Queue
             m_Queue.Clear()
             m_Due = 0
@@ -85,10 +85,10 @@ Friend Class hzzzzzf
 
     ''' <summary>
     ''' Queues the frame's pictures: Current for the first angle, Previous for the second. A frame
-    ''' read where nothing is recorded takes its place too (v keeps the picture shown), so the
+    ''' read where nothing is recorded takes its place too (ShowNext keeps the picture shown), so the
     ''' decoder thread waits once the places are full instead of reading on.
     ''' </summary>
-    Public Sub b(ByVal frame As LastFrame, ByVal layout As OverlayLayout, ByVal reverse As Boolean)
+    Public Sub Enqueue(ByVal frame As LastFrame, ByVal layout As OverlayLayout, ByVal reverse As Boolean)
         If frame Is Nothing Then Return
         Dim queued As New QueuedFrame With {.Layout = layout, .Time = frame.Time}
         queued.Primary = Me.ToPixels(frame.Current)
@@ -101,20 +101,20 @@ Friend Class hzzzzzf
     ''' <summary>
     ''' Whether the textures can be drawn.
     ''' </summary>
-    Public Function f() As Boolean
+    Public Function CanDraw() As Boolean
         Return Not m_Disposed
     End Function
 
     ''' <summary>
-    ''' Shows the next queued frame when owed, or when it is due at rate m; True when one was
+    ''' Shows the next queued frame when owed, or when it is due at Rate; True when one was
     ''' shown.
     ''' </summary>
-    Public Function v(ByVal owed As Boolean) As Boolean
+    Public Function ShowNext(ByVal owed As Boolean) As Boolean
         Dim frame As QueuedFrame = Nothing
         SyncLock m_Queue
             If m_Queue.Count = 0 Then Return False
             If Not owed Then
-                m_Due += m
+                m_Due += Rate
                 If m_Due < 1 Then Return False
                 m_Due -= 1
                 ' At more than one frame per output frame, the frames in between are dropped.
@@ -127,20 +127,20 @@ Friend Class hzzzzzf
         End SyncLock
         If frame.Primary IsNot Nothing Then Me.Upload(m_Texture, frame.Primary)
         If frame.Secondary IsNot Nothing AndAlso m_Texture.ExtraTextures.Length > 0 Then Me.Upload(m_Texture.ExtraTextures(0), frame.Secondary)
-        i = frame.Time
+        FrameTime = frame.Time
         m_Layout = frame.Layout
         Return True
     End Function
 
-    Public Function a() As OverlayLayout
+    Public Function CurrentLayout() As OverlayLayout
         Return m_Layout
     End Function
 
     ''' <summary>
     ''' The time of the frame shown.
     ''' </summary>
-    Public Function u() As Long
-        Return i
+    Public Function GetFrameTime() As Long
+        Return FrameTime
     End Function
 
     ''' <summary>
@@ -184,7 +184,7 @@ Friend Class hzzzzzf
     Public Sub Dispose() Implements IDisposable.Dispose
         If m_Disposed Then Return
         m_Disposed = True
-        Me.k()
+        Me.Clear()
         For Each extra As calneRel.calneRelTexture In m_Texture.ExtraTextures
             AppHost.b(extra)
         Next
