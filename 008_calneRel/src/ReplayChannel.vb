@@ -46,7 +46,7 @@ Friend Class ReplayChannel
     Private _clipProgress As Single = 0
     Private _playing As Boolean = False
     Private _playbackState As calneRel.PlaybackState = calneRel.PlaybackState.Completed
-    Private _player As cq
+    Private _player As ReplayAudioPlayer
     Private _audioBufferTicks As Long
     Private _dataPlaying As Boolean
     Private _angle As Integer = 0
@@ -406,8 +406,8 @@ Friend Class ReplayChannel
     End Sub
 
     Private Sub WriteAudio(data As Byte())
-        Dim audio As cq = _player
-        audio.a.k(data, audio, audio.l)
+        Dim audio As ReplayAudioPlayer = _player
+        audio.Stream.Write(data, audio, audio.WriteFlags)
     End Sub
 
     Private Sub WriteSilence()
@@ -525,7 +525,7 @@ Friend Class ReplayChannel
             If _recorder IsNot Nothing Then
                 Dim renderState As ReplayPlayState = m_RenderState
                 Dim request As SeekRequest = renderState.e()
-                Dim stream As cu = CType(GetAudioStream(), cu)
+                Dim stream As ReplayAudioStream = CType(GetAudioStream(), ReplayAudioStream)
                 If request IsNot Nothing Then
                     ' Flushing and refilling with silence happen only when no decoded frames were
                     ' still owed.
@@ -592,13 +592,13 @@ Friend Class ReplayChannel
                         If renderState.k() Then
                             If Not _dataPlaying Then
                                 stream.Flush()
-                                stream.f = 0
+                                stream.LatencyMilliseconds = 0
                                 _dataPlaying = True
                                 UpdatePlayerRate()
                             End If
                             ' The stream is topped up until its h reaches 200. ReadDataBlock
                             ' returns Nothing once reading stops, which ends the loop.
-                            Do While stream.h < 200
+                            Do While stream.QueuedBlocks < 200
                                 Dim data As Byte() = ReadDataBlock()
                                 If data Is Nothing Then Exit Do
                                 WriteAudio(data)
@@ -608,7 +608,7 @@ Friend Class ReplayChannel
                                 _dataPlaying = False
                                 ' Leaving data mode restores the stream's f from the audio buffer
                                 ' length and goes back to the speed-based rate.
-                                stream.f = CInt(BrowserLauncher.zi(_audioBufferTicks))
+                                stream.LatencyMilliseconds = CInt(BrowserLauncher.zi(_audioBufferTicks))
                                 UpdatePlayerRate()
                             End If
                             WriteAudioBlocks(frame)
@@ -735,18 +735,18 @@ Friend Class ReplayChannel
         ' The audio buffer covers AppState.Host.AudioLatency plus the decode buffer. Example: 8 frames of
         ' 400000 ticks add 3200000.
         _audioBufferTicks = AppState.Host.AudioLatency + _bufferFrames * _recorder.FrameDurationTicks
-        _player = New cq(AppState.Buffer.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
-        _player.a.g = False
-        _player.a.p(_session.f())
+        _player = New ReplayAudioPlayer(AppState.Buffer.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
+        _player.Stream.AutoPlay = False
+        _player.Stream.SetFormat(_session.f())
         DirectCast(_player, AudioConfig).c = True
         UpdateMuteState()
     End Sub
 
     Public Sub UpdateMuteState()
-        _player.a.MuteSlowMotion = Not _session.ae
+        _player.Stream.MuteSlowMotion = Not _session.ae
     End Sub
 
-    Public ReadOnly Property Player As cq
+    Public ReadOnly Property Player As ReplayAudioPlayer
         Get
             Return _player
         End Get
@@ -883,10 +883,10 @@ Friend Class ReplayChannel
                     If layout.Opacity > 0 AndAlso layout.Opacity <> _speed Then SetSpeed(layout.Opacity, True, False)
                     If layout.Enabled AndAlso Not m_RenderState.i() AndAlso Not m_RenderState.a Then PlayIfAllowed()
                     If layout.Visible Then RaiseStatusFlag(ReplayChange.h, False)
-                    Dim audio As cq = _player
+                    Dim audio As ReplayAudioPlayer = _player
                     ' Audio runs only while playing and the stream has data in h; otherwise it is
                     ' paused.
-                    If _playing AndAlso audio.a.h > 0 Then audio.a.Play() Else DirectCast(audio.a, AudioStream).d()
+                    If _playing AndAlso audio.Stream.QueuedBlocks > 0 Then audio.Stream.Play() Else DirectCast(audio.Stream, AudioStream).d()
                     If _framesToDecode > 0 Then _framesToDecode -= 1
                     RefreshDisplay()
                     Return True
@@ -1018,7 +1018,7 @@ Friend Class ReplayChannel
     End Sub
 
     Private Function GetAudioStream() As AudioStream
-        If _player IsNot Nothing Then Return _player.a
+        If _player IsNot Nothing Then Return _player.Stream
         Return Nothing
     End Function
 

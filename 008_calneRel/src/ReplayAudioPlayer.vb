@@ -1,15 +1,15 @@
 ''' <summary>
-''' A replay channel's audio player: its stream (a) on the program's audio output, named after its
-''' input. l is what the channel passes with every write.
+''' A replay channel's audio player: its Stream on the program's audio output, named after its
+''' input. WriteFlags is what the channel passes with every write.
 ''' </summary>
-Friend Class cq
+Friend Class ReplayAudioPlayer
     Inherits AudioConfig
     Implements IDisposable
 
     Private ReadOnly m_Output As AudioOutput
     Public ReadOnly Name As String
-    Public ReadOnly a As cu
-    Public ReadOnly l As Integer
+    Public ReadOnly Stream As ReplayAudioStream
+    Public ReadOnly WriteFlags As Integer
     ''' <summary>
     ''' Where the player's audio goes (volume, mute, buses).
     ''' </summary>
@@ -18,23 +18,23 @@ Friend Class cq
     Public Sub New(ByVal output As AudioOutput, ByVal name As String, ByVal latencyMilliseconds As Integer)
         m_Output = output
         Me.Name = name
-        a = New cu With {.f = latencyMilliseconds}
+        Stream = New ReplayAudioStream With {.LatencyMilliseconds = latencyMilliseconds}
         If m_Output IsNot Nothing Then m_Output.Add(Me)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If m_Output IsNot Nothing Then m_Output.Remove(Me)
-        a.Flush()
+        Stream.Flush()
     End Sub
 
 End Class
 
 ''' <summary>
 ''' A queue of audio blocks played out in real time while not paused: what the output has played
-''' (at the stream's format and speed) leaves the queue. h is the number of blocks still queued,
-''' f the latency in milliseconds the player was made with, p sets the format.
+''' (at the stream's format and speed) leaves the queue. QueuedBlocks is the number of blocks still
+''' queued, LatencyMilliseconds the latency the player was made with, SetFormat sets the format.
 ''' </summary>
-Friend Class cu
+Friend Class ReplayAudioStream
     Inherits AudioStream
 
     Private ReadOnly m_Queue As New Queue(Of Byte())
@@ -42,21 +42,21 @@ Friend Class cu
     Private m_BytesPerSecond As Double = 48000 * 4
     Private m_Played As Double
 
-    Public f As Integer
+    Public LatencyMilliseconds As Integer
     ''' <summary>
     ''' Set to start playing as soon as a block is written; the replay channels start it themselves.
     ''' </summary>
-    Public g As Boolean = True
+    Public AutoPlay As Boolean = True
     ''' <summary>
     ''' While set, audio written at any speed but normal is written as silence.
     ''' </summary>
     Public MuteSlowMotion As Boolean
 
-    Public Sub p(ByVal format As AudioFormat)
+    Public Sub SetFormat(ByVal format As AudioFormat)
         If format IsNot Nothing Then m_BytesPerSecond = format.SampleRate * format.BlockAlign
     End Sub
 
-    Public Sub k(ByVal data As Byte(), ByVal player As cq, ByVal flags As Integer)
+    Public Sub Write(ByVal data As Byte(), ByVal player As ReplayAudioPlayer, ByVal flags As Integer)
         If data Is Nothing Then Return
         If MuteSlowMotion AndAlso a <> 1 Then data = New Byte(data.Length - 1) {}
         SyncLock m_Queue
@@ -64,16 +64,16 @@ Friend Class cu
             m_Queue.Enqueue(data)
             ' The output's buffer holds the player's latency (at least 200 ms); older audio that
             ' did not get played is dropped, as a device's ring buffer overwrites it.
-            Dim limit As Double = Math.Max(200, f) / 1000.0 * m_BytesPerSecond
+            Dim limit As Double = Math.Max(200, LatencyMilliseconds) / 1000.0 * m_BytesPerSecond
             Dim queued As Long = m_Queue.Sum(Function(x) CLng(x.Length))
             While m_Queue.Count > 1 AndAlso queued > limit
                 queued -= m_Queue.Dequeue().Length
             End While
         End SyncLock
-        If g AndAlso Paused Then Me.Play()
+        If AutoPlay AndAlso Paused Then Me.Play()
     End Sub
 
-    Public ReadOnly Property h As Integer
+    Public ReadOnly Property QueuedBlocks As Integer
         Get
             SyncLock m_Queue
                 Me.Drain()
@@ -128,21 +128,21 @@ End Class
 ''' </summary>
 Friend Class AudioOutput
 
-    Private ReadOnly m_Players As New List(Of cq)
+    Private ReadOnly m_Players As New List(Of ReplayAudioPlayer)
 
-    Public Sub Add(ByVal player As cq)
+    Public Sub Add(ByVal player As ReplayAudioPlayer)
         SyncLock m_Players
             m_Players.Add(player)
         End SyncLock
     End Sub
 
-    Public Sub Remove(ByVal player As cq)
+    Public Sub Remove(ByVal player As ReplayAudioPlayer)
         SyncLock m_Players
             m_Players.Remove(player)
         End SyncLock
     End Sub
 
-    Public ReadOnly Property Players As cq()
+    Public ReadOnly Property Players As ReplayAudioPlayer()
         Get
             SyncLock m_Players
                 Return m_Players.ToArray()
