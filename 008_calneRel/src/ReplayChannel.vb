@@ -185,7 +185,7 @@ Friend Class ReplayChannel
         If needprepare Or forceprepare Then
             If playlast AndAlso _selectedClips.Length > 0 Then
                 ' If the renderer is busy, playback is stopped before seeking to the new clip.
-                If m_RenderState.i() Then Play()
+                If m_RenderState.EventsPlaying() Then Play()
                 Dim clipAngle As Integer = _selectedClips(0).a()
                 ' -1 tells SeekTo to keep the current angle, so the clip's angle is passed only
                 ' when it differs.
@@ -429,7 +429,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub ResumeRender()
-        If m_RenderState IsNot Nothing Then m_RenderState.d()
+        If m_RenderState IsNot Nothing Then m_RenderState.ResumeRequests()
     End Sub
 
     Public ReadOnly Property ActiveRenderer As ReplayPlayState
@@ -464,7 +464,7 @@ Friend Class ReplayChannel
 
     Public ReadOnly Property IsBusy As Boolean
         Get
-            If _playing Or m_RenderState.i() Then Return True
+            If _playing Or m_RenderState.EventsPlaying() Then Return True
             Return False
         End Get
     End Property
@@ -481,7 +481,7 @@ Friend Class ReplayChannel
                 Dim linked As ReplayChannel = _linkedTo
                 If linked IsNot Nothing Then linked.SeekTo(linked._displayPosition, True, False, False, -1) Else SeekTo(_displayPosition, True, False, False, -1)
             End If
-            If forceApply Then m_RenderState.zl(newAngle)
+            If forceApply Then m_RenderState.SetAngle(newAngle)
         End If
     End Sub
 
@@ -494,7 +494,7 @@ Friend Class ReplayChannel
     Private Sub RenderState_CurrentEventChanged(sender As Object, e As System.EventArgs) Handles m_RenderState.CurrentEventChanged
         Try
             Dim args As New ReplayEventArgs(ReplayChange.e)
-            args.h = m_RenderState.c
+            args.h = m_RenderState.CurrentClip
             [RaiseEvent](args)
         Catch ex As Exception
             Logger.WriteLine("Replay_CurrentEventChanged", ex.ToString)
@@ -506,7 +506,7 @@ Friend Class ReplayChannel
     End Sub
 
     Private Sub RenderState_Loading(sender As Object, e As System.EventArgs) Handles m_RenderState.Loading
-        RaiseStatusFlag(ReplayChange.g, m_RenderState.a)
+        RaiseStatusFlag(ReplayChange.g, m_RenderState.IsLoading)
     End Sub
 
     Private Sub RenderState_Refresh(sender As Object, e As System.EventArgs) Handles m_RenderState.RefreshRequested
@@ -524,7 +524,7 @@ Friend Class ReplayChannel
         Try
             If _recorder IsNot Nothing Then
                 Dim renderState As ReplayPlayState = m_RenderState
-                Dim request As SeekRequest = renderState.e()
+                Dim request As SeekRequest = renderState.TakeRequest()
                 Dim stream As ReplayAudioStream = CType(GetAudioStream(), ReplayAudioStream)
                 If request IsNot Nothing Then
                     ' Flushing and refilling with silence happen only when no decoded frames were
@@ -533,7 +533,7 @@ Friend Class ReplayChannel
                         If request.FlushAudio Then
                             CType(stream, AudioStream).d()
                             stream.Flush()
-                            m_RenderState.zd()
+                            m_RenderState.AudioFlushed()
                             ' The flushed stream is refilled with zeroed blocks covering
                             ' AppState.Host.AudioLatency before new audio arrives.
                             WriteSilence()
@@ -564,7 +564,7 @@ Friend Class ReplayChannel
                 End If
                 If _decoder.FreeCount > 0 Then
                     Dim linkedFrom As ReplayChannel = _linkedFrom
-                    Dim layout As OverlayLayout = renderState.b()
+                    Dim layout As OverlayLayout = renderState.TakeLayout()
                     ' A negative Flags value leaves the angle unchanged.
                     If layout.Flags >= 0 Then SetAngle(layout.Flags, False, False)
                     Dim primary As Integer = _angle
@@ -579,17 +579,17 @@ Friend Class ReplayChannel
                         ' frame.Index holds the secondary angle and ends up in _selectedAngles(1).
                         layout.Index = frame.Count
                         layout.Count = frame.Index
-                        If m_RenderState.i() Then m_RenderState.s(frame.Time, layout)
-                        If m_RenderState.x() Then layout.Enabled = True
-                        m_RenderState.ze(frame, layout.OffsetX)
+                        If m_RenderState.EventsPlaying() Then m_RenderState.AdvanceAtOutPoint(frame.Time, layout)
+                        If m_RenderState.TakeFinished() Then layout.Enabled = True
+                        m_RenderState.FrameRead(frame, layout.OffsetX)
                         Dim args As New ReplayEventArgs(ReplayChange.d)
-                        args.i = m_RenderState.i()
+                        args.i = m_RenderState.EventsPlaying()
                         [RaiseEvent](args)
                         _decoder.Enqueue(frame, layout, _reverse)
                         ' In data mode, audio comes from the loaded data stream instead of the
                         ' recording. On entry the stream is flushed once and the rate is forced to
                         ' 1.
-                        If renderState.k() Then
+                        If renderState.MusicPlaying() Then
                             If Not _dataPlaying Then
                                 stream.Flush()
                                 stream.LatencyMilliseconds = 0
@@ -728,7 +728,7 @@ Friend Class ReplayChannel
         ' The interval is clamped to 100..2000 ms, so 50 becomes 100.
         If interval < 100 Then interval = 100 'don't go below 100ms
         If interval > 2000 Then interval = 2000
-        m_RenderState.g(TransitionNames.ToEffect(_session.chp), BrowserLauncher.zh(interval), _session.ad)
+        m_RenderState.SetTransition(TransitionNames.ToEffect(_session.chp), BrowserLauncher.zh(interval), _session.ad)
     End Sub
 
     Private Sub CreatePlayer()
@@ -821,7 +821,7 @@ Friend Class ReplayChannel
             _speed = newSpeed
             ' _decoder is Nothing only before CreateDecoder runs.
             If _decoder IsNot Nothing Then _decoder.Rate = CSng(_speed * _rateFactor)
-            If applyRenderer Then m_RenderState.zk(CSng(_speed))
+            If applyRenderer Then m_RenderState.SetSpeed(CSng(_speed))
             UpdatePlayerRate()
             RefreshDisplay()
             If notify Then RaiseStatus(ReplayChange.k)
@@ -876,12 +876,12 @@ Friend Class ReplayChannel
                     If layout.OffsetX >= 0 Then
                         _selectedAngles(0) = layout.Index
                         _selectedAngles(1) = layout.Count
-                        m_RenderState.q(layout.OffsetX, layout.Scale)
+                        m_RenderState.SetTransitionFrame(layout.OffsetX, layout.Scale)
                     Else
-                        m_RenderState.r(frameDecoder.GetFrameTime())
+                        m_RenderState.SetFrameTime(frameDecoder.GetFrameTime())
                     End If
                     If layout.Opacity > 0 AndAlso layout.Opacity <> _speed Then SetSpeed(layout.Opacity, True, False)
-                    If layout.Enabled AndAlso Not m_RenderState.i() AndAlso Not m_RenderState.a Then PlayIfAllowed()
+                    If layout.Enabled AndAlso Not m_RenderState.EventsPlaying() AndAlso Not m_RenderState.IsLoading Then PlayIfAllowed()
                     If layout.Visible Then RaiseStatusFlag(ReplayChange.h, False)
                     Dim audio As ReplayAudioPlayer = _player
                     ' Audio runs only while playing and the stream has data in h; otherwise it is
@@ -948,7 +948,7 @@ Friend Class ReplayChannel
             Dim texture As calneRel.calneRelTexture
             ' Live pass-through: this draws the recorder's live output for the primary angle
             ' instead of replay frames, then returns.
-            If _recorder.RenderEnabled AndAlso _recorder.Session.v AndAlso IsLinkedOrActive() AndAlso Not m_RenderState.j() Then
+            If _recorder.RenderEnabled AndAlso _recorder.Session.v AndAlso IsLinkedOrActive() AndAlso Not m_RenderState.ShowsRecordedLive() Then
                 outputs = _recorder.ChannelOutputs
                 If outputs IsNot Nothing Then
                     output = outputs(_selectedAngles(0))
@@ -1066,7 +1066,7 @@ Friend Class ReplayChannel
     End Sub
 
     Protected Sub SyncRenderer()
-        If m_RenderState IsNot Nothing Then m_RenderState.t(_position, _angle, CSng(_speed))
+        If m_RenderState IsNot Nothing Then m_RenderState.SetStopPosition(_position, _angle, CSng(_speed))
     End Sub
 
     Public Sub SeekTo(position As Long, refresh As Boolean, reset As Boolean, force As Boolean, Optional clipAngle As Integer = -1)
@@ -1084,7 +1084,7 @@ Friend Class ReplayChannel
     End Sub
 
     Private Sub ResetRenderer(playing As Boolean)
-        m_RenderState.z(playing)
+        m_RenderState.Reset(playing)
         RaiseStatus(ReplayChange.f)
     End Sub
 
@@ -1153,7 +1153,7 @@ Friend Class ReplayChannel
         _displayPosition = position
         Dim progress As Single = 0
         Dim remaining As Long = 0
-        Dim clip As ChannelInfo = m_RenderState.c
+        Dim clip As ChannelInfo = m_RenderState.CurrentClip
         Dim clips As ChannelInfo() = _selectedClips
         Dim clipInfo As String = ""
         Dim clipLabel As String = ""
@@ -1168,7 +1168,7 @@ Friend Class ReplayChannel
         Dim durationText As String = ""
         ' When the renderer is not busy, clip details come from the selection; otherwise they come
         ' from the renderer's current clip.
-        If Not m_RenderState.i() AndAlso clips.Length > 0 Then
+        If Not m_RenderState.EventsPlaying() AndAlso clips.Length > 0 Then
             clipCount = CountClips(clips)
             clip = clips(0)
         End If
@@ -1177,11 +1177,11 @@ Friend Class ReplayChannel
             GetTimeAt(clip.EndPoint)
             Dim duration As Long = 0
             Dim label As String = "DUR: "
-            If m_RenderState.i() Then
-                clipCount = m_RenderState.zp()
-                clipIndex = m_RenderState.zo()
-                Dim elapsed As Long = m_RenderState.zq()
-                Dim total As Long = m_RenderState.zj()
+            If m_RenderState.EventsPlaying() Then
+                clipCount = m_RenderState.ClipCount()
+                clipIndex = m_RenderState.CurrentClipIndex()
+                Dim elapsed As Long = m_RenderState.ElapsedTicks()
+                Dim total As Long = m_RenderState.TotalTicks()
                 If total > 0 AndAlso elapsed >= 0 Then
                     progress = CSng(elapsed / total)
                     remaining = total - elapsed
@@ -1193,7 +1193,7 @@ Friend Class ReplayChannel
                 Dim clipSpeed As Single = currentSpeed
                 ' A floor of 0.01 keeps the division below away from zero.
                 If clipSpeed <= 0 Then clipSpeed = 0.01F
-                Dim gap As Long = m_RenderState.o(1.0F)
+                Dim gap As Long = m_RenderState.TransitionGap(1.0F)
                 For Each item In clips
                     If item.d() Then clipSpeed = item.SpeedFactor
                     Dim repeats As Integer = item.f
@@ -1241,7 +1241,7 @@ Friend Class ReplayChannel
                 clipInfo = clipLabel & "   IN: " & inSign & inTime.ToString("mm:ss.ff") & "     OUT: " & outSign & outTime.ToString("mm:ss.ff")
             End If
         End If
-        If m_RenderState.i() Then timeText = durationText & "   " & speedText Else timeText = timecode & "   " & speedText
+        If m_RenderState.EventsPlaying() Then timeText = durationText & "   " & speedText Else timeText = timecode & "   " & speedText
         Dim remainingMs As Long = 0
         If progress > 0 And remaining >= 0 Then remainingMs = CLng(remaining / 10000)
         Dim lineText As String = "TC   " & timecode & "     " & speedText
@@ -1302,9 +1302,9 @@ Friend Class ReplayChannel
         If control.SelectedChannelIndex <> _selectedIndex Then control.SelectIndex(_selectedIndex, True) Else control.SelectItems(_selectedClips)
         control.IsLocked = _reverse
         control.IsLocked2 = _playing
-        control.EventsPlaying = m_RenderState.i()
+        control.EventsPlaying = m_RenderState.EventsPlaying()
         control.ChannelMode = _recorder.ChannelMode
-        control.LoopChecked = m_RenderState.f
+        control.LoopChecked = m_RenderState.Looping
         control(0) = _recorder.FirstChannel.Angle
         control(1) = _recorder.SecondChannel.Angle
     End Sub

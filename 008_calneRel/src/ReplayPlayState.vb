@@ -1,8 +1,9 @@
 ''' <summary>
 ''' A replay channel's play state (ReplayChannel.ActiveRenderer): the seek requests its decoder
-''' thread takes (e), the layout of the next frame (b: camera, speed, whether it leaves live), and
-''' the list of events it plays (PlayClips): while i() is True, s moves on from event to event at
-''' each out point, repeats, loops, and reports the end (x). Events: CurrentEventChanged when
+''' thread takes (TakeRequest), the layout of the next frame (TakeLayout: camera, speed, whether it
+''' leaves live), and the list of events it plays (PlayClips): while EventsPlaying() is True,
+''' AdvanceAtOutPoint moves on from event to event at each out point, repeats, loops, and reports
+''' the end (TakeFinished). Events: CurrentEventChanged when
 ''' another event starts, Loading, RefreshRequested when playing the events ends.
 ''' </summary>
 Friend Class ReplayPlayState
@@ -43,7 +44,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' Whether the event list starts again after its last event.
     ''' </summary>
-    Public Property f As Boolean
+    Public Property Looping As Boolean
 
     Public Sub New(ByVal recorder As ReplayRecorder, ByVal channel As ReplayChannel)
         m_Recorder = recorder
@@ -52,17 +53,17 @@ Friend Class ReplayPlayState
 
     Public Property LoopEnabled As Boolean
         Get
-            Return f
+            Return Looping
         End Get
         Set(value As Boolean)
-            f = value
+            Looping = value
         End Set
     End Property
 
     ''' <summary>
     ''' True while the events are being loaded to play.
     ''' </summary>
-    Public ReadOnly Property a As Boolean
+    Public ReadOnly Property IsLoading As Boolean
         Get
             Return m_Loading
         End Get
@@ -71,7 +72,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' The event playing, or Nothing.
     ''' </summary>
-    Public ReadOnly Property c As ChannelInfo
+    Public ReadOnly Property CurrentClip As ChannelInfo
         Get
             SyncLock m_Lock
                 If m_Playing AndAlso m_ClipIndex < m_Clips.Length Then Return m_Clips(m_ClipIndex)
@@ -100,7 +101,7 @@ Friend Class ReplayPlayState
     ''' The next request, its position already given to the channel's read cursors; Nothing while
     ''' there is none or the state is paused.
     ''' </summary>
-    Public Function e() As SeekRequest
+    Public Function TakeRequest() As SeekRequest
         SyncLock m_Lock
             If m_Paused OrElse m_Requests.Count = 0 Then Return Nothing
             Dim request As SeekRequest = m_Requests.Dequeue()
@@ -121,7 +122,7 @@ Friend Class ReplayPlayState
     ''' of the event playing (Opacity, 0 for none), and Visible once after a seek, which takes the
     ''' channel out of live.
     ''' </summary>
-    Public Function b() As OverlayLayout
+    Public Function TakeLayout() As OverlayLayout
         Dim layout As New OverlayLayout With {.Flags = -1, .OffsetX = -1, .Scale = 1}
         SyncLock m_Lock
             If m_PendingAngle >= 0 Then
@@ -141,20 +142,20 @@ Friend Class ReplayPlayState
     End Function
 
     ''' <summary>
-    ''' Pauses taking requests (the panel is being rebuilt); d resumes.
+    ''' Pauses taking requests (the panel is being rebuilt); ResumeRequests resumes.
     ''' </summary>
     Public Sub Pause()
         m_Paused = True
     End Sub
 
-    Public Sub d()
+    Public Sub ResumeRequests()
         m_Paused = False
     End Sub
 
     ''' <summary>
     ''' Sets the transition between events, its length (ticks) and whether it follows the speed.
     ''' </summary>
-    Public Sub g(ByVal effect As calneRel.TransitionEffect, ByVal duration As Long, ByVal matchSpeed As Boolean)
+    Public Sub SetTransition(ByVal effect As calneRel.TransitionEffect, ByVal duration As Long, ByVal matchSpeed As Boolean)
         m_Transition = effect
         m_TransitionTicks = duration
         m_MatchSpeed = matchSpeed
@@ -163,7 +164,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' Whether the events are playing.
     ''' </summary>
-    Public Function i() As Boolean
+    Public Function EventsPlaying() As Boolean
         Return m_Playing
     End Function
 
@@ -174,21 +175,21 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' True while the channel shows recorded material in live mode: while events play.
     ''' </summary>
-    Public Function j() As Boolean
+    Public Function ShowsRecordedLive() As Boolean
         Return m_Playing
     End Function
 
     ''' <summary>
     ''' Whether the music plays instead of the recorded audio.
     ''' </summary>
-    Public Function k() As Boolean
+    Public Function MusicPlaying() As Boolean
         Return m_Music
     End Function
 
     ''' <summary>
     ''' The gap the transition takes between events at speed, in ticks; none for a cut.
     ''' </summary>
-    Public Function o(ByVal speed As Single) As Long
+    Public Function TransitionGap(ByVal speed As Single) As Long
         If m_Transition = calneRel.TransitionEffect.Cut OrElse m_TransitionTicks <= 0 Then Return 0
         If m_MatchSpeed AndAlso speed > 0 Then Return CLng(m_TransitionTicks / speed)
         Return m_TransitionTicks
@@ -197,7 +198,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' The transition's place and scale for the frame drawn.
     ''' </summary>
-    Public Sub q(ByVal offset As Single, ByVal scale As Single)
+    Public Sub SetTransitionFrame(ByVal offset As Single, ByVal scale As Single)
         m_TransitionOffset = offset
         m_TransitionScale = scale
     End Sub
@@ -205,7 +206,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' The time of the frame drawn, where the layout carries no transition.
     ''' </summary>
-    Public Sub r(ByVal frameTime As Long)
+    Public Sub SetFrameTime(ByVal frameTime As Long)
         m_LastFrameTime = frameTime
     End Sub
 
@@ -213,7 +214,7 @@ Friend Class ReplayPlayState
     ''' Called by the decoder thread for each frame read while the events play: at the event's out
     ''' point it repeats the event, moves to the next or (after the last) loops or ends.
     ''' </summary>
-    Public Sub s(ByVal time As Long, ByRef layout As OverlayLayout)
+    Public Sub AdvanceAtOutPoint(ByVal time As Long, ByRef layout As OverlayLayout)
         Dim changed As Boolean
         Dim finished As Boolean
         SyncLock m_Lock
@@ -224,7 +225,7 @@ Friend Class ReplayPlayState
             If m_Repeat >= Math.Max(1, clip.f) Then
                 m_Repeat = 0
                 m_ClipIndex += 1
-                If m_ClipIndex >= m_Clips.Length AndAlso f Then m_ClipIndex = 0
+                If m_ClipIndex >= m_Clips.Length AndAlso Looping Then m_ClipIndex = 0
             End If
             If m_ClipIndex < m_Clips.Length Then
                 Me.StartClip(m_Clips(m_ClipIndex))
@@ -254,7 +255,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' Position, camera and speed the channel stopped at.
     ''' </summary>
-    Public Sub t(ByVal position As Long, ByVal angle As Integer, ByVal speed As Single)
+    Public Sub SetStopPosition(ByVal position As Long, ByVal angle As Integer, ByVal speed As Single)
         SyncLock m_Lock
             m_Position = position
             m_Angle = angle
@@ -265,7 +266,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' True once the events played to their end, until the next reset.
     ''' </summary>
-    Public Function x() As Boolean
+    Public Function TakeFinished() As Boolean
         Dim finished As Boolean = m_Finished
         m_Finished = False
         Return finished
@@ -274,7 +275,7 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' Back to plain scrubbing: the events stop unless playing is set.
     ''' </summary>
-    Public Sub z(ByVal playing As Boolean)
+    Public Sub Reset(ByVal playing As Boolean)
         SyncLock m_Lock
             If Not playing Then
                 If m_Playing AndAlso m_Music Then Me.StopMusic()
@@ -290,22 +291,22 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' The audio was flushed: nothing of the frame time before it counts.
     ''' </summary>
-    Public Sub zd()
+    Public Sub AudioFlushed()
         m_LastFrameTime = 0
     End Sub
 
     ''' <summary>
     ''' The frame just read, with the transition offset it is drawn at.
     ''' </summary>
-    Public Sub ze(ByVal frame As LastFrame, ByVal offset As Single)
+    Public Sub FrameRead(ByVal frame As LastFrame, ByVal offset As Single)
         If frame IsNot Nothing Then m_LastFrameTime = frame.Time
     End Sub
 
-    Public Sub zk(ByVal speed As Single)
+    Public Sub SetSpeed(ByVal speed As Single)
         m_Speed = speed
     End Sub
 
-    Public Sub zl(ByVal angle As Integer)
+    Public Sub SetAngle(ByVal angle As Integer)
         SyncLock m_Lock
             m_Angle = angle
             m_PendingAngle = angle
@@ -315,22 +316,22 @@ Friend Class ReplayPlayState
     ''' <summary>
     ''' The number of the event playing, from 0.
     ''' </summary>
-    Public Function zo() As Integer
+    Public Function CurrentClipIndex() As Integer
         Return m_ClipIndex
     End Function
 
-    Public Function zp() As Integer
+    Public Function ClipCount() As Integer
         Return m_Clips.Length
     End Function
 
     ''' <summary>
-    ''' Time played of the events (ticks at their speed), and their whole length (zj).
+    ''' Time played of the events (ticks at their speed), and their whole length (TotalTicks).
     ''' </summary>
-    Public Function zq() As Long
+    Public Function ElapsedTicks() As Long
         SyncLock m_Lock
             Dim elapsed As Long = 0
             For index As Integer = 0 To Math.Min(m_ClipIndex, m_Clips.Length) - 1
-                elapsed += Me.ClipTicks(m_Clips(index)) + Me.o(m_Speed)
+                elapsed += Me.ClipTicks(m_Clips(index)) + Me.TransitionGap(m_Speed)
             Next
             If m_ClipIndex < m_Clips.Length Then
                 Dim clip As ChannelInfo = m_Clips(m_ClipIndex)
@@ -340,13 +341,13 @@ Friend Class ReplayPlayState
         End SyncLock
     End Function
 
-    Public Function zj() As Long
+    Public Function TotalTicks() As Long
         SyncLock m_Lock
             Dim total As Long = 0
             For Each clip As ChannelInfo In m_Clips
-                total += Me.ClipTicks(clip) + Me.o(m_Speed)
+                total += Me.ClipTicks(clip) + Me.TransitionGap(m_Speed)
             Next
-            If m_Clips.Length > 0 Then total -= Me.o(m_Speed)
+            If m_Clips.Length > 0 Then total -= Me.TransitionGap(m_Speed)
             Return total
         End SyncLock
     End Function
