@@ -113,9 +113,9 @@ Friend MustInherit Class CameraStream
 
     Private Sub OpenSegment(ByVal startDate As Date, ByVal startTicks As Long)
         m_Segment = m_Index.Add(m_Slot, startDate, startTicks, ".vmxr")
-        m_Data = New FileStream(m_Segment.c(), FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
-        m_VideoIndex = New CachedSegment(m_Segment.b(False))
-        m_AudioIndex = New CachedSegment(m_Segment.b(True))
+        m_Data = New FileStream(m_Segment.FilePath(), FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
+        m_VideoIndex = New CachedSegment(m_Segment.IndexPath(False))
+        m_AudioIndex = New CachedSegment(m_Segment.IndexPath(True))
         ' Shared before its file exists: a reader that finds the file takes this index, not an
         ' empty copy loaded from the file that the writer never adds to.
         m_Recorder.TempFiles.Register(m_VideoIndex)
@@ -133,8 +133,8 @@ Friend MustInherit Class CameraStream
         m_Data = Nothing
         m_VideoIndexFile = Nothing
         m_AudioIndexFile = Nothing
-        If m_VideoIndex IsNot Nothing Then m_Recorder.TempFiles.b(m_VideoIndex)
-        If m_AudioIndex IsNot Nothing Then m_Recorder.TempFiles.b(m_AudioIndex)
+        If m_VideoIndex IsNot Nothing Then m_Recorder.TempFiles.Release(m_VideoIndex)
+        If m_AudioIndex IsNot Nothing Then m_Recorder.TempFiles.Release(m_AudioIndex)
         m_VideoIndex = Nothing
         m_AudioIndex = Nothing
     End Sub

@@ -123,11 +123,11 @@ Partial Class CodecSegmentReader
 
         SyncLock _segmentLock
 
-            Dim pb As SegmentInfo = _segmentIndex.a(pos, _previewMode)
+            Dim pb As SegmentInfo = _segmentIndex.FindAt(pos, _previewMode)
 
             If pb IsNot Nothing Then
-                If Not pb.cim = _activeFileName Then
-                    Dim ate As String = Path.Combine(_owner.SessionFolder, pb.cim)
+                If Not pb.FileName = _activeFileName Then
+                    Dim ate As String = Path.Combine(_owner.SessionFolder, pb.FileName)
 
                     If Not File.Exists(ate) Then
                         Return False
@@ -140,22 +140,22 @@ Partial Class CodecSegmentReader
                     _stream = New FileStream(ate, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 4096)
 
                     Dim ci As CachedSegment = _activeSegment
-                    _activeSegment = _owner.TempFiles.a(pb.b(_previewMode), _previewMode, True)
+                    _activeSegment = _owner.TempFiles.Acquire(pb.IndexPath(_previewMode), _previewMode, True)
 
                     If ci IsNot Nothing Then
-                        _owner.TempFiles.b(ci)
+                        _owner.TempFiles.Release(ci)
                     End If
 
-                    _activeFileName = pb.cim
+                    _activeFileName = pb.FileName
                     _currentSegment = pb
                 End If
 
                 ' A segment with no entries cannot resolve any position.
-                If _activeSegment.d = 0 Then
+                If _activeSegment.Count = 0 Then
                     Return False
                 End If
 
-                Dim id As Int32 = _activeSegment.b(pos)
+                Dim id As Int32 = _activeSegment.FindGroup(pos)
 
                 If id >= 0 Then
                     _activeIndex = id
@@ -176,9 +176,9 @@ Partial Class CodecSegmentReader
 
         If _activeIndex < 0 Or pos < 0 Then Return False
 
-        If _activeSegment Is Nothing OrElse _activeSegment.d <= _activeIndex Then
+        If _activeSegment Is Nothing OrElse _activeSegment.Count <= _activeIndex Then
             LoadPosition(pos)
-            If _activeSegment Is Nothing OrElse _activeSegment.d <= _activeIndex Then Return False
+            If _activeSegment Is Nothing OrElse _activeSegment.Count <= _activeIndex Then Return False
         End If
 
         Return True
@@ -196,13 +196,13 @@ Partial Class CodecSegmentReader
 
             If Not EnsurePosition(pos) Then Return 0
 
-            If _activeSegment.c(_activeIndex).Timestamp <> pos AndAlso Not LoadPosition(pos) Then Return 0
+            If _activeSegment.Entries(_activeIndex).Timestamp <> pos AndAlso Not LoadPosition(pos) Then Return 0
 
             If _activeSegment Is Nothing Then Return 0
 
             Dim rw As Int32 = _activeIndex
 
-            Dim entries As IndexEntry() = _activeSegment.c
+            Dim entries As IndexEntry() = _activeSegment.Entries
             Dim ali As Int32 = 0
             Dim sc As IndexEntry = entries(rw)
             _currentPosition = sc.Timestamp

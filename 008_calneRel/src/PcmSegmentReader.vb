@@ -53,11 +53,11 @@ Class PcmSegmentReader
 
         SyncLock _segmentLock
 
-            Dim pa As SegmentInfo = _segmentIndex.a(pos, _previewMode)
+            Dim pa As SegmentInfo = _segmentIndex.FindAt(pos, _previewMode)
 
             If (pa IsNot Nothing) Then
-                If (pa.cim <> _activeFileName) Then
-                    Dim ate As String = Path.Combine(_owner.SessionFolder, pa.cim)
+                If (pa.FileName <> _activeFileName) Then
+                    Dim ate As String = Path.Combine(_owner.SessionFolder, pa.FileName)
 
                     If Not File.Exists(ate) Then
                         Return False
@@ -73,17 +73,17 @@ Class PcmSegmentReader
 
                     ' The new cached segment is acquired before the old one is released.
                     Dim ci As CachedSegment = _activeSegment
-                    _activeSegment = _owner.TempFiles.a(pa.b(_previewMode), _previewMode, True)
+                    _activeSegment = _owner.TempFiles.Acquire(pa.IndexPath(_previewMode), _previewMode, True)
 
                     If (ci IsNot Nothing) Then
-                        _owner.TempFiles.b(ci)
+                        _owner.TempFiles.Release(ci)
                     End If
 
-                    _activeFileName = pa.cim
+                    _activeFileName = pa.FileName
                     _currentSegment = pa
                 End If
 
-                id = _activeSegment.b(pos)
+                id = _activeSegment.FindGroup(pos)
 
                 If id >= 0 Then
                     _activeIndex = id
@@ -117,9 +117,9 @@ Class PcmSegmentReader
 
         If _activeIndex < 0 Or pos < 0 Then Return False
 
-        If _activeSegment Is Nothing OrElse _activeSegment.d <= _activeIndex Then
+        If _activeSegment Is Nothing OrElse _activeSegment.Count <= _activeIndex Then
             LoadPosition(pos)
-            If _activeSegment Is Nothing OrElse _activeSegment.d <= _activeIndex Then Return False
+            If _activeSegment Is Nothing OrElse _activeSegment.Count <= _activeIndex Then Return False
         End If
 
         Return True
@@ -138,13 +138,13 @@ Class PcmSegmentReader
 
             If Not EnsurePosition(pos) Then Return 0
 
-            If _activeSegment.c(_activeIndex).Timestamp <> pos AndAlso Not LoadPosition(pos) Then Return 0
+            If _activeSegment.Entries(_activeIndex).Timestamp <> pos AndAlso Not LoadPosition(pos) Then Return 0
 
             If _activeSegment Is Nothing Then Return 0
 
             Dim rw As Int32 = _activeIndex
 
-            Dim entries As IndexEntry() = _activeSegment.c
+            Dim entries As IndexEntry() = _activeSegment.Entries
             Dim ali As Int32 = 0
             Dim sc As IndexEntry = entries(rw)
 

@@ -350,7 +350,7 @@ Friend Class RecordingSession
     ''' True once any slot holds a segment.
     ''' </summary>
     Public Function HasRecordedData() As Boolean
-        Return m_Slots.Any(Function(s) s.b > 0)
+        Return m_Slots.Any(Function(s) s.Count > 0)
     End Function
 
     ''' <summary>
@@ -361,13 +361,13 @@ Friend Class RecordingSession
         For Each slot As SegmentIndex In m_Slots
             If deleteFiles Then
                 For Each segment As SegmentInfo In slot.GetAll()
-                    For Each file2 As String In {segment.c(), segment.b(False), segment.b(True)}
+                    For Each file2 As String In {segment.FilePath(), segment.IndexPath(False), segment.IndexPath(True)}
                         Try
                             If File.Exists(file2) Then File.Delete(file2)
                         Catch ex As IOException
                         End Try
                     Next
-                    segment.e = True
+                    segment.Deleted = True
                 Next
                 slot.Clear()
             End If

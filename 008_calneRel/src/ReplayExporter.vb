@@ -102,12 +102,12 @@ Friend Class ReplayExporter
     ''' </summary>
     Private Sub ReadEntries(ByVal slot As SegmentIndex, ByVal inPoint As Long, ByVal outPoint As Long, ByVal isAudio As Boolean, ByVal target As List(Of KeyValuePair(Of Long, Byte())))
         For Each segment As SegmentInfo In slot.GetAll()
-            If segment.e OrElse Not File.Exists(segment.c()) Then Continue For
-            Dim index As CachedSegment = m_Recorder.TempFiles.a(segment.b(isAudio), isAudio, False)
+            If segment.Deleted OrElse Not File.Exists(segment.FilePath()) Then Continue For
+            Dim index As CachedSegment = m_Recorder.TempFiles.Acquire(segment.IndexPath(isAudio), isAudio, False)
             Try
-                Using data As New FileStream(segment.c(), FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete)
-                    Dim entries As IndexEntry() = index.c
-                    For i As Integer = 0 To index.d - 1
+                Using data As New FileStream(segment.FilePath(), FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete)
+                    Dim entries As IndexEntry() = index.Entries
+                    For i As Integer = 0 To index.Count - 1
                         Dim entry As IndexEntry = entries(i)
                         If entry.Timestamp < inPoint OrElse entry.Timestamp > outPoint Then Continue For
                         Dim bytes(entry.Length - 1) As Byte
@@ -117,7 +117,7 @@ Friend Class ReplayExporter
                     Next
                 End Using
             Finally
-                m_Recorder.TempFiles.b(index)
+                m_Recorder.TempFiles.Release(index)
             End Try
         Next
     End Sub

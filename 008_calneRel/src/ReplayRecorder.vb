@@ -946,8 +946,8 @@ Friend Class ReplayRecorder
         For index As Integer = 0 To Me.m_Session.c - 1
             Dim segment As SegmentInfo = Me.m_Session(index).Oldest()
             If segment IsNot Nothing Then
-                If segment.cik < oldest Then
-                    oldest = segment.cik
+                If segment.Start < oldest Then
+                    oldest = segment.Start
                 End If
             End If
         Next
@@ -1082,7 +1082,7 @@ Friend Class ReplayRecorder
             ' The choice comes from the first entry (0 to 8) that has a segment, and only when
             ' that entry's b exceeds 2. Exit For ends the search there either way, so otherwise
             ' nothing is deleted.
-            If Me.m_Session(index).b > 2 Then
+            If Me.m_Session(index).Count > 2 Then
                 oldest = segment
             End If
             Exit For
@@ -1095,11 +1095,11 @@ Friend Class ReplayRecorder
                 End If
                 ' Segments are matched across entries by the chosen segment's cij, so the matching
                 ' segment of each entry is removed together.
-                Dim segment As SegmentInfo = Me.m_Session(index).c(oldest.cij)
+                Dim segment As SegmentInfo = Me.m_Session(index).FindByDate(oldest.StartDate)
                 If segment IsNot Nothing Then
-                    Dim path As String = segment.c()
-                    Dim videoPath As String = segment.b(False)
-                    Dim audioPath As String = segment.b(True)
+                    Dim path As String = segment.FilePath()
+                    Dim videoPath As String = segment.IndexPath(False)
+                    Dim audioPath As String = segment.IndexPath(True)
                     If File.Exists(path) Then
                         'Ensure none of the cameras are Recording to this file
                         SyncLock Me.m_SegmentLock
@@ -1122,14 +1122,14 @@ Friend Class ReplayRecorder
                             If File.Exists(videoPath) Then
                                 ' The file is handed to the temp-file tracker before it is
                                 ' deleted.
-                                Me.m_TempFiles.d(videoPath)
+                                Me.m_TempFiles.Forget(videoPath)
                                 System.IO.File.Delete(videoPath)
                             End If
                             If File.Exists(audioPath) Then
-                                Me.m_TempFiles.d(audioPath)
+                                Me.m_TempFiles.Forget(audioPath)
                                 System.IO.File.Delete(audioPath)
                             End If
-                            segment.e = True
+                            segment.Deleted = True
                             deleted += 1
                             Me.WriteLog("DeleteSegment:" + path)
                         End SyncLock
@@ -1177,7 +1177,7 @@ Friend Class ReplayRecorder
                 If Me.m_Session(index) Is Nothing Then
                     Continue For
                 End If
-                If Me.m_Session(index).b <= 0 Then
+                If Me.m_Session(index).Count <= 0 Then
                     Continue For
                 End If
                 count += 1
@@ -1193,7 +1193,7 @@ Friend Class ReplayRecorder
                 If Me.m_Session(index) Is Nothing Then
                     Continue For
                 End If
-                If Me.m_Session(index).b <= 0 Then
+                If Me.m_Session(index).Count <= 0 Then
                     Continue For
                 End If
                 If Me.m_Session.b() = index Then

@@ -2,8 +2,9 @@ Imports System.IO
 
 ''' <summary>
 ''' One slot of a replay session (a camera, or the audio slot): the source it records and its
-''' 20-minute segments, oldest first. b is the segment count, d(i) a segment by position, c(date)
-''' the segment that started at a time, a(pos, audio) the segment that covers a position.
+''' 20-minute segments, oldest first. Count is the segment count, GetAt(i) a segment by position,
+''' FindByDate(date) the segment that started at a time, FindAt(pos, audio) the segment that covers
+''' a position.
 ''' </summary>
 Friend Class SegmentIndex
 
@@ -23,7 +24,7 @@ Friend Class SegmentIndex
         End Get
     End Property
 
-    Public ReadOnly Property b As Integer
+    Public ReadOnly Property Count As Integer
         Get
             SyncLock m_Segments
                 Return m_Segments.Count
@@ -36,19 +37,19 @@ Friend Class SegmentIndex
     ''' </summary>
     Public Function Oldest() As SegmentInfo
         SyncLock m_Segments
-            Return m_Segments.FirstOrDefault(Function(s) Not s.e)
+            Return m_Segments.FirstOrDefault(Function(s) Not s.Deleted)
         End SyncLock
     End Function
 
-    Public Function d(ByVal index As Integer) As SegmentInfo
+    Public Function GetAt(ByVal index As Integer) As SegmentInfo
         SyncLock m_Segments
             Return m_Segments(index)
         End SyncLock
     End Function
 
-    Public Function c(ByVal startDate As Date) As SegmentInfo
+    Public Function FindByDate(ByVal startDate As Date) As SegmentInfo
         SyncLock m_Segments
-            Return m_Segments.FirstOrDefault(Function(s) Not s.e AndAlso s.cij = startDate)
+            Return m_Segments.FirstOrDefault(Function(s) Not s.Deleted AndAlso s.StartDate = startDate)
         End SyncLock
     End Function
 
@@ -56,13 +57,13 @@ Friend Class SegmentIndex
     ''' The newest segment that starts at or before pos; the oldest one for a position before
     ''' every segment. Nothing while the slot has none.
     ''' </summary>
-    Public Function a(ByVal pos As Long, ByVal isAudio As Boolean) As SegmentInfo
+    Public Function FindAt(ByVal pos As Long, ByVal isAudio As Boolean) As SegmentInfo
         SyncLock m_Segments
             Dim found As SegmentInfo = Nothing
             For Each segment As SegmentInfo In m_Segments
-                If segment.e Then Continue For
-                If found Is Nothing OrElse segment.cik <= pos Then found = segment
-                If segment.cik > pos Then Exit For
+                If segment.Deleted Then Continue For
+                If found Is Nothing OrElse segment.Start <= pos Then found = segment
+                If segment.Start > pos Then Exit For
             Next
             Return found
         End SyncLock
@@ -72,8 +73,8 @@ Friend Class SegmentIndex
     ''' A new segment starting now at startTicks; its files are named after the slot and start.
     ''' </summary>
     Public Function Add(ByVal slot As Integer, ByVal startDate As Date, ByVal startTicks As Long, ByVal extension As String) As SegmentInfo
-        Dim segment As New SegmentInfo(m_Folder) With {.cij = startDate, .cik = startTicks}
-        segment.cim = "cam" & (slot + 1) & "_" & startDate.ToString("yyyyMMddHHmmssfff") & extension
+        Dim segment As New SegmentInfo(m_Folder) With {.StartDate = startDate, .Start = startTicks}
+        segment.FileName = "cam" & (slot + 1) & "_" & startDate.ToString("yyyyMMddHHmmssfff") & extension
         SyncLock m_Segments
             m_Segments.Add(segment)
         End SyncLock
@@ -85,7 +86,7 @@ Friend Class SegmentIndex
     ''' </summary>
     Public Sub RemoveDeleted()
         SyncLock m_Segments
-            m_Segments.RemoveAll(Function(s) s.e)
+            m_Segments.RemoveAll(Function(s) s.Deleted)
         End SyncLock
     End Sub
 
@@ -105,11 +106,11 @@ Friend Class SegmentIndex
         writer.WriteAttributeString("sourceName", If(SourceName, ""))
         writer.WriteAttributeString("sourceId", If(SourceId, ""))
         For Each segment As SegmentInfo In Me.GetAll()
-            If segment.e Then Continue For
+            If segment.Deleted Then Continue For
             writer.WriteStartElement("segment")
-            writer.WriteAttributeString("file", segment.cim)
-            writer.WriteAttributeString("start", segment.cik.ToString(Globalization.CultureInfo.InvariantCulture))
-            writer.WriteAttributeString("date", segment.cij.ToString("o", Globalization.CultureInfo.InvariantCulture))
+            writer.WriteAttributeString("file", segment.FileName)
+            writer.WriteAttributeString("start", segment.Start.ToString(Globalization.CultureInfo.InvariantCulture))
+            writer.WriteAttributeString("date", segment.StartDate.ToString("o", Globalization.CultureInfo.InvariantCulture))
             writer.WriteEndElement()
         Next
     End Sub
@@ -121,9 +122,9 @@ Friend Class SegmentIndex
             m_Segments.Clear()
             For Each child As Xml.XmlElement In node.SelectNodes("segment")
                 Dim segment As New SegmentInfo(m_Folder)
-                segment.cim = child.GetAttribute("file")
-                segment.cik = Long.Parse(child.GetAttribute("start"), Globalization.CultureInfo.InvariantCulture)
-                segment.cij = Date.Parse(child.GetAttribute("date"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.RoundtripKind)
+                segment.FileName = child.GetAttribute("file")
+                segment.Start = Long.Parse(child.GetAttribute("start"), Globalization.CultureInfo.InvariantCulture)
+                segment.StartDate = Date.Parse(child.GetAttribute("date"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.RoundtripKind)
                 m_Segments.Add(segment)
             Next
         End SyncLock
@@ -132,29 +133,29 @@ Friend Class SegmentIndex
 End Class
 
 ''' <summary>
-''' One segment of a slot: its data file cim in the session folder, with a video and an
-''' audio index file beside it (b(isAudio)); cik is its start on the session clock, cij the time it
-''' started; e is set once its files are deleted.
+''' One segment of a slot: its data file FileName in the session folder, with a video and an
+''' audio index file beside it (IndexPath(isAudio)); Start is its start on the session clock,
+''' StartDate the time it started; Deleted is set once its files are deleted.
 ''' </summary>
 Friend Class SegmentInfo
 
     Private ReadOnly m_Folder As String
 
-    Public cim As String = ""
-    Public cik As Long
-    Public cij As Date
-    Public e As Boolean
+    Public FileName As String = ""
+    Public Start As Long
+    Public StartDate As Date
+    Public Deleted As Boolean
 
     Public Sub New(ByVal folder As String)
         m_Folder = folder
     End Sub
 
-    Public Function c() As String
-        Return Path.Combine(m_Folder, cim)
+    Public Function FilePath() As String
+        Return Path.Combine(m_Folder, FileName)
     End Function
 
-    Public Function b(ByVal isAudio As Boolean) As String
-        Return Me.c() & If(isAudio, ".aidx", ".vidx")
+    Public Function IndexPath(ByVal isAudio As Boolean) As String
+        Return Me.FilePath() & If(isAudio, ".aidx", ".vidx")
     End Function
 
 End Class
@@ -173,8 +174,8 @@ End Structure
 
 ''' <summary>
 ''' The entries of one index file in memory. The writer appends to the one it shares through
-''' the TempFileTracker, so readers of a segment being recorded see it grow; c always holds at
-''' least one entry more than d, so a read one past the end finds an empty entry.
+''' the TempFileTracker, so readers of a segment being recorded see it grow; Entries always holds at
+''' least one entry more than Count, so a read one past the end finds an empty entry.
 ''' </summary>
 Friend Class CachedSegment
 
@@ -187,13 +188,13 @@ Friend Class CachedSegment
         Me.FilePath = filePath
     End Sub
 
-    Public ReadOnly Property c As IndexEntry()
+    Public ReadOnly Property Entries As IndexEntry()
         Get
             Return m_Entries
         End Get
     End Property
 
-    Public ReadOnly Property d As Integer
+    Public ReadOnly Property Count As Integer
         Get
             Return m_Count
         End Get
@@ -217,7 +218,7 @@ Friend Class CachedSegment
     ''' back to the first one with its timestamp. -1 when pos is before the first entry or after
     ''' the last.
     ''' </summary>
-    Public Function b(ByVal pos As Long) As Integer
+    Public Function FindGroup(ByVal pos As Long) As Integer
         Dim entries As IndexEntry() = m_Entries
         Dim count As Integer = m_Count
         If count = 0 OrElse pos < entries(0).Timestamp OrElse pos > entries(count - 1).Timestamp Then Return -1
@@ -263,16 +264,16 @@ Friend Class CachedSegment
 End Class
 
 ''' <summary>
-''' Shares the index files in memory between the writers and the readers: a(path) gives the
-''' cached index (loaded on first use, counted), b releases it, d drops it before its file is
-''' deleted.
+''' Shares the index files in memory between the writers and the readers: Acquire(path) gives
+''' the cached index (loaded on first use, counted), Release releases it, Forget drops it before its
+''' file is deleted.
 ''' </summary>
 Friend Class TempFileTracker
     Implements IDisposable
 
     Private ReadOnly m_Cache As New Dictionary(Of String, CachedSegment)(StringComparer.OrdinalIgnoreCase)
 
-    Public Function a(ByVal path As String, ByVal isAudio As Boolean, ByVal live As Boolean) As CachedSegment
+    Public Function Acquire(ByVal path As String, ByVal isAudio As Boolean, ByVal live As Boolean) As CachedSegment
         SyncLock m_Cache
             Dim segment As CachedSegment = Nothing
             If Not m_Cache.TryGetValue(path, segment) Then
@@ -294,7 +295,7 @@ Friend Class TempFileTracker
         End SyncLock
     End Sub
 
-    Public Sub b(ByVal segment As CachedSegment)
+    Public Sub Release(ByVal segment As CachedSegment)
         If segment Is Nothing Then Return
         SyncLock m_Cache
             segment.References -= 1
@@ -303,7 +304,7 @@ Friend Class TempFileTracker
         End SyncLock
     End Sub
 
-    Public Sub d(ByVal path As String)
+    Public Sub Forget(ByVal path As String)
         SyncLock m_Cache
             m_Cache.Remove(path)
         End SyncLock

@@ -53,7 +53,7 @@ Friend MustInherit Class SegmentReader
 
         If Not previous Is Nothing And _ownsSegment Then
             _ownsSegment = False
-            _owner.TempFiles.b(previous)
+            _owner.TempFiles.Release(previous)
         End If
 
     End Sub
@@ -67,16 +67,16 @@ Friend MustInherit Class SegmentReader
         If _ownedSegment Is Nothing Then
             Dim x As Int32
 
-            x = _segmentIndex.b - 1
+            x = _segmentIndex.Count - 1
 
             Dim pv As SegmentInfo
 
             Dim bt As String
 
             Do Until x < 0
-                pv = _segmentIndex.d(x)
+                pv = _segmentIndex.GetAt(x)
 
-                bt = pv.b(_previewMode)
+                bt = pv.IndexPath(_previewMode)
 
                 If File.Exists(bt) Then Exit Do
 
@@ -86,7 +86,7 @@ Friend MustInherit Class SegmentReader
 
             If x < 0 Then Exit Sub
 
-            _ownedSegment = _owner.TempFiles.a(bt, _previewMode, False)
+            _ownedSegment = _owner.TempFiles.Acquire(bt, _previewMode, False)
 
             _ownsSegment = True
         End If
@@ -147,7 +147,7 @@ Friend MustInherit Class SegmentReader
 
     Public Function GetTimeAt(ByVal pos As Int64) As Date
 
-        Dim pv As SegmentInfo = _segmentIndex.a(pos, False)
+        Dim pv As SegmentInfo = _segmentIndex.FindAt(pos, False)
 
         Return GetTime(pv, pos)
 
@@ -166,8 +166,8 @@ Friend MustInherit Class SegmentReader
     Private Function GetTime(ByVal pv As SegmentInfo, ByVal FrameID As Int64) As Date
 
         If pv IsNot Nothing Then
-            FrameID -= pv.cik
-            Return pv.cij.AddMilliseconds(FrameID / 10000)
+            FrameID -= pv.Start
+            Return pv.StartDate.AddMilliseconds(FrameID / 10000)
         End If
 
         Return Date.MinValue
@@ -190,13 +190,13 @@ Friend MustInherit Class SegmentReader
     Protected Overrides Sub DisposeInternal(ByVal disposing As Boolean)
         If disposing Then
             If Not _activeSegment Is Nothing Then
-                _owner.TempFiles.b(_activeSegment)
+                _owner.TempFiles.Release(_activeSegment)
 
                 _activeSegment = Nothing
             End If
 
             If Not _ownedSegment Is Nothing Then
-                If _ownsSegment Then _owner.TempFiles.b(_ownedSegment)
+                If _ownsSegment Then _owner.TempFiles.Release(_ownedSegment)
                 _ownedSegment = Nothing
             End If
         End If

@@ -101,11 +101,11 @@ Public Class AudioTests
             replay.StopRecording()
 
             Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
-            Dim segment As SegmentInfo = session(session.GetAudioSlot()).d(0)
-            Dim index As CachedSegment = CachedSegment.Load(segment.b(True))
-            Dim blocks As IndexEntry() = index.c.Take(index.d).ToArray()
+            Dim segment As SegmentInfo = session(session.GetAudioSlot()).GetAt(0)
+            Dim index As CachedSegment = CachedSegment.Load(segment.IndexPath(True))
+            Dim blocks As IndexEntry() = index.Entries.Take(index.Count).ToArray()
             Assert.True(blocks.Length >= 100, "blocks: " & blocks.Length)
-            Dim data As Byte() = File.ReadAllBytes(segment.c())
+            Dim data As Byte() = File.ReadAllBytes(segment.FilePath())
             Dim peaks As Single() = blocks.Select(Function(b)
                                                       Dim samples(b.Length \ 4 - 1) As Single
                                                       System.Buffer.BlockCopy(data, CInt(b.Offset), samples, 0, b.Length)

@@ -68,12 +68,12 @@ Public Class ReplayTests
             Assert.False(replay.IsRecording())
 
             Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
-            Assert.Equal(1, session(0).b)
-            Dim frames As CachedSegment = CachedSegment.Load(session(0).d(0).b(False))
-            Assert.True(frames.d >= 10, "frames recorded: " & frames.d)
+            Assert.Equal(1, session(0).Count)
+            Dim frames As CachedSegment = CachedSegment.Load(session(0).GetAt(0).IndexPath(False))
+            Assert.True(frames.Count >= 10, "frames recorded: " & frames.Count)
             Dim clips As ChannelInfo() = session.Events.GetAll(0)
             Assert.Single(clips)
-            Assert.True(clips(0).InPoint >= frames.c(0).Timestamp AndAlso clips(0).OutPoint > clips(0).InPoint, clips(0).InPoint & "-" & clips(0).OutPoint)
+            Assert.True(clips(0).InPoint >= frames.Entries(0).Timestamp AndAlso clips(0).OutPoint > clips(0).InPoint, clips(0).InPoint & "-" & clips(0).OutPoint)
         Finally
             f.Close()
         End Try
@@ -126,7 +126,7 @@ Public Class ReplayTests
             DirectCast([Delegate].CreateDelegate(GetType(ThreadStart), replay, "DeleteAll"), ThreadStart)()
             Assert.Empty(recorded.Where(AddressOf File.Exists))
             Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
-            Assert.Equal(0, session(0).b)
+            Assert.Equal(0, session(0).Count)
             Assert.Empty(session.Events.GetAll(0))
             Assert.Equal("Goals", session.Events(0))
         Finally
