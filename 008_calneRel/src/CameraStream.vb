@@ -6,8 +6,9 @@ Imports System.Runtime.InteropServices
 ''' audio block go to the segment's data file, with an entry (time, offset, length) in the video or
 ''' audio index beside it; the indexes are shared in memory with the readers (TempFileTracker) and
 ''' handed to the channels, so a segment can be played while it is recorded. Frames are timed on
-''' the session clock, on the frame grid; audio blocks 100000 ticks apart. e and f count frames and
-''' blocks lost to write errors, g holds the error that stopped the stream, h the segment written.
+''' the session clock, on the frame grid; audio blocks 100000 ticks apart. FailedFrames and FailedBlocks
+''' count frames and blocks lost to write errors, WriteError holds the error that stopped the stream,
+''' Segment the segment written.
 ''' </summary>
 Friend MustInherit Class CameraStream
     Implements IDisposable, RecordingStream
@@ -37,15 +38,15 @@ Friend MustInherit Class CameraStream
     Private m_Recording As Boolean
     Private m_Disposed As Boolean
 
-    Public e As Long
-    Public f As Long
-    Public g As Exception
+    Public FailedFrames As Long
+    Public FailedBlocks As Long
+    Public WriteError As Exception
     ''' <summary>
     ''' Set when frames stopped arriving in time: CheckStreamDiscontinuity restarts the stream, or
-    ''' stops it where c is set.
+    ''' stops it where StopOnDiscontinuity is set.
     ''' </summary>
-    Public d As Boolean
-    Public c As Boolean
+    Public Discontinuous As Boolean
+    Public StopOnDiscontinuity As Boolean
 
     Protected Sub New(ByVal recorder As ReplayRecorder, ByVal index As SegmentIndex, ByVal slot As Integer, ByVal frameSize As Size, ByVal inputFormat As SampleFormat, ByVal pitch As Integer, ByVal frameDuration As Integer, ByVal delay As Integer)
         m_Recorder = recorder
@@ -61,13 +62,13 @@ Friend MustInherit Class CameraStream
     End Sub
 
     ''' <summary>
-    ''' Frames and samples dropped because the source was too slow (a), too fast (c) or out of sync
-    ''' (b, frames only).
+    ''' Frames and samples dropped because the source was too slow (TooSlow), too fast (TooFast) or
+    ''' out of sync (OutOfSync, frames only).
     ''' </summary>
-    Public ReadOnly a As New DropStatistics
-    Public ReadOnly b As New DropStatistics
+    Public ReadOnly FrameDrops As New DropStatistics
+    Public ReadOnly SampleDrops As New DropStatistics
 
-    Public ReadOnly Property h As SegmentInfo
+    Public ReadOnly Property Segment As SegmentInfo
         Get
             Return m_Segment
         End Get
@@ -81,14 +82,14 @@ Friend MustInherit Class CameraStream
 
     Public ReadOnly Property DroppedFrames As Long Implements RecordingStream.DroppedFrames
         Get
-            Return e + a.a + a.b + a.c
+            Return FailedFrames + FrameDrops.TooSlow + FrameDrops.OutOfSync + FrameDrops.TooFast
         End Get
     End Property
 
     Public Sub StartRecording(ByVal startDate As Date, ByVal startTicks As Long)
         SyncLock m_Lock
             Me.CloseSegment()
-            d = False
+            Discontinuous = False
             m_LastFrameTime = startTicks - m_FrameDuration
             m_NextAudioTime = -1
             Me.OpenSegment(startDate, startTicks)
@@ -167,7 +168,7 @@ Friend MustInherit Class CameraStream
             For i As Integer = 1 To frames
                 Me.Write(m_LastFrame, m_LastFrameTime + m_FrameDuration, False)
             Next
-            a.a += frames
+            FrameDrops.TooSlow += frames
         End SyncLock
     End Sub
 
@@ -201,8 +202,8 @@ Friend MustInherit Class CameraStream
                 m_LastFrameTime = time
             End If
         Catch ex As IOException
-            If isAudio Then f += 1 Else e += 1
-            g = ex
+            If isAudio Then FailedBlocks += 1 Else FailedFrames += 1
+            WriteError = ex
         End Try
     End Sub
 
@@ -260,16 +261,16 @@ End Class
 
 ''' <summary>
 ''' A slot of an MPEG session: frames through the encoder (the codec stand-in here), 16-bit stereo
-''' audio. a is the encoder handle the other slots share.
+''' audio. EncoderHandle is the encoder handle the other slots share.
 ''' </summary>
 Friend Class EncodedCameraStream
     Inherits CameraStream
 
-    Public Shadows ReadOnly a As IntPtr
+    Public Shadows ReadOnly EncoderHandle As IntPtr
 
     Public Sub New(ByVal recorder As ReplayRecorder, ByVal index As SegmentIndex, ByVal frameSize As Size, ByVal inputFormat As SampleFormat, ByVal pitch As Integer, ByVal frameDuration As Integer, ByVal order As calneRel.FieldOrder, ByVal bitrate As Integer, ByVal flag As Boolean, ByVal sampleRate As Integer, ByVal bitsPerSample As Integer, ByVal channels As Integer, ByVal isFloat As Boolean, ByVal slot As Integer, ByVal delay As Integer, ByVal sharedHandle As IntPtr, ByVal extraFlag As Boolean)
         MyBase.New(recorder, index, slot, frameSize, inputFormat, pitch, frameDuration, delay)
-        a = sharedHandle
+        EncoderHandle = sharedHandle
     End Sub
 
     Public Sub New(ByVal recorder As ReplayRecorder, ByVal index As SegmentIndex, ByVal sampleRate As Integer, ByVal bitsPerSample As Integer, ByVal channels As Integer, ByVal isFloat As Boolean, ByVal slot As Integer, ByVal delay As Integer)
@@ -279,12 +280,12 @@ Friend Class EncodedCameraStream
 End Class
 
 ''' <summary>
-''' Counts of dropped frames or samples: a source too slow, b out of sync, c source too fast.
+''' Counts of dropped frames or samples: source too slow, out of sync, source too fast.
 ''' </summary>
 Friend Class DropStatistics
-    Public a As Long
-    Public b As Long
-    Public c As Long
+    Public TooSlow As Long
+    Public OutOfSync As Long
+    Public TooFast As Long
 End Class
 
 ''' <summary>

@@ -693,7 +693,7 @@ Friend Class ReplayRecorder
         ' itself is reconfigured, it was cleared just above and gets no shared handle.
         If (Me.m_Streams(0) IsNot Nothing) AndAlso TypeOf Me.m_Streams(0) Is EncodedCameraStream Then
             Dim firstStream As EncodedCameraStream = TryCast(Me.m_Streams(0), EncodedCameraStream)
-            sharedHandle = firstStream.a
+            sharedHandle = firstStream.EncoderHandle
         End If
         If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
             ' A sample rate of 0 means no audio format was given; all four audio settings take the
@@ -787,31 +787,31 @@ Friend Class ReplayRecorder
                     Dim stats As DropStatistics = Nothing
                     Me.WriteLog("  Camera " & index + 1)
                     Me.WriteLog("   Dropped Frames")
-                    ' The frame total adds e and the a, c and b of stats; the sample total below
-                    ' leaves out b.
+                    ' The frame total adds FailedFrames and the TooSlow, TooFast and OutOfSync of stats;
+                    ' the sample total below leaves out OutOfSync.
                     Dim total As Long = 0
-                    Me.WriteLog("    -DueToCPUOrDisk: " & Me.m_Streams(index).e)
-                    total = 0 + Me.m_Streams(index).e
-                    stats = Me.m_Streams(index).a
+                    Me.WriteLog("    -DueToCPUOrDisk: " & Me.m_Streams(index).FailedFrames)
+                    total = 0 + Me.m_Streams(index).FailedFrames
+                    stats = Me.m_Streams(index).FrameDrops
                     If stats IsNot Nothing Then
-                        Me.WriteLog("    -SourceTooSlow: " & stats.a)
-                        Me.WriteLog("    -SourceTooFast: " & stats.c)
-                        Me.WriteLog("    -AVSync: " & stats.b)
-                        total += stats.a
-                        total += stats.c
-                        total += stats.b
+                        Me.WriteLog("    -SourceTooSlow: " & stats.TooSlow)
+                        Me.WriteLog("    -SourceTooFast: " & stats.TooFast)
+                        Me.WriteLog("    -AVSync: " & stats.OutOfSync)
+                        total += stats.TooSlow
+                        total += stats.TooFast
+                        total += stats.OutOfSync
                     End If
                     Me.WriteLog("    Total: " & total)
                     Me.WriteLog("   Dropped Samples")
-                    stats = Me.m_Streams(index).b
+                    stats = Me.m_Streams(index).SampleDrops
                     total = 0
-                    Me.WriteLog("    -DueToCPUOrDisk: " & Me.m_Streams(index).f)
-                    total = 0 + Me.m_Streams(index).f
+                    Me.WriteLog("    -DueToCPUOrDisk: " & Me.m_Streams(index).FailedBlocks)
+                    total = 0 + Me.m_Streams(index).FailedBlocks
                     If stats IsNot Nothing Then
-                        Me.WriteLog("    -SourceTooSlow: " & stats.a)
-                        Me.WriteLog("    -SourceTooFast: " & stats.c)
-                        total += stats.a
-                        total += stats.c
+                        Me.WriteLog("    -SourceTooSlow: " & stats.TooSlow)
+                        Me.WriteLog("    -SourceTooFast: " & stats.TooFast)
+                        total += stats.TooSlow
+                        total += stats.TooFast
                     End If
                     Me.WriteLog("    Total: " & total)
                 End If
@@ -1011,9 +1011,9 @@ Friend Class ReplayRecorder
         If Me.m_Recording Then
             Dim failed As Boolean = False
             For index As Integer = 0 To Me.m_Streams.Length - 1
-                If (Me.m_Streams(index) IsNot Nothing) AndAlso (Me.m_Streams(index).g IsNot Nothing) Then
+                If (Me.m_Streams(index) IsNot Nothing) AndAlso (Me.m_Streams(index).WriteError IsNot Nothing) Then
                     Me.WriteLog("StreamError: " & index + 1)
-                    Me.WriteLog(Me.m_Streams(index).g.ToString())
+                    Me.WriteLog(Me.m_Streams(index).WriteError.ToString())
                     failed = True
                 End If
             Next
@@ -1032,8 +1032,8 @@ Friend Class ReplayRecorder
                     ' Each stream gets its own Try, so one failure does not stop the others from
                     ' being checked; any failure then stops the whole recording.
                     Try
-                        If Me.m_Streams(index).d Then
-                            If Me.m_Streams(index).c Then
+                        If Me.m_Streams(index).Discontinuous Then
+                            If Me.m_Streams(index).StopOnDiscontinuity Then
                                 Me.m_Streams(index).StopRecording()
                                 Me.WriteLog("StreamDiscontinuityStop: " & index + 1)
                             Else
@@ -1107,7 +1107,7 @@ Friend Class ReplayRecorder
                             ' m_SegmentLock keeps CheckSegment from moving that stream on while
                             ' this check and the deletion run. Continue For leaves the SyncLock
                             ' block and releases the lock.
-                            If (Me.m_Streams(index) IsNot Nothing) AndAlso Object.ReferenceEquals(segment, Me.m_Streams(index).h) Then
+                            If (Me.m_Streams(index) IsNot Nothing) AndAlso Object.ReferenceEquals(segment, Me.m_Streams(index).Segment) Then
                                 Continue For
                             End If
                             'Send a notification
