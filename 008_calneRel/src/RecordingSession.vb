@@ -51,7 +51,7 @@ Friend Class RecordingSession
     ''' <summary>
     ''' The colour settings of the 8 camera shaders as XML.
     ''' </summary>
-    Public w As String = ""
+    Public VideoShaders As String = ""
 
     ''' <summary>
     ''' Opens the session stored at settingsFile; a missing file is a new session when create is
@@ -181,7 +181,7 @@ Friend Class RecordingSession
     ''' <summary>
     ''' The name of event list index.
     ''' </summary>
-    Public Function l(ByVal index As Integer) As String
+    Public Function GetEventListName(ByVal index As Integer) As String
         Return m_Events(index)
     End Function
 
@@ -291,7 +291,7 @@ Friend Class RecordingSession
     ''' <summary>
     ''' Whether channel A (0) or B (1) shows the live picture while it is not playing.
     ''' </summary>
-    Public Property ai(ByVal channel As Integer) As Boolean
+    Public Property OutputVisible(ByVal channel As Integer) As Boolean
         Get
             Return m_OutputVisible(channel)
         End Get
@@ -341,7 +341,7 @@ Friend Class RecordingSession
     ''' <summary>
     ''' The audio format of the session's recordings.
     ''' </summary>
-    Public Function f() As AudioFormat
+    Public Function GetAudioFormat() As AudioFormat
         If Format.FileFormat = ReplayFileFormat.VMXAVI Then Return New AudioFormat(48000, 32, 4, AudioStreamSampleType.Float, AudioStreamChannelLayout.Default)
         Return New AudioFormat(48000, 16, 2, AudioStreamSampleType.PCM, AudioStreamChannelLayout.Default)
     End Function
@@ -394,7 +394,7 @@ Friend Class RecordingSession
     ''' <summary>
     ''' The events and audio of the session go; the list names and settings stay.
     ''' </summary>
-    Public Sub s()
+    Public Sub ClearEventsAndAudio()
         Me.ClearEvents()
         Me.ClearAudio()
     End Sub
@@ -426,7 +426,7 @@ Friend Class RecordingSession
                     writer.WriteAttributeString(pair.Key, pair.Value)
                 Next
                 writer.WriteEndElement()
-                writer.WriteElementString("videoShaders", If(w, ""))
+                writer.WriteElementString("videoShaders", If(VideoShaders, ""))
                 writer.WriteStartElement("tags")
                 For Each tag As String In If(Tags, New String() {})
                     writer.WriteElementString("tag", tag)
@@ -505,7 +505,7 @@ Friend Class RecordingSession
             m_CameraSelection(1) = getInt("cameraB", 1)
         End If
         Dim shaders As XmlNode = root.SelectSingleNode("videoShaders")
-        If shaders IsNot Nothing Then w = shaders.InnerText
+        If shaders IsNot Nothing Then VideoShaders = shaders.InnerText
         Tags = root.SelectNodes("tags/tag").Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToArray()
         Dim slotNodes As XmlNodeList = root.SelectNodes("slot")
         For index As Integer = 0 To Math.Min(SlotCount, slotNodes.Count) - 1

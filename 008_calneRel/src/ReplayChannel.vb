@@ -94,11 +94,11 @@ Friend Class ReplayChannel
 
     Public Property OutputVisible As Boolean
         Get
-            Return _session.ai(ChannelNumber)
+            Return _session.OutputVisible(ChannelNumber)
         End Get
         Set(value As Boolean)
-            If _session.ai(ChannelNumber) <> value Then
-                _session.ai(ChannelNumber) = value
+            If _session.OutputVisible(ChannelNumber) <> value Then
+                _session.OutputVisible(ChannelNumber) = value
                 RequestRefresh()
             End If
         End Set
@@ -737,7 +737,7 @@ Friend Class ReplayChannel
         _audioBufferTicks = AppState.Host.AudioLatency + _bufferFrames * _recorder.FrameDurationTicks
         _player = New ReplayAudioPlayer(AppState.Buffer.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
         _player.Stream.AutoPlay = False
-        _player.Stream.SetFormat(_session.f())
+        _player.Stream.SetFormat(_session.GetAudioFormat())
         DirectCast(_player, AudioConfig).c = True
         UpdateMuteState()
     End Sub
@@ -939,7 +939,7 @@ Friend Class ReplayChannel
             Dim secondShader As VideoShader2 = _recorder.VideoShaders(_selectedAngles(1))
             shader = _recorder.VideoShaders(_selectedAngles(0))
             ' When output is hidden, both angles draw through the fallback shader.
-            If Not _session.ai(ChannelNumber) Then
+            If Not _session.OutputVisible(ChannelNumber) Then
                 shader = _recorder.FallbackShader
                 secondShader = _recorder.FallbackShader
             End If
@@ -1216,7 +1216,7 @@ Friend Class ReplayChannel
             ' At zero speed the duration is shown as dashes.
             If currentSpeed = 0 Then durationText = "--:--.--"
             eventsLabel = eventsLabel & "   " & (clipIndex + 1).ToString("00") & "/" & clipCount.ToString("00") & " Clips   " & label & durationText
-            clipLabel = _session.l(clip.g)
+            clipLabel = _session.GetEventListName(clip.g)
             Dim inTime As New Date
             Dim outTime As New Date
             ' The in offset is positive after the in point. The out offset counts down to clip.a.

@@ -287,8 +287,8 @@ Friend Class ReplayRecorder
     ''' </summary>
     Private Sub LoadVideoShaders()
         Dim document As XmlDocument = New XmlDocument()
-        If Not String.IsNullOrEmpty(Me.m_Session.w) Then
-            document.LoadXml(Me.m_Session.w)
+        If Not String.IsNullOrEmpty(Me.m_Session.VideoShaders) Then
+            document.LoadXml(Me.m_Session.VideoShaders)
         End If
         Dim shaderNodes As XmlNodeList = document.SelectNodes("//videoShader")
         Me.m_VideoShaders = New VideoShader2(ReplayRecorder.MaxChannelOutputs - 1) {}
@@ -318,7 +318,7 @@ Friend Class ReplayRecorder
             AppState.Scheduler.WriteSettings(Me.m_VideoShaders(index), node)
             document.DocumentElement.AppendChild(node)
         Next
-        Me.m_Session.w = document.OuterXml
+        Me.m_Session.VideoShaders = document.OuterXml
         Me.m_Session.m()
     End Sub
 
@@ -471,7 +471,7 @@ Friend Class ReplayRecorder
             Dim audioData As System.IO.MemoryStream
             Dim path As String
             Using reader As AudioFileReader = New AudioFileReader(musicFile)
-                Dim targetFormat As AudioFormat = Me.m_Session.f()
+                Dim targetFormat As AudioFormat = Me.m_Session.GetAudioFormat()
                 audioData = reader.a(targetFormat)
                 path = Me.GetMusicFilePath()
                 ' Checked before the target file is opened, so a file that is too short leaves the
@@ -1164,7 +1164,7 @@ Friend Class ReplayRecorder
                     End If
                 Next
                 Me.m_Session.r(True)
-                Me.m_Session.s()
+                Me.m_Session.ClearEventsAndAudio()
                 Me.m_Session.m()
             End SyncLock
         End If
@@ -1305,7 +1305,7 @@ Friend Class ReplayRecorder
     End Sub
 
     Private Function GetItemName(info As ChannelInfo) As String
-        Return Me.m_Session.l(info.g)
+        Return Me.m_Session.GetEventListName(info.g)
     End Function
 
     Private Function GetItemStart(info As ChannelInfo) As String
