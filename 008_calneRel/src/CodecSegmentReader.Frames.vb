@@ -5,7 +5,7 @@ Partial Class CodecSegmentReader
     ''' A UYVY frame of the size in unmanaged memory, freed in DisposeInternal (or by the channel
     ''' for its composite frame).
     ''' </summary>
-    Public Function a(ByVal size As Size) As FrameInfo
+    Public Function NewFrame(ByVal size As Size) As FrameInfo
         Return CodecHelpers.NewFrame(size)
     End Function
 

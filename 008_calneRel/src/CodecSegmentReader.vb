@@ -44,12 +44,12 @@ Partial Class CodecSegmentReader
 
             _codec = CodecHelpers.CreateCodec(ss, segid)
 
-            _frame = a(ss)
+            _frame = NewFrame(ss)
 
             ' The preview frame is one eighth of the session size in each dimension.
             Dim ssU As Size = GetPreviewSize(ss)
 
-            _previewFrame = a(ssU)
+            _previewFrame = NewFrame(ssU)
 
             StartQueue()
         End If

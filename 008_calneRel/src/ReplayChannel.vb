@@ -1347,7 +1347,7 @@ Friend Class ReplayChannel
             _alphaEnabled = _session.ag
             codecReader = DirectCast(_syncVideoReader, CodecSegmentReader)
             ' The composite frame's memory is released with FreeHGlobal in DisposeInternal.
-            _compositeFrame = codecReader.a(_session.d.cht)
+            _compositeFrame = codecReader.NewFrame(_session.d.cht)
             CodecHelpers.FillBlack(_compositeFrame.Pointer, _compositeFrame.Width)
         Else
             _syncVideoReader = New PcmSegmentReader(_recorder, _session(0), _session.d.b, False, 0, previousRGB)
