@@ -2,8 +2,8 @@
 ''' One replay event (clip) in one of the session's 20 event lists: in and out point in session
 ''' ticks (100 ns; an out point of Long.MaxValue is open, a mark still pending), the cameras it
 ''' plays, a text per camera column, its list, speed and repeat count. The engine uses the short
-''' names (cid, cie, cig, cih, g, b, c, f), the input and the panel the long ones; both stand for
-''' the same fields. Copies made for playback (one per camera) point back through Source.
+''' names (cid, cie, cig, g), the input and the panel the long ones; both stand for the same
+''' fields. Copies made for playback (one per camera) point back through Source.
 ''' </summary>
 Friend Class ChannelInfo
     Implements ICloneable
@@ -30,7 +30,7 @@ Friend Class ChannelInfo
     ''' <summary>
     ''' How many times the event plays in a row.
     ''' </summary>
-    Public f As Integer = 1
+    Public RepeatCount As Integer = 1
 
     Public Property cid As Long
         Get
@@ -77,7 +77,7 @@ Friend Class ChannelInfo
     ''' <summary>
     ''' One text per camera column of the event list.
     ''' </summary>
-    Public Property cih As String()
+    Public Property Texts As String()
         Get
             Return m_Texts
         End Get
@@ -90,10 +90,10 @@ Friend Class ChannelInfo
     ''' The text column the event's own camera fills: the camera of a playback copy, else the first
     ''' camera it plays.
     ''' </summary>
-    Public ReadOnly Property cif As Integer
+    Public ReadOnly Property TextColumn As Integer
         Get
             If Camera >= 0 Then Return Camera
-            Return Me.a()
+            Return Me.StartCamera()
         End Get
     End Property
 
@@ -109,7 +109,7 @@ Friend Class ChannelInfo
     ''' <summary>
     ''' The camera the event starts on: the copy's camera, else the first one set, else 0.
     ''' </summary>
-    Public Function a() As Integer
+    Public Function StartCamera() As Integer
         If Camera >= 0 Then Return Camera
         For i As Integer = 0 To m_Cameras.Length - 1
             If m_Cameras(i) Then Return i
@@ -132,7 +132,7 @@ Friend Class ChannelInfo
     ''' <summary>
     ''' The speed in percent, 100 while the event has none of its own.
     ''' </summary>
-    Public ReadOnly Property b As Integer
+    Public ReadOnly Property SpeedPercent As Integer
         Get
             If m_Speed < 0 Then Return 100
             Return m_Speed
@@ -142,7 +142,7 @@ Friend Class ChannelInfo
     ''' <summary>
     ''' Sets the speed in percent, 0 to 100; -1 (or less) clears it.
     ''' </summary>
-    Public Sub c(ByVal percent As Integer)
+    Public Sub SetSpeedPercent(ByVal percent As Integer)
         If percent < 0 Then
             m_Speed = DefaultSpeed
         Else
@@ -155,14 +155,14 @@ Friend Class ChannelInfo
     ''' </summary>
     Public ReadOnly Property SpeedFactor As Single
         Get
-            Return CSng(Me.b / 100)
+            Return CSng(Me.SpeedPercent / 100)
         End Get
     End Property
 
     ''' <summary>
     ''' True when the event has a speed of its own.
     ''' </summary>
-    Public Function d() As Boolean
+    Public Function HasOwnSpeed() As Boolean
         Return m_Speed >= 0
     End Function
 
@@ -210,7 +210,7 @@ Friend Class ChannelInfo
         writer.WriteAttributeString("out", OutPoint.ToString(Globalization.CultureInfo.InvariantCulture))
         writer.WriteAttributeString("id", Id.ToString(Globalization.CultureInfo.InvariantCulture))
         writer.WriteAttributeString("speed", m_Speed.ToString(Globalization.CultureInfo.InvariantCulture))
-        writer.WriteAttributeString("repeat", f.ToString(Globalization.CultureInfo.InvariantCulture))
+        writer.WriteAttributeString("repeat", RepeatCount.ToString(Globalization.CultureInfo.InvariantCulture))
         writer.WriteAttributeString("cameras", String.Join(",", m_Cameras.Select(Function(x) If(x, "1", "0"))))
         For Each text As String In m_Texts
             writer.WriteElementString("text", If(text, ""))
@@ -225,7 +225,7 @@ Friend Class ChannelInfo
         result.OutPoint = Long.Parse(node.GetAttribute("out"), culture)
         Integer.TryParse(node.GetAttribute("id"), Globalization.NumberStyles.Integer, culture, result.Id)
         If Not Integer.TryParse(node.GetAttribute("speed"), Globalization.NumberStyles.Integer, culture, result.m_Speed) Then result.m_Speed = DefaultSpeed
-        If Not Integer.TryParse(node.GetAttribute("repeat"), Globalization.NumberStyles.Integer, culture, result.f) Then result.f = 1
+        If Not Integer.TryParse(node.GetAttribute("repeat"), Globalization.NumberStyles.Integer, culture, result.RepeatCount) Then result.RepeatCount = 1
         Dim flags As String() = node.GetAttribute("cameras").Split(","c)
         For i As Integer = 0 To Math.Min(flags.Length, CameraSlots) - 1
             result.m_Cameras(i) = flags(i) = "1"

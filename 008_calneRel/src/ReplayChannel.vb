@@ -186,7 +186,7 @@ Friend Class ReplayChannel
             If playlast AndAlso _selectedClips.Length > 0 Then
                 ' If the renderer is busy, playback is stopped before seeking to the new clip.
                 If m_RenderState.EventsPlaying() Then Play()
-                Dim clipAngle As Integer = _selectedClips(0).a()
+                Dim clipAngle As Integer = _selectedClips(0).StartCamera()
                 ' -1 tells SeekTo to keep the current angle, so the clip's angle is passed only
                 ' when it differs.
                 If clipAngle = _angle Then clipAngle = -1
@@ -293,7 +293,7 @@ Friend Class ReplayChannel
         Dim clip As ChannelInfo = GetSelectedClip()
         If clip IsNot Nothing Then
             ' Zero is stored as -1; other values become a percentage, so 0.5 becomes 50.
-            If value = 0 Then clip.c(-1) Else clip.c(CInt(value * 100))
+            If value = 0 Then clip.SetSpeedPercent(-1) Else clip.SetSpeedPercent(CInt(value * 100))
             Dim args As New ReplayEventArgs(ReplayChange.j)
             args.h = clip
             [RaiseEvent](args)
@@ -1195,8 +1195,8 @@ Friend Class ReplayChannel
                 If clipSpeed <= 0 Then clipSpeed = 0.01F
                 Dim gap As Long = m_RenderState.TransitionGap(1.0F)
                 For Each item In clips
-                    If item.d() Then clipSpeed = item.SpeedFactor
-                    Dim repeats As Integer = item.f
+                    If item.HasOwnSpeed() Then clipSpeed = item.SpeedFactor
+                    Dim repeats As Integer = item.RepeatCount
                     Dim length As Long = item.Length
                     For x = 0 To repeats - 1
                         ' Duration is length / speed for each repeat plus a gap after each, and

@@ -241,11 +241,11 @@ Partial Friend Class ReplayControl
 
             ' A negative col falls back to the item's own cif value. A col beyond the length of
             ' cih is silently ignored.
-            If col < 0 Then col = tfile.cif
-            If tfile.cih IsNot Nothing AndAlso tfile.cih.Length > col Then
+            If col < 0 Then col = tfile.TextColumn
+            If tfile.Texts IsNot Nothing AndAlso tfile.Texts.Length > col Then
                 ' Writes only on a real change, which avoids needless redraws.
-                If tfile.cih(col) <> text Then
-                    tfile.cih(col) = text
+                If tfile.Texts(col) <> text Then
+                    tfile.Texts(col) = text
                     ' The first five subitems hold other columns, so text column col is shown at
                     ' subitem 5 + col.
                     index.SubItems(5 + col).Text = text
@@ -689,9 +689,9 @@ foundit:
 
             ElseIf e.a = 4 Then
                 ' The change is five times e.b, added to e.c.b.
-                change = e.c.b + (e.b * 5)
+                change = e.c.SpeedPercent + (e.b * 5)
 
-                e.c.c(change)
+                e.c.SetSpeedPercent(change)
 
                 RaiseEvent ButtonPressed(Me, EventArgs.Empty)
 

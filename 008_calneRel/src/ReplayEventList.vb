@@ -206,7 +206,7 @@ Friend Class ReplayEventList
     Private Sub BeginEdit(ByVal item As ListViewItem)
         Dim clip As ChannelInfo = TryCast(item.Tag, ChannelInfo)
         If clip Is Nothing Then Return
-        Dim column As Integer = FirstCameraColumn + clip.cif
+        Dim column As Integer = FirstCameraColumn + clip.TextColumn
         If column >= item.SubItems.Count Then Return
         Me.EndEdit(False)
         m_EditItem = item

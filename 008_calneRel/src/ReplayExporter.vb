@@ -80,9 +80,9 @@ Friend Class ReplayExporter
         Dim blocks As New List(Of KeyValuePair(Of Long, Byte()))
         For Each clip As ChannelInfo In clips
             If clip.OutPoint = Long.MaxValue Then Continue For
-            Dim slot As SegmentIndex = m_Recorder.Session(clip.a())
+            Dim slot As SegmentIndex = m_Recorder.Session(clip.StartCamera())
             Me.ReadEntries(slot, clip.InPoint, clip.OutPoint, False, frames)
-            Me.ReadEntries(m_Recorder.Session(m_Recorder.Session.GetAudioReaderIndex(m_Recorder.Session.AudioSource, clip.a())), clip.InPoint, clip.OutPoint, True, blocks)
+            Me.ReadEntries(m_Recorder.Session(m_Recorder.Session.GetAudioReaderIndex(m_Recorder.Session.AudioSource, clip.StartCamera())), clip.InPoint, clip.OutPoint, True, blocks)
         Next
         Using writer As New BinaryWriter(File.Create(fileName))
             writer.Write("VMXCLIP".ToCharArray())

@@ -222,7 +222,7 @@ Friend Class ReplayPlayState
             Dim clip As ChannelInfo = m_Clips(m_ClipIndex)
             If clip.OutPoint = Long.MaxValue OrElse time < clip.OutPoint Then Return
             m_Repeat += 1
-            If m_Repeat >= Math.Max(1, clip.f) Then
+            If m_Repeat >= Math.Max(1, clip.RepeatCount) Then
                 m_Repeat = 0
                 m_ClipIndex += 1
                 If m_ClipIndex >= m_Clips.Length AndAlso Looping Then m_ClipIndex = 0
@@ -248,8 +248,8 @@ Friend Class ReplayPlayState
     ''' </summary>
     Private Sub StartClip(ByVal clip As ChannelInfo)
         m_Channel.SetPositionFloor(clip.InPoint)
-        m_PendingAngle = clip.a()
-        If clip.d() Then m_PendingSpeed = Math.Max(0.01F, clip.SpeedFactor) Else m_PendingSpeed = m_Speed
+        m_PendingAngle = clip.StartCamera()
+        If clip.HasOwnSpeed() Then m_PendingSpeed = Math.Max(0.01F, clip.SpeedFactor) Else m_PendingSpeed = m_Speed
     End Sub
 
     ''' <summary>
@@ -353,12 +353,12 @@ Friend Class ReplayPlayState
     End Function
 
     Private Function ClipSpeed(ByVal clip As ChannelInfo) As Single
-        If clip.d() Then Return Math.Max(0.01F, clip.SpeedFactor)
+        If clip.HasOwnSpeed() Then Return Math.Max(0.01F, clip.SpeedFactor)
         Return Math.Max(0.01F, m_Speed)
     End Function
 
     Private Function ClipTicks(ByVal clip As ChannelInfo) As Long
-        Return CLng(clip.Length * Math.Max(1, clip.f) / Me.ClipSpeed(clip))
+        Return CLng(clip.Length * Math.Max(1, clip.RepeatCount) / Me.ClipSpeed(clip))
     End Function
 
     ''' <summary>
@@ -381,8 +381,8 @@ Friend Class ReplayPlayState
             m_Requests.Enqueue(New SeekRequest With {.Position = playable(0).InPoint, .FlushAudio = True, .FlushFrames = True})
             m_Position = playable(0).InPoint
             m_Playing = True
-            m_PendingAngle = If(playable(0).Camera >= 0 OrElse playable(0).Cameras.Any(Function(x) x), playable(0).a(), angle)
-            If playable(0).d() Then m_PendingSpeed = Math.Max(0.01F, playable(0).SpeedFactor) Else m_PendingSpeed = m_Speed
+            m_PendingAngle = If(playable(0).Camera >= 0 OrElse playable(0).Cameras.Any(Function(x) x), playable(0).StartCamera(), angle)
+            If playable(0).HasOwnSpeed() Then m_PendingSpeed = Math.Max(0.01F, playable(0).SpeedFactor) Else m_PendingSpeed = m_Speed
         End SyncLock
         If music Then Me.StartMusic()
         m_Loading = False

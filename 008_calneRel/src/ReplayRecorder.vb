@@ -1266,7 +1266,7 @@ Friend Class ReplayRecorder
                 ' A case-insensitive substring match against any cih text; an empty filter shows
                 ' every item.
                 If Not String.IsNullOrEmpty(filter) Then
-                    For Each text As String In info.cih
+                    For Each text As String In info.Texts
                         If text.ToLower().Contains(filter.ToLower()) Then
                             matches = True
                             Exit For
@@ -1286,7 +1286,7 @@ Friend Class ReplayRecorder
                     ' Columns are name, start, end, duration, progress and eight cih texts, so cih
                     ' must hold at least eight entries.
                     For column As Integer = 0 To 7
-                        listItem.SubItems.Add(info.cih(column))
+                        listItem.SubItems.Add(info.Texts(column))
                     Next
                     If selected.Contains(info) Then
                         listItem.Selected = True
@@ -1339,8 +1339,8 @@ Friend Class ReplayRecorder
     End Function
 
     Private Function GetItemProgress(info As ChannelInfo) As String
-        If info.d() Then
-            Return info.b.ToString & "%"
+        If info.HasOwnSpeed() Then
+            Return info.SpeedPercent.ToString & "%"
         End If
         Return "--"
     End Function
