@@ -1763,7 +1763,7 @@ Partial Friend Class ReplayControl
         Me.ChannelList.Location = New System.Drawing.Point(0, 75)
         Me.ChannelList.Name = "lstReplayEvents"
         Me.ChannelList.OwnerDraw = True
-        Me.ChannelList.a = 0
+        Me.ChannelList.PickedCamera = 0
         Me.ChannelList.Size = New System.Drawing.Size(1160, 106)
         Me.ChannelList.TabIndex = 8
         Me.ChannelList.UseCompatibleStateImageBehavior = False

@@ -144,7 +144,7 @@ Partial Friend Class ReplayControl
     End Sub
 
     Private Sub ListView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ChannelList.MouseDown
-        If e.Button = System.Windows.Forms.MouseButtons.Right AndAlso Not ChannelList.h(e.Location) Then
+        If e.Button = System.Windows.Forms.MouseButtons.Right AndAlso Not ChannelList.IsOnHeader(e.Location) Then
             ListContextMenu.Show(ChannelList, e.Location)
         End If
     End Sub
@@ -157,7 +157,7 @@ Partial Friend Class ReplayControl
     End Sub
 
 
-    Private Sub File_List_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChannelList.f
+    Private Sub File_List_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChannelList.EventSelected
         RaiseEvent RecordStopped(Me, EventArgs.Empty)
     End Sub
 
@@ -205,13 +205,13 @@ Partial Friend Class ReplayControl
 
     Private Sub File_List_FileChanged(ByVal sender As Object, ByVal e As ChannelChangeEventArgs) Handles ChannelList.TextEdited
 
-        SetSelectedText(e.e, -1)
+        SetSelectedText(e.Text, -1)
 
         File_List_FocusList()
 
     End Sub
 
-    Private Sub File_List_Command(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChannelList.c
+    Private Sub File_List_Command(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChannelList.UnhandledKeyDown
         RaiseEvent FocusChanged(sender, e)
     End Sub
 
@@ -275,9 +275,9 @@ Partial Friend Class ReplayControl
         Else : Return 1
         End If
     End Function
-    Private Sub Figure_Start1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChannelList.e
+    Private Sub Figure_Start1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChannelList.CameraPicked
 
-        _speedSteps(isStartColumnIndex()) = ChannelList.a
+        _speedSteps(isStartColumnIndex()) = ChannelList.PickedCamera
 
 
         RefreshChannels()
@@ -633,9 +633,9 @@ foundit:
         End If
     End Sub
 
-    Private Sub File_List_Adjust(ByVal sender As System.Object, ByVal e As ChannelChangeEventArgs) Handles ChannelList.g
+    Private Sub File_List_Adjust(ByVal sender As System.Object, ByVal e As ChannelChangeEventArgs) Handles ChannelList.ValueNudged
 
-        If e.c IsNot Nothing Then
+        If e.Clip IsNot Nothing Then
             ' Rounds 5,000,000 down or up to a whole number of frame durations. With
             ' FrameDurationTicks 400,000 the quotient is 12.5, which CType rounds to the even
             ' value 12, so the step is 4,800,000. A zero frame duration makes the quotient
@@ -648,57 +648,57 @@ foundit:
 
             ' Long.MaxValue marks an end point that is not set yet. It is replaced with a real end
             ' one step after the start so the comparisons below have a finite bound.
-            If e.c.cie = Long.MaxValue Then
+            If e.Clip.cie = Long.MaxValue Then
 
-                e.c.cie = e.c.cid + stepSize
+                e.Clip.cie = e.Clip.cid + stepSize
 
             End If
 
             Dim change As Long = 0
 
 
-            If e.a = 1 Then
+            If e.Kind = 1 Then
                 'IN
-                If e.b > 0 Then
-                    change = e.c.cid + stepSize
-                ElseIf e.b < 0 Then
-                    change = e.c.cid - stepSize
+                If e.Direction > 0 Then
+                    change = e.Clip.cid + stepSize
+                ElseIf e.Direction < 0 Then
+                    change = e.Clip.cid - stepSize
                 End If
 
                 'check change with end point
-                If change < e.c.cie Then
+                If change < e.Clip.cie Then
                     ' The in point moves only while it stays before the end point. A rejected move
                     ' changes nothing and requests no refresh.
-                    e.c.cid = change
+                    e.Clip.cid = change
                     ' The refresh position is measured from OldestSegmentTicks, not from zero.
-                    RequestRefresh(e.c.cid - _host.OldestSegmentTicks)
+                    RequestRefresh(e.Clip.cid - _host.OldestSegmentTicks)
                 End If
-            ElseIf e.a = 2 Then
+            ElseIf e.Kind = 2 Then
                 'OUT
-                If e.b > 0 Then
-                    change = e.c.cie + stepSize
-                ElseIf e.b < 0 Then
-                    change = e.c.cie - stepSize
+                If e.Direction > 0 Then
+                    change = e.Clip.cie + stepSize
+                ElseIf e.Direction < 0 Then
+                    change = e.Clip.cie - stepSize
                 End If
 
                 ' The out point moves only while it stays after the in point.
-                If change > e.c.cid Then
-                    e.c.cie = change
-                    RequestRefresh(e.c.cie - _host.OldestSegmentTicks)
+                If change > e.Clip.cid Then
+                    e.Clip.cie = change
+                    RequestRefresh(e.Clip.cie - _host.OldestSegmentTicks)
                 End If
 
-            ElseIf e.a = 4 Then
+            ElseIf e.Kind = 4 Then
                 ' The change is five times e.b, added to e.c.b.
-                change = e.c.SpeedPercent + (e.b * 5)
+                change = e.Clip.SpeedPercent + (e.Direction * 5)
 
-                e.c.SetSpeedPercent(change)
+                e.Clip.SetSpeedPercent(change)
 
                 RaiseEvent ButtonPressed(Me, EventArgs.Empty)
 
             End If
 
             ' The list item is rewritten on every call, even when the move was rejected.
-            _host.FillListItem(e.d, e.c)
+            _host.FillListItem(e.Item, e.Clip)
 
 
         End If

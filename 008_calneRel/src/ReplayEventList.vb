@@ -1,10 +1,11 @@
 ''' <summary>
 ''' The replay panel's event list: one row per event (name, in, out, duration, speed, then a text
 ''' column per camera), camera cells lit for the cameras the event plays and the column of the
-''' selected camera marked. A click on a camera column header or cell picks that camera (a, event
-''' e); the mouse wheel over the in, out or speed cell nudges it (event g); F2 edits the event's
-''' text in a box with the session tags (TagDropDown to fill them, TextEdited when done); other
-''' keys go to the panel (event c). Selected rows can be dragged onto another row to move them.
+''' selected camera marked. A click on a camera column header or cell picks that camera
+''' (PickedCamera, event CameraPicked); the mouse wheel over the in, out or speed cell nudges it
+''' (event ValueNudged); F2 edits the event's text in a box with the session tags (TagDropDown to
+''' fill them, TextEdited when done); other keys go to the panel (event UnhandledKeyDown). Selected
+''' rows can be dragged onto another row to move them.
 ''' </summary>
 Friend Class ReplayEventList
     Inherits ListView
@@ -15,10 +16,10 @@ Friend Class ReplayEventList
 
     Public Event TextEdited As ChannelChangeHandler
     Public Event TagDropDown As EventHandler
-    Public Event c As EventHandler
-    Public Event e As EventHandler
-    Public Event f As EventHandler
-    Public Event g As ChannelChangeHandler
+    Public Event UnhandledKeyDown As EventHandler
+    Public Event CameraPicked As EventHandler
+    Public Event EventSelected As EventHandler
+    Public Event ValueNudged As ChannelChangeHandler
 
     Private m_Camera As Integer
     Private m_SelectedCamera As Integer
@@ -28,7 +29,7 @@ Friend Class ReplayEventList
     ''' <summary>
     ''' The camera (0 to 7) last picked in the list.
     ''' </summary>
-    Public Property a As Integer
+    Public Property PickedCamera As Integer
         Get
             Return m_Camera
         End Get
@@ -65,7 +66,7 @@ Friend Class ReplayEventList
     ''' True when the point lies above the first row shown, on the column headers (where the
     ''' panel opens no list menu).
     ''' </summary>
-    Public Function h(ByVal location As Point) As Boolean
+    Public Function IsOnHeader(ByVal location As Point) As Boolean
         Return Me.TopItem IsNot Nothing AndAlso location.Y < Me.TopItem.Bounds.Top
     End Function
 
@@ -149,7 +150,7 @@ Friend Class ReplayEventList
         Dim camera As Integer = column - FirstCameraColumn
         If camera < 0 OrElse camera >= ChannelInfo.CameraSlots Then Return
         m_Camera = camera
-        RaiseEvent e(Me, EventArgs.Empty)
+        RaiseEvent CameraPicked(Me, EventArgs.Empty)
     End Sub
 
     ''' <summary>
@@ -165,7 +166,7 @@ Friend Class ReplayEventList
                 Case 4 : kind = 4
             End Select
             If kind <> 0 AndAlso e.Delta <> 0 Then
-                RaiseEvent g(Me, New ChannelChangeEventArgs(kind, Math.Sign(e.Delta), DirectCast(hit.Item.Tag, ChannelInfo), hit.Item, ""))
+                RaiseEvent ValueNudged(Me, New ChannelChangeEventArgs(kind, Math.Sign(e.Delta), DirectCast(hit.Item.Tag, ChannelInfo), hit.Item, ""))
                 Return
             End If
         End If
@@ -187,7 +188,7 @@ Friend Class ReplayEventList
 
     Protected Overrides Sub OnItemSelectionChanged(ByVal e As ListViewItemSelectionChangedEventArgs)
         MyBase.OnItemSelectionChanged(e)
-        If e.IsSelected Then RaiseEvent f(Me, EventArgs.Empty)
+        If e.IsSelected Then RaiseEvent EventSelected(Me, EventArgs.Empty)
     End Sub
 
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
@@ -196,7 +197,7 @@ Friend Class ReplayEventList
             Me.BeginEdit(Me.SelectedItems(0))
             e.Handled = True
         ElseIf Not e.Handled Then
-            RaiseEvent c(Me, e)
+            RaiseEvent UnhandledKeyDown(Me, e)
         End If
     End Sub
 
@@ -243,24 +244,24 @@ Friend Class ReplayEventList
 End Class
 
 ''' <summary>
-''' A change asked for in the event list: a the kind (1 in point, 2 out point, 4 speed, 0 text),
-''' b the direction (+1 or -1), c the event, d its row, e the new text.
+''' A change asked for in the event list: the Kind (1 in point, 2 out point, 4 speed, 0 text),
+''' the Direction (+1 or -1), the event (Clip), its row (Item) and the new Text.
 ''' </summary>
 Friend Class ChannelChangeEventArgs
     Inherits EventArgs
 
-    Public ReadOnly a As Integer
-    Public ReadOnly b As Integer
-    Public ReadOnly c As ChannelInfo
-    Public ReadOnly d As ListViewItem
-    Public ReadOnly e As String
+    Public ReadOnly Kind As Integer
+    Public ReadOnly Direction As Integer
+    Public ReadOnly Clip As ChannelInfo
+    Public ReadOnly Item As ListViewItem
+    Public ReadOnly Text As String
 
     Public Sub New(ByVal kind As Integer, ByVal direction As Integer, ByVal clip As ChannelInfo, ByVal item As ListViewItem, ByVal text As String)
-        a = kind
-        b = direction
-        c = clip
-        d = item
-        e = text
+        Me.Kind = kind
+        Me.Direction = direction
+        Me.Clip = clip
+        Me.Item = item
+        Me.Text = text
     End Sub
 
 End Class
