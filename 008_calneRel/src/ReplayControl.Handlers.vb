@@ -239,8 +239,8 @@ Partial Friend Class ReplayControl
         Dim tfile As ChannelInfo = DirectCast(index.Tag, ChannelInfo)
         If tfile IsNot Nothing Then
 
-            ' A negative col falls back to the item's own cif value. A col beyond the length of
-            ' cih is silently ignored.
+            ' A negative col falls back to the item's own TextColumn value. A col beyond the length of
+            ' Texts is silently ignored.
             If col < 0 Then col = tfile.TextColumn
             If tfile.Texts IsNot Nothing AndAlso tfile.Texts.Length > col Then
                 ' Writes only on a real change, which avoids needless redraws.

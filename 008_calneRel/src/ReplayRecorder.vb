@@ -937,7 +937,7 @@ Friend Class ReplayRecorder
     End Property
 
     ''' <summary>
-    ''' Finds the smallest cik among the first segments of entries 0 to c minus 1. Channels reset to
+    ''' Finds the smallest Start among the first segments of entries 0 to c minus 1. Channels reset to
     ''' the start only when that value changes or after ResetChannels; with no segments nothing
     ''' changes.
     ''' </summary>
@@ -1093,7 +1093,7 @@ Friend Class ReplayRecorder
                 If Me.m_Session(index) Is Nothing Then
                     Continue For
                 End If
-                ' Segments are matched across entries by the chosen segment's cij, so the matching
+                ' Segments are matched across entries by the chosen segment's StartDate, so the matching
                 ' segment of each entry is removed together.
                 Dim segment As SegmentInfo = Me.m_Session(index).FindByDate(oldest.StartDate)
                 If segment IsNot Nothing Then
@@ -1263,7 +1263,7 @@ Friend Class ReplayRecorder
             items = m_Session.i.f(index)
             For Each info As ChannelInfo In items
                 Dim matches As Boolean = False
-                ' A case-insensitive substring match against any cih text; an empty filter shows
+                ' A case-insensitive substring match against any Texts entry; an empty filter shows
                 ' every item.
                 If Not String.IsNullOrEmpty(filter) Then
                     For Each text As String In info.Texts
@@ -1283,7 +1283,7 @@ Friend Class ReplayRecorder
                     listItem.SubItems.Add(Me.GetItemEnd(info))
                     listItem.SubItems.Add(Me.GetItemDuration(info))
                     listItem.SubItems.Add(Me.GetItemProgress(info))
-                    ' Columns are name, start, end, duration, progress and eight cih texts, so cih
+                    ' Columns are name, start, end, duration, progress and eight Texts, so Texts
                     ' must hold at least eight entries.
                     For column As Integer = 0 To 7
                         listItem.SubItems.Add(info.Texts(column))

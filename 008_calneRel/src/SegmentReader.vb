@@ -34,7 +34,7 @@ Friend MustInherit Class SegmentReader
         _owner = Channel
 
         ' The read-only flag selects preview mode, which picks preview files through
-        ' b(_previewMode).
+        ' IndexPath(_previewMode).
         _previewMode = [ReadOnly]
 
         ' segid is kept as the distance between consecutive positions.
@@ -160,7 +160,7 @@ Friend MustInherit Class SegmentReader
     End Function
 
     ''' <summary>
-    ''' Positions are 100 ns ticks relative to the segment start. Example: 25,000,000 ticks past cik
+    ''' Positions are 100 ns ticks relative to the segment start. Example: 25,000,000 ticks past Start
     ''' adds 2500 ms. No segment gives Date.MinValue.
     ''' </summary>
     Private Function GetTime(ByVal pv As SegmentInfo, ByVal FrameID As Int64) As Date
