@@ -688,7 +688,7 @@ foundit:
                 End If
 
             ElseIf e.Kind = 4 Then
-                ' The change is five times e.b, added to e.c.b.
+                ' The change is five times e.Direction, added to e.Clip.SpeedPercent.
                 change = e.Clip.SpeedPercent + (e.Direction * 5)
 
                 e.Clip.SetSpeedPercent(change)
