@@ -1,9 +1,8 @@
 ''' <summary>
 ''' One replay event (clip) in one of the session's 20 event lists: in and out point in session
 ''' ticks (100 ns; an out point of Long.MaxValue is open, a mark still pending), the cameras it
-''' plays, a text per camera column, its list, speed and repeat count. The engine uses the short
-''' names (cid, cie, cig, g), the input and the panel the long ones; both stand for the same
-''' fields. Copies made for playback (one per camera) point back through Source.
+''' plays, a text per camera column, its list, speed and repeat count. Copies made for playback
+''' (one per camera) point back through Source.
 ''' </summary>
 Friend Class ChannelInfo
     Implements ICloneable
@@ -32,43 +31,10 @@ Friend Class ChannelInfo
     ''' </summary>
     Public RepeatCount As Integer = 1
 
-    Public Property cid As Long
-        Get
-            Return InPoint
-        End Get
-        Set(value As Long)
-            InPoint = value
-        End Set
-    End Property
-
-    Public Property cie As Long
-        Get
-            Return OutPoint
-        End Get
-        Set(value As Long)
-            OutPoint = value
-        End Set
-    End Property
-
-    Public Property g As Integer
-        Get
-            Return ListIndex
-        End Get
-        Set(value As Integer)
-            ListIndex = value
-        End Set
-    End Property
-
     ''' <summary>
     ''' Which cameras (0 to 7) the event plays.
     ''' </summary>
     Public ReadOnly Property Cameras As Boolean()
-        Get
-            Return m_Cameras
-        End Get
-    End Property
-
-    Public ReadOnly Property cig As Boolean()
         Get
             Return m_Cameras
         End Get

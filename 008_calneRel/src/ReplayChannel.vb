@@ -190,7 +190,7 @@ Friend Class ReplayChannel
                 ' -1 tells SeekTo to keep the current angle, so the clip's angle is passed only
                 ' when it differs.
                 If clipAngle = _angle Then clipAngle = -1
-                SeekTo(_selectedClips(0).cid, True, True, False, clipAngle)
+                SeekTo(_selectedClips(0).InPoint, True, True, False, clipAngle)
             End If
             RefreshDisplay()
         End If
@@ -229,24 +229,24 @@ Friend Class ReplayChannel
             ' delta is in ticks, and negative frames move the point earlier. Example: -2 frames at
             ' 400000 ticks give -800000.
             Dim delta As Long = frames * _recorder.FrameDurationTicks
-            Dim point As Long = clip.cid
-            If isEnd Then point = clip.cie
+            Dim point As Long = clip.InPoint
+            If isEnd Then point = clip.OutPoint
             ' Open (Long.MaxValue) and negative points are left untouched.
             If point >= 0 And point < Long.MaxValue Then
                 point += delta
                 If isEnd Then
                     ' The out point never moves before the in point. The in point never moves past
                     ' the out point or below 0.
-                    If point < clip.cid Then point = clip.cid
-                    clip.cie = point
+                    If point < clip.InPoint Then point = clip.InPoint
+                    clip.OutPoint = point
                     ' The seek shows the trimmed frame, measured from the oldest segment.
-                    SeekToOffset(BrowserLauncher.zi(clip.cie - _recorder.OldestSegmentTicks))
+                    SeekToOffset(BrowserLauncher.zi(clip.OutPoint - _recorder.OldestSegmentTicks))
                 Else
-                    If point > clip.cie Then point = clip.cie
+                    If point > clip.OutPoint Then point = clip.OutPoint
                     If point = Long.MaxValue Then Return
                     If point < 0 Then point = 0
-                    clip.cid = point
-                    SeekToOffset(BrowserLauncher.zi(clip.cid - _recorder.OldestSegmentTicks))
+                    clip.InPoint = point
+                    SeekToOffset(BrowserLauncher.zi(clip.InPoint - _recorder.OldestSegmentTicks))
                 End If
                 Dim args As New ReplayEventArgs(ReplayChange.j)
                 args.h = clip
@@ -272,12 +272,12 @@ Friend Class ReplayChannel
             ' position.
             Dim position As Long = _position
             If isOut Then
-                If position < clip.cid Then position = clip.cid
-                clip.cie = position
+                If position < clip.InPoint Then position = clip.InPoint
+                clip.OutPoint = position
             Else
-                If position > clip.cie Then position = clip.cie
+                If position > clip.OutPoint Then position = clip.OutPoint
                 If position < 0 Then position = 0
-                clip.cid = position
+                clip.InPoint = position
             End If
             args = New ReplayEventArgs(ReplayChange.j)
             args.h = clip
@@ -1133,8 +1133,8 @@ Friend Class ReplayChannel
         Dim count As Integer = 0
         If clips IsNot Nothing Then
             For Each clip In clips
-                If clip.cig IsNot Nothing Then
-                    For Each flag In clip.cig
+                If clip.Cameras IsNot Nothing Then
+                    For Each flag In clip.Cameras
                         If flag Then count += 1
                     Next
                 Else
@@ -1173,7 +1173,7 @@ Friend Class ReplayChannel
             clip = clips(0)
         End If
         If clip IsNot Nothing Then
-            GetTimeAt(clip.cid)
+            GetTimeAt(clip.InPoint)
             GetTimeAt(clip.EndPoint)
             Dim duration As Long = 0
             Dim label As String = "DUR: "
@@ -1216,11 +1216,11 @@ Friend Class ReplayChannel
             ' At zero speed the duration is shown as dashes.
             If currentSpeed = 0 Then durationText = "--:--.--"
             eventsLabel = eventsLabel & "   " & (clipIndex + 1).ToString("00") & "/" & clipCount.ToString("00") & " Clips   " & label & durationText
-            clipLabel = _session.GetEventListName(clip.g)
+            clipLabel = _session.GetEventListName(clip.ListIndex)
             Dim inTime As New Date
             Dim outTime As New Date
             ' The in offset is positive after the in point. The out offset counts down to clip.a.
-            Dim inOffset As Long = CLng((position - clip.cid) / 10000)
+            Dim inOffset As Long = CLng((position - clip.InPoint) / 10000)
             Dim inSign As String = "+"
             If inOffset < 0 Then
                 inOffset = -inOffset
@@ -1235,7 +1235,7 @@ Friend Class ReplayChannel
             inTime = inTime.AddMilliseconds(inOffset)
             outTime = outTime.AddMilliseconds(outOffset)
             ' An open out point is shown as dashes.
-            If clip.cie = Long.MaxValue Then
+            If clip.OutPoint = Long.MaxValue Then
                 clipInfo = clipLabel & "   IN: " & inSign & inTime.ToString("mm:ss.ff") & "     OUT: ---:--.--"
             Else
                 clipInfo = clipLabel & "   IN: " & inSign & inTime.ToString("mm:ss.ff") & "     OUT: " & outSign & outTime.ToString("mm:ss.ff")
@@ -1425,11 +1425,11 @@ Friend Class ReplayChannel
         ' ab = 2 and step 400000 give 20000000 \ 400000 = 50 steps, which is 20000000 ticks.
         Dim preRoll As Integer = (_session.ab * 10000000) \ _session.d.b
         preRoll = preRoll * _session.d.b
-        clip.cid = position - preRoll
-        If clip.cid < 0 Then clip.cid = 0
+        clip.InPoint = position - preRoll
+        If clip.InPoint < 0 Then clip.InPoint = 0
         ' Long.MaxValue marks an open out point until FinishPendingClip closes it.
-        clip.cie = Long.MaxValue
-        clip.cig(cameraAngle) = True
+        clip.OutPoint = Long.MaxValue
+        clip.Cameras(cameraAngle) = True
         If Not Object.ReferenceEquals(_pendingClip, clip) Then
             _session.i.c(index, clip, _session.af)
             _pendingClip = clip
@@ -1456,11 +1456,11 @@ Friend Class ReplayChannel
             position += postRoll
             ' If the end falls at or before the in point, the two are swapped so that in is never
             ' after out.
-            If position > _pendingClip.cid Then
-                _pendingClip.cie = position
+            If position > _pendingClip.InPoint Then
+                _pendingClip.OutPoint = position
             Else
-                _pendingClip.cie = _pendingClip.cid
-                _pendingClip.cid = position
+                _pendingClip.OutPoint = _pendingClip.InPoint
+                _pendingClip.InPoint = position
             End If
             clip = _pendingClip
             _pendingClip = Nothing

@@ -648,9 +648,9 @@ foundit:
 
             ' Long.MaxValue marks an end point that is not set yet. It is replaced with a real end
             ' one step after the start so the comparisons below have a finite bound.
-            If e.Clip.cie = Long.MaxValue Then
+            If e.Clip.OutPoint = Long.MaxValue Then
 
-                e.Clip.cie = e.Clip.cid + stepSize
+                e.Clip.OutPoint = e.Clip.InPoint + stepSize
 
             End If
 
@@ -660,31 +660,31 @@ foundit:
             If e.Kind = 1 Then
                 'IN
                 If e.Direction > 0 Then
-                    change = e.Clip.cid + stepSize
+                    change = e.Clip.InPoint + stepSize
                 ElseIf e.Direction < 0 Then
-                    change = e.Clip.cid - stepSize
+                    change = e.Clip.InPoint - stepSize
                 End If
 
                 'check change with end point
-                If change < e.Clip.cie Then
+                If change < e.Clip.OutPoint Then
                     ' The in point moves only while it stays before the end point. A rejected move
                     ' changes nothing and requests no refresh.
-                    e.Clip.cid = change
+                    e.Clip.InPoint = change
                     ' The refresh position is measured from OldestSegmentTicks, not from zero.
-                    RequestRefresh(e.Clip.cid - _host.OldestSegmentTicks)
+                    RequestRefresh(e.Clip.InPoint - _host.OldestSegmentTicks)
                 End If
             ElseIf e.Kind = 2 Then
                 'OUT
                 If e.Direction > 0 Then
-                    change = e.Clip.cie + stepSize
+                    change = e.Clip.OutPoint + stepSize
                 ElseIf e.Direction < 0 Then
-                    change = e.Clip.cie - stepSize
+                    change = e.Clip.OutPoint - stepSize
                 End If
 
                 ' The out point moves only while it stays after the in point.
-                If change > e.Clip.cid Then
-                    e.Clip.cie = change
-                    RequestRefresh(e.Clip.cie - _host.OldestSegmentTicks)
+                If change > e.Clip.InPoint Then
+                    e.Clip.OutPoint = change
+                    RequestRefresh(e.Clip.OutPoint - _host.OldestSegmentTicks)
                 End If
 
             ElseIf e.Kind = 4 Then

@@ -78,14 +78,14 @@ Friend Class ReplayEventList
     End Sub
 
     Public Sub SetCameraEnabled(ByVal clip As ChannelInfo, ByVal camera As Integer, ByVal enabled As Boolean)
-        If clip Is Nothing OrElse camera < 0 OrElse camera >= clip.cig.Length Then Return
-        clip.cig(camera) = enabled
+        If clip Is Nothing OrElse camera < 0 OrElse camera >= clip.Cameras.Length Then Return
+        clip.Cameras(camera) = enabled
         Me.RedrawClip(clip)
     End Sub
 
     Public Sub ToggleCamera(ByVal clip As ChannelInfo, ByVal camera As Integer)
-        If clip Is Nothing OrElse camera < 0 OrElse camera >= clip.cig.Length Then Return
-        Me.SetCameraEnabled(clip, camera, Not clip.cig(camera))
+        If clip Is Nothing OrElse camera < 0 OrElse camera >= clip.Cameras.Length Then Return
+        Me.SetCameraEnabled(clip, camera, Not clip.Cameras(camera))
     End Sub
 
     Public Sub ToggleSelectedCamera(ByVal camera As Integer)
@@ -127,7 +127,7 @@ Friend Class ReplayEventList
         Dim camera As Integer = e.ColumnIndex - FirstCameraColumn
         Dim back As Color = Me.BackColor
         If e.Item.Selected Then back = Color.FromArgb(60, 60, 90)
-        If clip IsNot Nothing AndAlso camera >= 0 AndAlso camera < clip.cig.Length AndAlso clip.cig(camera) Then back = Color.FromArgb(0, 110, 50)
+        If clip IsNot Nothing AndAlso camera >= 0 AndAlso camera < clip.Cameras.Length AndAlso clip.Cameras(camera) Then back = Color.FromArgb(0, 110, 50)
         Using brush As New SolidBrush(back)
             e.Graphics.FillRectangle(brush, e.Bounds)
         End Using

@@ -1305,36 +1305,36 @@ Friend Class ReplayRecorder
     End Sub
 
     Private Function GetItemName(info As ChannelInfo) As String
-        Return Me.m_Session.GetEventListName(info.g)
+        Return Me.m_Session.GetEventListName(info.ListIndex)
     End Function
 
     Private Function GetItemStart(info As ChannelInfo) As String
-        Return Me.GetTimeAt(info.cid).ToString("HH:mm:ss.ff")
+        Return Me.GetTimeAt(info.InPoint).ToString("HH:mm:ss.ff")
     End Function
 
     Private Function GetItemEnd(info As ChannelInfo) As String
         ' An end before the start is treated as open and written back to info as Long.MaxValue, so
         ' later calls see it as open too.
-        If info.cie < info.cid Then
-            info.cie = Long.MaxValue
+        If info.OutPoint < info.InPoint Then
+            info.OutPoint = Long.MaxValue
         End If
-        If info.cie = Long.MaxValue Then
+        If info.OutPoint = Long.MaxValue Then
             Return "--:--:--.--"
         End If
-        Return Me.GetTimeAt(info.cie).ToString("HH:mm:ss.ff")
+        Return Me.GetTimeAt(info.OutPoint).ToString("HH:mm:ss.ff")
     End Function
 
     Private Function GetItemDuration(info As ChannelInfo) As String
-        If info.cie < info.cid Then
-            info.cie = Long.MaxValue
+        If info.OutPoint < info.InPoint Then
+            info.OutPoint = Long.MaxValue
         End If
-        If info.cie = Long.MaxValue Then
+        If info.OutPoint = Long.MaxValue Then
             Return "--:--:--.--"
         End If
         Dim time As Date = Nothing
         ' Dividing by 10,000 gives milliseconds, so 25,000,000 ticks show as 00:00:02.50. A day or
         ' more wraps because only the time of day is shown.
-        time = time.AddMilliseconds((info.cie - info.cid) / 10000)
+        time = time.AddMilliseconds((info.OutPoint - info.InPoint) / 10000)
         Return time.ToString("HH:mm:ss.ff")
     End Function
 
@@ -1519,10 +1519,10 @@ Friend Class ReplayRecorder
             If infoX Is Nothing Or infoY Is Nothing Then
                 Return 0
             End If
-            If infoY.cid > infoX.cid Then
+            If infoY.InPoint > infoX.InPoint Then
                 Return -1
             End If
-            If infoY.cid < infoX.cid Then
+            If infoY.InPoint < infoX.InPoint Then
                 Return 1
             End If
             Return 0
