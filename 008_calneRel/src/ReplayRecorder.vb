@@ -1503,7 +1503,7 @@ Friend Class ReplayRecorder
 #End Region
 
     ''' <summary>
-    ''' Orders list items by cid, earliest first; items or tags that are Nothing compare as equal.
+    ''' Orders list items by InPoint, earliest first; items or tags that are Nothing compare as equal.
     ''' </summary>
     Private Class ListViewItemComparer
         Implements IComparer
