@@ -40,7 +40,7 @@ Partial Class CodecSegmentReader
         ' a writable reader.
         If Not [ReadOnly] Then
 
-            Dim ss As Size = Channel.Session.d.cht
+            Dim ss As Size = Channel.Session.Format.FrameSize
 
             _codec = CodecHelpers.CreateCodec(ss, segid)
 

@@ -3,8 +3,7 @@ Imports System.Xml
 ''' <summary>
 ''' The session's 20 event lists and their names. An event put in a list gets that list's index
 ''' and, when it has none, the next free Id for Play By ID. With sort set, a list is kept in order
-''' of in points. The engine's short names: c = Count or Add, d = EventAt, e = IndexOf, f = GetAll,
-''' h = Remove.
+''' of in points.
 ''' </summary>
 Friend Class RecordingEvents
 
@@ -38,18 +37,10 @@ Friend Class RecordingEvents
         End SyncLock
     End Function
 
-    Public Function c(ByVal list As Integer) As Integer
-        Return Me.Count(list)
-    End Function
-
     Public Function EventAt(ByVal list As Integer, ByVal index As Integer) As ChannelInfo
         SyncLock m_Lists
             Return m_Lists(list)(index)
         End SyncLock
-    End Function
-
-    Public Function d(ByVal list As Integer, ByVal index As Integer) As ChannelInfo
-        Return Me.EventAt(list, index)
     End Function
 
     Public Function IndexOf(ByVal list As Integer, ByVal clip As ChannelInfo) As Integer
@@ -58,18 +49,10 @@ Friend Class RecordingEvents
         End SyncLock
     End Function
 
-    Public Function e(ByVal list As Integer, ByVal clip As ChannelInfo) As Integer
-        Return Me.IndexOf(list, clip)
-    End Function
-
     Public Function GetAll(ByVal list As Integer) As ChannelInfo()
         SyncLock m_Lists
             Return m_Lists(list).ToArray()
         End SyncLock
-    End Function
-
-    Public Function f(ByVal list As Integer) As ChannelInfo()
-        Return Me.GetAll(list)
     End Function
 
     ''' <summary>
@@ -89,10 +72,6 @@ Friend Class RecordingEvents
         End SyncLock
     End Sub
 
-    Public Sub c(ByVal list As Integer, ByVal clip As ChannelInfo, ByVal sort As Boolean)
-        Me.Add(list, clip, sort)
-    End Sub
-
     Public Sub Insert(ByVal list As Integer, ByVal index As Integer, ByVal clip As ChannelInfo)
         SyncLock m_Lists
             Me.Take(list, clip)
@@ -104,10 +83,6 @@ Friend Class RecordingEvents
         SyncLock m_Lists
             m_Lists(list).Remove(clip)
         End SyncLock
-    End Sub
-
-    Public Sub h(ByVal list As Integer, ByVal clip As ChannelInfo)
-        Me.Remove(list, clip)
     End Sub
 
     ''' <summary>

@@ -6,8 +6,7 @@ Imports calneRel.Replay
 ''' <summary>
 ''' A replay session as stored in replay.xml in its folder: the recording format, the 9 slots (8
 ''' cameras and the audio slot) with their segments, the 20 event lists with their names, and the
-''' settings the configuration and the input read. The engine (recorder, channels) uses the short
-''' names of the same values (d = Format, i = Events, m() = Save, ab/ac = pre/post roll, ...).
+''' settings the configuration and the input read.
 ''' </summary>
 Friend Class RecordingSession
 
@@ -91,10 +90,6 @@ Friend Class RecordingSession
         Return Path.Combine(folder, SettingsFileName)
     End Function
 
-    Public Shared Function a(ByVal folder As String) As String
-        Return GetSettingsPath(folder)
-    End Function
-
     Public ReadOnly Property SettingsFile As String
         Get
             Return m_File
@@ -122,21 +117,11 @@ Friend Class RecordingSession
         End Get
     End Property
 
-    Public ReadOnly Property c As Integer
-        Get
-            Return Me.CameraCount
-        End Get
-    End Property
-
     ''' <summary>
     ''' The slot the master audio is recorded in: the last one.
     ''' </summary>
     Public Function GetAudioSlot() As Integer
         Return SlotCount - 1
-    End Function
-
-    Public Function b() As Integer
-        Return Me.GetAudioSlot()
     End Function
 
     ''' <summary>
@@ -166,126 +151,11 @@ Friend Class RecordingSession
         End Get
     End Property
 
-    Public ReadOnly Property i As RecordingEvents
-        Get
-            Return m_Events
-        End Get
-    End Property
-
-    Public ReadOnly Property d As RecordingFormat
-        Get
-            Return Format
-        End Get
-    End Property
-
     ''' <summary>
     ''' The name of event list index.
     ''' </summary>
     Public Function GetEventListName(ByVal index As Integer) As String
         Return m_Events(index)
-    End Function
-
-    Public Property ab As Integer
-        Get
-            Return PreRoll
-        End Get
-        Set(value As Integer)
-            PreRoll = value
-        End Set
-    End Property
-
-    Public Property ac As Integer
-        Get
-            Return PostRoll
-        End Get
-        Set(value As Integer)
-            PostRoll = value
-        End Set
-    End Property
-
-    Public Property chr As String
-        Get
-            Return MusicFile
-        End Get
-        Set(value As String)
-            MusicFile = value
-        End Set
-    End Property
-
-    Public ReadOnly Property chj As ReplayAudioSource
-        Get
-            Return AudioSource
-        End Get
-    End Property
-
-    Public ReadOnly Property t As Boolean
-        Get
-            Return DeleteSegments
-        End Get
-    End Property
-
-    Public ReadOnly Property af As Boolean
-        Get
-            Return SortEvents
-        End Get
-    End Property
-
-    Public ReadOnly Property v As Boolean
-        Get
-            Return LiveMode
-        End Get
-    End Property
-
-    Public ReadOnly Property ae As Boolean
-        Get
-            Return SlowMotionAudio
-        End Get
-    End Property
-
-    Public ReadOnly Property ag As Boolean
-        Get
-            Return SourcePreviews
-        End Get
-    End Property
-
-    Public ReadOnly Property ah As Boolean
-        Get
-            Return ContinuePlayback
-        End Get
-    End Property
-
-    Public ReadOnly Property ad As Boolean
-        Get
-            Return MatchReplaySpeed
-        End Get
-    End Property
-
-    Public ReadOnly Property chp As String
-        Get
-            Return EventTransition
-        End Get
-    End Property
-
-    Public ReadOnly Property chq As Integer
-        Get
-            Return EventDuration
-        End Get
-    End Property
-
-    Public ReadOnly Property u As Boolean
-        Get
-            Return DoubleClickPlay
-        End Get
-    End Property
-
-    Public ReadOnly Property ak As Boolean
-        Get
-            Return PlayEventsOutput
-        End Get
-    End Property
-
-    Public Function g() As String()
-        Return Tags
     End Function
 
     ''' <summary>
@@ -374,10 +244,6 @@ Friend Class RecordingSession
         Next
     End Sub
 
-    Public Sub r(ByVal deleteFiles As Boolean)
-        Me.ClearRecordings(deleteFiles)
-    End Sub
-
     Public Sub ClearEvents()
         m_Events.Clear()
     End Sub
@@ -397,10 +263,6 @@ Friend Class RecordingSession
     Public Sub ClearEventsAndAudio()
         Me.ClearEvents()
         Me.ClearAudio()
-    End Sub
-
-    Public Sub m()
-        Me.Save()
     End Sub
 
     ''' <summary>
@@ -526,34 +388,4 @@ Friend Class RecordingFormat
     Public FieldOrder As calneRel.FieldOrder = calneRel.FieldOrder.Progressive
     Public Bitrate As Integer = 100
     Public FileFormat As ReplayFileFormat = ReplayFileFormat.VMXAVI
-
-    Public ReadOnly Property cht As Size
-        Get
-            Return FrameSize
-        End Get
-    End Property
-
-    Public ReadOnly Property b As Integer
-        Get
-            Return FrameRate
-        End Get
-    End Property
-
-    Public ReadOnly Property c As Integer
-        Get
-            Return Bitrate
-        End Get
-    End Property
-
-    Public ReadOnly Property d As calneRel.FieldOrder
-        Get
-            Return FieldOrder
-        End Get
-    End Property
-
-    Public ReadOnly Property e As ReplayFileFormat
-        Get
-            Return FileFormat
-        End Get
-    End Property
 End Class

@@ -125,7 +125,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub ReplaceClip(clip As ChannelInfo)
-        _session.i.h(_selectedIndex, clip)
+        _session.Events.Remove(_selectedIndex, clip)
         RemoveClip(clip)
     End Sub
 
@@ -197,20 +197,20 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub StepClip(offset As Integer)
-        Dim count As Integer = _session.i.c(_selectedIndex)
+        Dim count As Integer = _session.Events.Count(_selectedIndex)
         If count > 0 Then
             Dim target As ChannelInfo
             Dim index As Integer = 0
             Dim current As ChannelInfo = GetSelectedClip()
             If current IsNot Nothing Then
-                index = _session.i.e(_selectedIndex, current)
+                index = _session.Events.IndexOf(_selectedIndex, current)
                 index += offset
             End If
             ' The index is clamped to the list. With no current clip, stepping starts at index 0
             ' whatever the offset.
             If index >= count Then index = count - 1
             If index < 0 Then index = 0
-            target = _session.i.d(_selectedIndex, index)
+            target = _session.Events.EventAt(_selectedIndex, index)
             SetClips(New ChannelInfo() {target}, True, False)
         End If
     End Sub
@@ -572,7 +572,7 @@ Friend Class ReplayChannel
                     ' A channel linked to this one reads its angle in the same pass as the
                     ' secondary angle.
                     If linkedFrom IsNot Nothing Then secondary = linkedFrom._angle
-                    Dim frame As LastFrame = BuildAudioFrame(primary, secondary, _session.chj)
+                    Dim frame As LastFrame = BuildAudioFrame(primary, secondary, _session.AudioSource)
                     If frame IsNot Nothing Then
                         ' The names cross here. frame.Count holds the primary angle and goes into
                         ' layout.Index, which TryAdvanceFrame copies into _selectedAngles(0).
@@ -694,9 +694,9 @@ Friend Class ReplayChannel
     ''' </summary>
     ''' <remarks></remarks>
     Private Function GetLatestEnd(readers As SegmentReader()) As Long
-        ' Scans readers 0 to _session.c - 1; readers(0) must exist.
+        ' Scans readers 0 to _session.CameraCount - 1; readers(0) must exist.
         Dim endtime As Long = readers(0).OwnedLength
-        For x = 1 To _session.c - 1
+        For x = 1 To _session.CameraCount - 1
             If readers(x).OwnedLength > endtime Then endtime = readers(x).OwnedLength
         Next
         Return endtime
@@ -724,11 +724,11 @@ Friend Class ReplayChannel
     End Property
 
     Public Sub UpdateRendererBuffer()
-        Dim interval As Integer = _session.chq
+        Dim interval As Integer = _session.EventDuration
         ' The interval is clamped to 100..2000 ms, so 50 becomes 100.
         If interval < 100 Then interval = 100 'don't go below 100ms
         If interval > 2000 Then interval = 2000
-        m_RenderState.SetTransition(TransitionNames.ToEffect(_session.chp), BrowserLauncher.zh(interval), _session.ad)
+        m_RenderState.SetTransition(TransitionNames.ToEffect(_session.EventTransition), BrowserLauncher.zh(interval), _session.MatchReplaySpeed)
     End Sub
 
     Private Sub CreatePlayer()
@@ -743,7 +743,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub UpdateMuteState()
-        _player.Stream.MuteSlowMotion = Not _session.ae
+        _player.Stream.MuteSlowMotion = Not _session.SlowMotionAudio
     End Sub
 
     Public ReadOnly Property Player As ReplayAudioPlayer
@@ -785,7 +785,7 @@ Friend Class ReplayChannel
             ' afterwards.
             If Not highPerformance Then AppConfig.a.HighPerformanceMode = True
             isCodec = False
-            If _session.d.e = calneRel.Replay.ReplayFileFormat.VMXAVI Then isCodec = True
+            If _session.Format.FileFormat = calneRel.Replay.ReplayFileFormat.VMXAVI Then isCodec = True
             _decoder = New DecodedFrameQueue(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.c(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
             AppConfig.a.HighPerformanceMode = highPerformance
             ' The decoder rate is speed times this factor, and SetSpeed reapplies it.
@@ -898,7 +898,7 @@ Friend Class ReplayChannel
                 End If
             End If
             ' Without a new frame, a redraw happens only on request or while live rendering is on.
-            If _refreshRequested Or (_recorder.RenderEnabled And _recorder.Session.v) Then
+            If _refreshRequested Or (_recorder.RenderEnabled And _recorder.Session.LiveMode) Then
                 _refreshRequested = False
                 RenderFrame(0)
                 Return True
@@ -908,7 +908,7 @@ Friend Class ReplayChannel
     End Function
 
     Public Sub PlayIfAllowed()
-        If Not _session.ah Then Play()
+        If Not _session.ContinuePlayback Then Play()
     End Sub
 
     Public Sub SetTransition(effect As calneRel.TransitionEffect)
@@ -948,7 +948,7 @@ Friend Class ReplayChannel
             Dim texture As calneRel.calneRelTexture
             ' Live pass-through: this draws the recorder's live output for the primary angle
             ' instead of replay frames, then returns.
-            If _recorder.RenderEnabled AndAlso _recorder.Session.v AndAlso IsLinkedOrActive() AndAlso Not m_RenderState.ShowsRecordedLive() Then
+            If _recorder.RenderEnabled AndAlso _recorder.Session.LiveMode AndAlso IsLinkedOrActive() AndAlso Not m_RenderState.ShowsRecordedLive() Then
                 outputs = _recorder.ChannelOutputs
                 If outputs IsNot Nothing Then
                     output = outputs(_selectedAngles(0))
@@ -1330,27 +1330,27 @@ Friend Class ReplayChannel
                 pcmReader = DirectCast(_videoReaders(0), PcmSegmentReader)
                 previousRGB = pcmReader.DecoderHandle
             End If
-            If _recorder.Session.d.e = calneRel.Replay.ReplayFileFormat.VMXAVI Then
-                _videoReaders(x) = New CodecSegmentReader(_recorder, _session(x), _session.d.b, False)
+            If _recorder.Session.Format.FileFormat = calneRel.Replay.ReplayFileFormat.VMXAVI Then
+                _videoReaders(x) = New CodecSegmentReader(_recorder, _session(x), _session.Format.FrameRate, False)
                 _audioReaders(x) = New CodecSegmentReader(_recorder, _session(x), 100000, True)
             Else
-                _videoReaders(x) = New PcmSegmentReader(_recorder, _session(x), _session.d.b, False, x, previousRGB)
+                _videoReaders(x) = New PcmSegmentReader(_recorder, _session(x), _session.Format.FrameRate, False, x, previousRGB)
                 _audioReaders(x) = New PcmSegmentReader(_recorder, _session(x), 100000, True, x, IntPtr.Zero)
             End If
         Next
-        If _recorder.Session.d.e = calneRel.Replay.ReplayFileFormat.VMXAVI Then
-            _syncVideoReader = New CodecSegmentReader(_recorder, _session(0), _session.d.b, False)
+        If _recorder.Session.Format.FileFormat = calneRel.Replay.ReplayFileFormat.VMXAVI Then
+            _syncVideoReader = New CodecSegmentReader(_recorder, _session(0), _session.Format.FrameRate, False)
             _syncAudioReader = New CodecSegmentReader(_recorder, _session(0), 100000, True)
             ' The data block size depends on the file format: 7680 bytes for codec files, 1920
             ' otherwise.
             _blockSize = 7680
-            _alphaEnabled = _session.ag
+            _alphaEnabled = _session.SourcePreviews
             codecReader = DirectCast(_syncVideoReader, CodecSegmentReader)
             ' The composite frame's memory is released with FreeHGlobal in DisposeInternal.
-            _compositeFrame = codecReader.NewFrame(_session.d.cht)
+            _compositeFrame = codecReader.NewFrame(_session.Format.FrameSize)
             CodecHelpers.FillBlack(_compositeFrame.Pointer, _compositeFrame.Width)
         Else
-            _syncVideoReader = New PcmSegmentReader(_recorder, _session(0), _session.d.b, False, 0, previousRGB)
+            _syncVideoReader = New PcmSegmentReader(_recorder, _session(0), _session.Format.FrameRate, False, 0, previousRGB)
             _syncAudioReader = New PcmSegmentReader(_recorder, _session(0), 100000, True, 0, IntPtr.Zero)
             _blockSize = 1920
             _alphaEnabled = False
@@ -1359,7 +1359,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub UpdateAlphaFlag()
-        If _recorder.Session.d.e = calneRel.Replay.ReplayFileFormat.VMXAVI Then _alphaEnabled = _session.ag
+        If _recorder.Session.Format.FileFormat = calneRel.Replay.ReplayFileFormat.VMXAVI Then _alphaEnabled = _session.SourcePreviews
     End Sub
 
     Friend Function GetTimeAt(position As Long) As Date
@@ -1367,12 +1367,12 @@ Friend Class ReplayChannel
     End Function
 
     Friend Function GetStreamEnd() As Long
-        Return GetLatestEnd(_videoReaders) + _session.d.b
+        Return GetLatestEnd(_videoReaders) + _session.Format.FrameRate
     End Function
 
     Public ReadOnly Property StreamLength As Long
         Get
-            Return GetLatestEnd(_videoReaders) - _session.d.b * 2
+            Return GetLatestEnd(_videoReaders) - _session.Format.FrameRate * 2
         End Get
     End Property
 
@@ -1423,15 +1423,15 @@ Friend Class ReplayChannel
         If _pendingClip IsNot Nothing Then clip = _pendingClip
         ' Pre-roll seconds are converted to ticks and rounded down to whole frame steps. Example:
         ' ab = 2 and step 400000 give 20000000 \ 400000 = 50 steps, which is 20000000 ticks.
-        Dim preRoll As Integer = (_session.ab * 10000000) \ _session.d.b
-        preRoll = preRoll * _session.d.b
+        Dim preRoll As Integer = (_session.PreRoll * 10000000) \ _session.Format.FrameRate
+        preRoll = preRoll * _session.Format.FrameRate
         clip.InPoint = position - preRoll
         If clip.InPoint < 0 Then clip.InPoint = 0
         ' Long.MaxValue marks an open out point until FinishPendingClip closes it.
         clip.OutPoint = Long.MaxValue
         clip.Cameras(cameraAngle) = True
         If Not Object.ReferenceEquals(_pendingClip, clip) Then
-            _session.i.c(index, clip, _session.af)
+            _session.Events.Add(index, clip, _session.SortEvents)
             _pendingClip = clip
             _pendingAtEnd = atEnd
             _pendingIndex = index
@@ -1451,8 +1451,8 @@ Friend Class ReplayChannel
             Dim position As Long = _position
             If _pendingAtEnd Then position = GetLatestEnd(_videoReaders)
             ' Post-roll uses the same rounding to whole frame steps as pre-roll.
-            Dim postRoll As Integer = (_session.ac * 10000000) \ _session.d.b
-            postRoll = postRoll * _session.d.b
+            Dim postRoll As Integer = (_session.PostRoll * 10000000) \ _session.Format.FrameRate
+            postRoll = postRoll * _session.Format.FrameRate
             position += postRoll
             ' If the end falls at or before the in point, the two are swapped so that in is never
             ' after out.
@@ -1471,7 +1471,7 @@ Friend Class ReplayChannel
     Public Sub CancelPendingClip()
         If _pendingClip IsNot Nothing Then
             ' The clip is removed from both the session list and the selection.
-            _session.i.h(_pendingIndex, _pendingClip)
+            _session.Events.Remove(_pendingIndex, _pendingClip)
             RemoveClip(_pendingClip)
             _pendingClip = Nothing
         End If
@@ -1480,8 +1480,8 @@ Friend Class ReplayChannel
     Public Function CreateClipOffset(index As Integer, atEnd As Boolean, offset As Long, cameraAngle As Integer) As ChannelInfo
         ' The offset is rounded down to whole frame steps. The clip is finished immediately, so it
         ' never stays pending.
-        Dim frames As Long = offset \ _session.d.b
-        offset = frames * _session.d.b
+        Dim frames As Long = offset \ _session.Format.FrameRate
+        offset = frames * _session.Format.FrameRate
         Dim clip As ChannelInfo = Nothing
         If atEnd Then clip = CreateClip(index, True, GetLatestEnd(_videoReaders) - offset, cameraAngle) Else clip = CreateClip(index, False, _position - offset, cameraAngle)
         FinishPendingClip()
@@ -1544,8 +1544,8 @@ Friend Class ReplayChannel
         End If
         ' Audio is read one frame step past the video position, or one step before it in reverse.
         ' Example with a 400000-tick step: video at T reads audio up to T + 400000.
-        audioEnd = _videoPosition + _session.d.b
-        If backward Then audioEnd = _videoPosition - _session.d.b
+        audioEnd = _videoPosition + _session.Format.FrameRate
+        If backward Then audioEnd = _videoPosition - _session.Format.FrameRate
         Dim audioIndex As Integer = _session.GetAudioReaderIndex(audioSource, primary)
         frame.Forward = ReadAudioBlocks(_audioReaders(audioIndex), _audioPosition, audioEnd, backward)
         ' The audio cursor takes the timestamp of the first block returned, so the next read
@@ -1558,7 +1558,7 @@ Friend Class ReplayChannel
                 ' The sync cursor snaps to the frame's timestamp only when it is within one frame
                 ' step. A larger gap keeps the computed position, so a distant frame cannot make
                 ' the cursor jump.
-                If frame.Previous IsNot Nothing AndAlso Math.Abs(_syncVideoPosition - frame.Previous.Timestamp) <= _session.d.b Then _syncVideoPosition = frame.Previous.Timestamp
+                If frame.Previous IsNot Nothing AndAlso Math.Abs(_syncVideoPosition - frame.Previous.Timestamp) <= _session.Format.FrameRate Then _syncVideoPosition = frame.Previous.Timestamp
             Else
                 frame.Previous = GetFrameAt(secondary)
                 If frame.Previous IsNot Nothing Then frame.Time = frame.Previous.Timestamp
@@ -1570,14 +1570,14 @@ Friend Class ReplayChannel
         If _syncEnabled Then
             ' The sync stream reads one extra 100000-tick block beyond the frame step in either
             ' direction.
-            audioEnd = _syncVideoPosition + _session.d.b + 100000
-            If backward Then audioEnd = _syncVideoPosition - _session.d.b - 100000
+            audioEnd = _syncVideoPosition + _session.Format.FrameRate + 100000
+            If backward Then audioEnd = _syncVideoPosition - _session.Format.FrameRate - 100000
             frame.Backward = ReadAudioBlocks(_syncAudioReader, _syncAudioPosition, audioEnd, backward)
             If frame.Backward IsNot Nothing AndAlso frame.Backward.Length > 0 Then _syncAudioPosition = frame.Backward(0).Timestamp
         End If
         ' Same one-step tolerance as the sync cursor: the video cursor adopts the read timestamp
         ' only when it is close.
-        If Math.Abs(_videoPosition - frame.Time) <= _session.d.b Then _videoPosition = frame.Time
+        If Math.Abs(_videoPosition - frame.Time) <= _session.Format.FrameRate Then _videoPosition = frame.Time
         ' Cursors advance after the reads, so the next call reads the following step.
         AdvancePositions(_videoPosition, _audioPosition, backward)
         If _syncEnabled Then AdvancePositions(_syncVideoPosition, _syncAudioPosition, backward)
@@ -1613,12 +1613,12 @@ Friend Class ReplayChannel
         ' Example: step 400000, _framesPerStep 2, both cursors at 0 give video 800000 and audio
         ' 900000. The loop ends because each step is positive.
         If backward Then
-            videoPosition = videoPosition - _session.d.b * _framesPerStep
+            videoPosition = videoPosition - _session.Format.FrameRate * _framesPerStep
             Do While audioPosition >= videoPosition
                 audioPosition = audioPosition - 100000
             Loop
         Else
-            videoPosition = videoPosition + _session.d.b * _framesPerStep
+            videoPosition = videoPosition + _session.Format.FrameRate * _framesPerStep
             Do While audioPosition <= videoPosition
                 audioPosition = audioPosition + 100000
             Loop

@@ -126,7 +126,7 @@ Partial Friend Class ReplayControl
 
 
     Private Sub ChannelList_ItemActivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChannelList.ItemActivate
-        If _host.Session.u Then RaiseTimelineExport(True, _isLive, False, False)
+        If _host.Session.DoubleClickPlay Then RaiseTimelineExport(True, _isLive, False, False)
     End Sub
 
 
@@ -199,7 +199,7 @@ Partial Friend Class ReplayControl
     Private Sub FillDropDown(ByVal drop As ComboBox)
         drop.BeginUpdate()
         drop.Items.Clear()
-        drop.Items.AddRange(_host.Session.g())
+        drop.Items.AddRange(_host.Session.Tags)
         drop.EndUpdate()
     End Sub
 
@@ -513,7 +513,7 @@ foundit:
 
     Private Function GetPlayMode() As Boolean
         If _host IsNot Nothing Then
-            Return _host.Session.ak
+            Return _host.Session.PlayEventsOutput
         Else
             ' With no host attached, export defaults to True for this flag.
             Return True

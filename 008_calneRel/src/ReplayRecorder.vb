@@ -55,9 +55,9 @@ Friend Class ReplayRecorder
         ' before anything is written.
         ReplayRecorder.ValidateSessionFolder(folder)
         Me.m_Folder = folder
-        Dim fileName As String = RecordingSession.a(Me.m_Folder)
+        Dim fileName As String = RecordingSession.GetSettingsPath(Me.m_Folder)
         Me.m_Session = New RecordingSession(fileName, True)
-        Me.m_Session.m()
+        Me.m_Session.Save()
         Me.OpenLog()
         Me.Initialize()
     End Sub
@@ -74,8 +74,8 @@ Friend Class ReplayRecorder
         ' This constructor neither checks the folder nor opens a log, so WriteLog writes nothing
         ' for this instance.
         Me.m_Folder = folder
-        Me.m_Session = New RecordingSession(RecordingSession.a(Me.m_Folder), frameSize, order, duration, bitrate, format)
-        Me.m_Session.m()
+        Me.m_Session = New RecordingSession(RecordingSession.GetSettingsPath(Me.m_Folder), frameSize, order, duration, bitrate, format)
+        Me.m_Session.Save()
         Me.Initialize()
     End Sub
 
@@ -272,9 +272,9 @@ Friend Class ReplayRecorder
     ''' even), 1200 * 12 = 14400, and 14400 * 0.2 = 2880, so about 2880 MB must stay free.
     ''' </summary>
     Private Sub UpdateMinFreeSpace()
-        Dim bitrate As Integer = Me.m_Session.d.c
-        If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
-            bitrate = CalculateSegmentBytes(Me.m_Session.d.cht, Me.m_Session.d.b, bitrate)
+        Dim bitrate As Integer = Me.m_Session.Format.Bitrate
+        If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
+            bitrate = CalculateSegmentBytes(Me.m_Session.Format.FrameSize, Me.m_Session.Format.FrameRate, bitrate)
         End If
         Dim bytesPerSecond As Long = bitrate / 8
         Dim reserve As Object = 1200 * bytesPerSecond
@@ -319,7 +319,7 @@ Friend Class ReplayRecorder
             document.DocumentElement.AppendChild(node)
         Next
         Me.m_Session.VideoShaders = document.OuterXml
-        Me.m_Session.m()
+        Me.m_Session.Save()
     End Sub
 
     ''' <summary>
@@ -410,7 +410,7 @@ Friend Class ReplayRecorder
         Me.m_Clock = New StreamClock()
         Me.m_Recording = False
         Me.m_ClockOffset = 0
-        Me.m_SlotCount = Me.m_Session.c
+        Me.m_SlotCount = Me.m_Session.CameraCount
         Me.UpdateOldestSegment()
         Me.LoadMusic()
         Me.UpdateMinFreeSpace()
@@ -467,7 +467,7 @@ Friend Class ReplayRecorder
         If Not File.Exists(musicFile) Then
             Throw New ReplayException("Music file not found")
         End If
-        If Me.m_Session.chr <> musicFile Then
+        If Me.m_Session.MusicFile <> musicFile Then
             Dim audioData As System.IO.MemoryStream
             Dim path As String
             Using reader As AudioFileReader = New AudioFileReader(musicFile)
@@ -485,8 +485,8 @@ Friend Class ReplayRecorder
             End Using
             ' The session records the new name only after the audio has been written.
             SyncLock Me.m_Session
-                Me.m_Session.chr = musicFile
-                Me.m_Session.m()
+                Me.m_Session.MusicFile = musicFile
+                Me.m_Session.Save()
             End SyncLock
         End If
         Me.LoadMusic()
@@ -537,9 +537,9 @@ Friend Class ReplayRecorder
         End If
         Me.WriteLog("StartRecording")
         Me.WriteLog("  Cameras: " & count)
-        Me.WriteLog("  Size: " & Me.m_Session.d.cht.ToString())
-        Me.WriteLog("  FrameRate: " & Math.Round(10000000 / Me.m_Session.d.b, 2))
-        Me.WriteLog("  Interlaced: " & Me.m_Session.d.d.ToString())
+        Me.WriteLog("  Size: " & Me.m_Session.Format.FrameSize.ToString())
+        Me.WriteLog("  FrameRate: " & Math.Round(10000000 / Me.m_Session.Format.FrameRate, 2))
+        Me.WriteLog("  Interlaced: " & Me.m_Session.Format.FieldOrder.ToString())
         Dim startTime As Date = Now
         ' The offset makes GetElapsedTicks start at the end of what is already recorded rather
         ' than at zero, so a restart continues the timeline. Example: clock 5,000,000,000 and
@@ -564,8 +564,8 @@ Friend Class ReplayRecorder
     End Sub
 
     Public Function GetSessionFileName() As String
-        Dim bitrate As Integer = Me.m_Session.d.c
-        Return ReplayRecorder.BuildFileName(Me.SessionFolder, Me.m_Session.d.e, Me.m_Session.d.cht, Me.m_Session.d.b, bitrate, Me.ActiveCameraCount)
+        Dim bitrate As Integer = Me.m_Session.Format.Bitrate
+        Return ReplayRecorder.BuildFileName(Me.SessionFolder, Me.m_Session.Format.FileFormat, Me.m_Session.Format.FrameSize, Me.m_Session.Format.FrameRate, bitrate, Me.ActiveCameraCount)
     End Function
 
     ''' <summary>
@@ -673,7 +673,7 @@ Friend Class ReplayRecorder
 
     Public ReadOnly Property AudioFormat As AudioFormat
         Get
-            If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
+            If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
                 Return New AudioFormat(48000, 32, 4, AudioStreamSampleType.Float, AudioStreamChannelLayout.Default)
             End If
             Return New AudioFormat(48000, 16, 2, AudioStreamSampleType.PCM, AudioStreamChannelLayout.Default)
@@ -695,7 +695,7 @@ Friend Class ReplayRecorder
             Dim firstStream As EncodedCameraStream = TryCast(Me.m_Streams(0), EncodedCameraStream)
             sharedHandle = firstStream.EncoderHandle
         End If
-        If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
+        If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
             ' A sample rate of 0 means no audio format was given; all four audio settings take the
             ' defaults that AudioFormat reports for this file format.
             If sampleRate = 0 Then
@@ -704,7 +704,7 @@ Friend Class ReplayRecorder
                 channels = 4
                 isFloat = True
             End If
-            Me.m_Streams(index) = New AviCameraStream(Me, Me.m_Session(index), Me.m_Session.d.cht, inputFormat, pitch, Me.m_Session.d.b, Me.m_Session.d.d, Me.m_Session.d.c, flag, sampleRate, bitRate, channels, isFloat, index, delay, extraFlag)
+            Me.m_Streams(index) = New AviCameraStream(Me, Me.m_Session(index), Me.m_Session.Format.FrameSize, inputFormat, pitch, Me.m_Session.Format.FrameRate, Me.m_Session.Format.FieldOrder, Me.m_Session.Format.Bitrate, flag, sampleRate, bitRate, channels, isFloat, index, delay, extraFlag)
         Else
             If sampleRate = 0 Then
                 sampleRate = 48000
@@ -712,7 +712,7 @@ Friend Class ReplayRecorder
                 channels = 2
                 isFloat = False
             End If
-            Me.m_Streams(index) = New EncodedCameraStream(Me, Me.m_Session(index), Me.m_Session.d.cht, inputFormat, pitch, Me.m_Session.d.b, Me.m_Session.d.d, Me.m_Session.d.c, flag, sampleRate, bitRate, channels, isFloat, index, delay, sharedHandle, extraFlag)
+            Me.m_Streams(index) = New EncodedCameraStream(Me, Me.m_Session(index), Me.m_Session.Format.FrameSize, inputFormat, pitch, Me.m_Session.Format.FrameRate, Me.m_Session.Format.FieldOrder, Me.m_Session.Format.Bitrate, flag, sampleRate, bitRate, channels, isFloat, index, delay, sharedHandle, extraFlag)
         End If
         Me.WriteLog("ConfiguredCamera: " & index + 1)
         Dim surfaceFormat As SlimDX.Direct3D9.Format = inputFormat.g
@@ -742,7 +742,7 @@ Friend Class ReplayRecorder
             channels = 2
             isFloat = False
         End If
-        If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
+        If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
             Me.m_Streams(index) = New AviCameraStream(Me, Me.m_Session(index), sampleRate, bitRate, channels, isFloat, index, delay)
         Else
             Me.m_Streams(index) = New EncodedCameraStream(Me, Me.m_Session(index), sampleRate, bitRate, channels, isFloat, index, delay)
@@ -773,7 +773,7 @@ Friend Class ReplayRecorder
         If Me.m_Recording Then
             Me.m_Recording = False
             SyncLock Me.m_Session
-                Me.m_Session.m()
+                Me.m_Session.Save()
             End SyncLock
             For index As Integer = 0 To Me.m_StreamCount - 1
                 If Me.m_Streams(index) IsNot Nothing Then
@@ -838,35 +838,35 @@ Friend Class ReplayRecorder
 
     Public ReadOnly Property Resolution As System.Drawing.Size
         Get
-            Return Me.m_Session.d.cht
+            Return Me.m_Session.Format.FrameSize
         End Get
     End Property
 
     Public ReadOnly Property FieldOrder As calneRel.FieldOrder
         Get
-            Return Me.m_Session.d.d
+            Return Me.m_Session.Format.FieldOrder
         End Get
     End Property
 
     Public ReadOnly Property FrameDuration As Integer
         Get
-            Return Me.m_Session.d.b
+            Return Me.m_Session.Format.FrameRate
         End Get
     End Property
 
     Public ReadOnly Property Width As Integer
         Get
-            If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
-                Return Me.m_Session.d.cht.Width * 2
+            If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
+                Return Me.m_Session.Format.FrameSize.Width * 2
             End If
-            Return Me.m_Session.d.cht.Width
+            Return Me.m_Session.Format.FrameSize.Width
         End Get
     End Property
 
     Public ReadOnly Property VideoFormat As SlimDX.Direct3D9.Format
 
         Get
-            If Me.m_Session.d.e = ReplayFileFormat.VMXAVI Then
+            If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
                 Return SampleFormat.p.g
             Else
                 Return SampleFormat.q.g
@@ -937,13 +937,13 @@ Friend Class ReplayRecorder
     End Property
 
     ''' <summary>
-    ''' Finds the smallest Start among the first segments of entries 0 to c minus 1. Channels reset to
+    ''' Finds the smallest Start among the first segments of entries 0 to CameraCount minus 1. Channels reset to
     ''' the start only when that value changes or after ResetChannels; with no segments nothing
     ''' changes.
     ''' </summary>
     Public Sub UpdateOldestSegment()
         Dim oldest As Long = Long.MaxValue
-        For index As Integer = 0 To Me.m_Session.c - 1
+        For index As Integer = 0 To Me.m_Session.CameraCount - 1
             Dim segment As SegmentInfo = Me.m_Session(index).Oldest()
             If segment IsNot Nothing Then
                 If segment.Start < oldest Then
@@ -964,7 +964,7 @@ Friend Class ReplayRecorder
 
     Public ReadOnly Property FrameDurationTicks As Integer
         Get
-            Return Me.m_Session.d.b
+            Return Me.m_Session.Format.FrameRate
         End Get
     End Property
 
@@ -989,7 +989,7 @@ Friend Class ReplayRecorder
         Dim diskInfo As New DriveInfo(drive)
         Dim freeMegabytes As Long = diskInfo.AvailableFreeSpace / 1048576
         If freeMegabytes < Me.m_MinFreeSpace Then
-            If Me.m_Session.t Then
+            If Me.m_Session.DeleteSegments Then
                 If Me.DeleteOldestSegment() Then
                     Me.UpdateOldestSegment()
                 Else
@@ -1044,7 +1044,7 @@ Friend Class ReplayRecorder
                                 Dim position As Long = Me.m_Channels(0).GetStreamEnd()
                                 Dim elapsed As Long = Me.GetElapsedTicks()
                                 While position < elapsed
-                                    position += Me.m_Session.d.b
+                                    position += Me.m_Session.Format.FrameRate
                                 End While
                                 Me.m_Streams(index).StartRecording(Now, position)
                                 Me.WriteLog("StreamDiscontinuityStart: " & index + 1 & ", " & position)
@@ -1140,7 +1140,7 @@ Friend Class ReplayRecorder
         ' The session is saved only when something was deleted.
         If deleted > 0 Then
             SyncLock Me.m_Session
-                Me.m_Session.m()
+                Me.m_Session.Save()
             End SyncLock
             Return True
         End If
@@ -1154,7 +1154,7 @@ Friend Class ReplayRecorder
     Public Sub RotateFileCleaner()
         If Not Me.m_Recording Then
             SyncLock Me.m_Session
-                Me.m_Session.r(False)
+                Me.m_Session.ClearRecordings(False)
                 Dim previous As TempFileTracker = Me.m_TempFiles
                 Me.m_TempFiles = New TempFileTracker()
                 previous.Dispose()
@@ -1163,9 +1163,9 @@ Friend Class ReplayRecorder
                         channel.ReleaseAllStreams()
                     End If
                 Next
-                Me.m_Session.r(True)
+                Me.m_Session.ClearRecordings(True)
                 Me.m_Session.ClearEventsAndAudio()
-                Me.m_Session.m()
+                Me.m_Session.Save()
             End SyncLock
         End If
     End Sub
@@ -1196,7 +1196,7 @@ Friend Class ReplayRecorder
                 If Me.m_Session(index).Count <= 0 Then
                     Continue For
                 End If
-                If Me.m_Session.b() = index Then
+                If Me.m_Session.GetAudioSlot() = index Then
                     Continue For
                 End If
                 result = index
@@ -1260,7 +1260,7 @@ Friend Class ReplayRecorder
             End If
             list.Items.Clear()
             list.BeginUpdate()
-            items = m_Session.i.f(index)
+            items = m_Session.Events.GetAll(index)
             For Each info As ChannelInfo In items
                 Dim matches As Boolean = False
                 ' A case-insensitive substring match against any Texts entry; an empty filter shows
@@ -1478,7 +1478,7 @@ Friend Class ReplayRecorder
             End If
             If disposing Then
                 If Me.m_Session IsNot Nothing Then
-                    Me.m_Session.m()
+                    Me.m_Session.Save()
                     Me.m_Session = Nothing
                 End If
                 If Me.m_TempFiles IsNot Nothing Then
