@@ -249,7 +249,7 @@ Friend Class ReplayChannel
                     SeekToOffset(BrowserLauncher.zi(clip.InPoint - _recorder.OldestSegmentTicks))
                 End If
                 Dim args As New ReplayEventArgs(ReplayChange.j)
-                args.h = clip
+                args.Clip = clip
                 [RaiseEvent](args)
             End If
         End If
@@ -280,7 +280,7 @@ Friend Class ReplayChannel
                 clip.InPoint = position
             End If
             args = New ReplayEventArgs(ReplayChange.j)
-            args.h = clip
+            args.Clip = clip
             [RaiseEvent](args)
         End If
     End Sub
@@ -295,7 +295,7 @@ Friend Class ReplayChannel
             ' Zero is stored as -1; other values become a percentage, so 0.5 becomes 50.
             If value = 0 Then clip.SetSpeedPercent(-1) Else clip.SetSpeedPercent(CInt(value * 100))
             Dim args As New ReplayEventArgs(ReplayChange.j)
-            args.h = clip
+            args.Clip = clip
             [RaiseEvent](args)
         End If
     End Sub
@@ -494,7 +494,7 @@ Friend Class ReplayChannel
     Private Sub RenderState_CurrentEventChanged(sender As Object, e As System.EventArgs) Handles m_RenderState.CurrentEventChanged
         Try
             Dim args As New ReplayEventArgs(ReplayChange.e)
-            args.h = m_RenderState.CurrentClip
+            args.Clip = m_RenderState.CurrentClip
             [RaiseEvent](args)
         Catch ex As Exception
             Logger.WriteLine("Replay_CurrentEventChanged", ex.ToString)
@@ -583,7 +583,7 @@ Friend Class ReplayChannel
                         If m_RenderState.TakeFinished() Then layout.Enabled = True
                         m_RenderState.FrameRead(frame, layout.OffsetX)
                         Dim args As New ReplayEventArgs(ReplayChange.d)
-                        args.i = m_RenderState.EventsPlaying()
+                        args.Flag = m_RenderState.EventsPlaying()
                         [RaiseEvent](args)
                         _decoder.Enqueue(frame, layout, _reverse)
                         ' In data mode, audio comes from the loaded data stream instead of the
@@ -1252,13 +1252,13 @@ Friend Class ReplayChannel
         _clipProgress = progress
         _clipName = clipLabel
         Dim args As New ReplayEventArgs(ReplayChange.b)
-        args.b = _displayPosition
-        args.c = progress
-        args.d = remaining
-        args.g = remainingMs
-        args.f = _timecodeText
-        args.h = clip
-        args.e = clipLabel
+        args.Time = _displayPosition
+        args.Speed = progress
+        args.Duration = remaining
+        args.Position = remainingMs
+        args.Name = _timecodeText
+        args.Clip = clip
+        args.Text = clipLabel
         [RaiseEvent](args)
     End Sub
 

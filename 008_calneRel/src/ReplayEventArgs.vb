@@ -35,8 +35,7 @@ Friend Enum ReplayChange
 End Enum
 
 ''' <summary>
-''' A replay channel's notification: the kind and, for Info, the display values; the
-''' channel sets them under their short names b to i.
+''' A replay channel's notification: the kind and, for Info, the display values.
 ''' </summary>
 Friend Class ReplayEventArgs
     Inherits EventArgs
@@ -65,77 +64,5 @@ Friend Class ReplayEventArgs
         Me.Kind = kind
         Me.Value = value
     End Sub
-
-    Public Property b As Long
-        Get
-            Return Time
-        End Get
-        Set(value As Long)
-            Time = value
-        End Set
-    End Property
-
-    Public Property c As Single
-        Get
-            Return Speed
-        End Get
-        Set(value As Single)
-            Speed = value
-        End Set
-    End Property
-
-    Public Property d As Long
-        Get
-            Return Duration
-        End Get
-        Set(value As Long)
-            Duration = value
-        End Set
-    End Property
-
-    Public Property e As String
-        Get
-            Return Text
-        End Get
-        Set(value As String)
-            Text = value
-        End Set
-    End Property
-
-    Public Property f As String
-        Get
-            Return Name
-        End Get
-        Set(value As String)
-            Name = value
-        End Set
-    End Property
-
-    Public Property g As Long
-        Get
-            Return Position
-        End Get
-        Set(value As Long)
-            Position = value
-        End Set
-    End Property
-
-    Public Property h As ChannelInfo
-        Get
-            Return Clip
-        End Get
-        Set(value As ChannelInfo)
-            Clip = value
-        End Set
-    End Property
-
-    Public Property i As Boolean
-        Get
-            Return Flag
-        End Get
-        Set(value As Boolean)
-            Flag = value
-        End Set
-    End Property
 
 End Class
