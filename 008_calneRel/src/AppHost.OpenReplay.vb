@@ -12,10 +12,10 @@ Partial Friend NotInheritable Class AppHost
     ''' gets its own input (" - B").
     ''' </summary>
     Friend Shared Function OpenReplay(ByVal folder As String) As ReplayInput
-        If AppState.Scheduler Is Nothing Then AppState.Scheduler = New ShaderSettingsXml
-        If AppState.Buffer Is Nothing Then AppState.Buffer = New ProgramAudio
-        If AppState.Cache Is Nothing Then AppState.Cache = New TransitionStore
-        If AppState.Encoder Is Nothing Then AppState.Encoder = New PanelDock
+        If AppState.ShaderSettings Is Nothing Then AppState.ShaderSettings = New ShaderSettingsXml
+        If AppState.ProgramSound Is Nothing Then AppState.ProgramSound = New ProgramAudio
+        If AppState.Transitions Is Nothing Then AppState.Transitions = New TransitionStore
+        If AppState.Panels Is Nothing Then AppState.Panels = New PanelDock
         If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger
         Dim input As New ReplayInput(Guid.NewGuid, folder)
         AppState.Channels.AddInput(input, True, True, True)

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class AppHost
     Friend Shared Sub StartInputs(ByVal form As calneRel.frmmain)
         MainForm = form
         AppState.Host = New RenderHost(New Size(1920, 1080), 25)
-        AppState.Buffer = New ProgramAudio()
+        AppState.ProgramSound = New ProgramAudio()
         AppState.Channels = New InputSwitcher(form.pInputHolder)
         AppState.Host.Start()
     End Sub
@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class AppHost
         If AppState.Host IsNot Nothing Then AppState.Host.Dispose()
         AppState.Host = Nothing
         AppState.Channels = Nothing
-        AppState.Buffer = Nothing
+        AppState.ProgramSound = Nothing
         MainForm = Nothing
     End Sub
 

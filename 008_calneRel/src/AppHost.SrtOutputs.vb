@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class AppHost
     ''' </summary>
     Friend Shared Sub StartSrt(ByVal form As calneRel.frmmain)
         If MainForm Is Nothing Then MainForm = form
-        If AppState.Registry Is Nothing Then AppState.Registry = New StreamSettingsStore(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "calneRel", "StreamSettings.xml"))
+        If AppState.StreamSettings Is Nothing Then AppState.StreamSettings = New StreamSettingsStore(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "calneRel", "StreamSettings.xml"))
         If AppState.Renderer Is Nothing Then AppState.Renderer = New ProgramRenderer(New Size(1920, 1080), 25, 48000, 2)
         AppState.Channel = New SrtManager(form.Handle)
     End Sub

@@ -6,32 +6,32 @@ Friend Module AppState
     Friend Host As RenderHost
     Friend Filters As InputFilter()
     Friend Channels As InputSwitcher
-    Friend Clock As WebServer
+    Friend WebServer As WebServer
     Friend Mixer As AppMixer
     Friend Router As AppRouter
-    Friend Scheduler As ShaderSettingsXml
+    Friend ShaderSettings As ShaderSettingsXml
     Friend Logger As TraceLogger
-    Friend Timer As ErrorMessageRewriter
+    Friend ErrorTexts As ErrorMessageRewriter
     Friend Bridge As ShortcutManager
-    Friend Dispatcher As MultiCorderStatus
-    Friend Buffer As ProgramAudio
-    Friend Cache As TransitionStore
-    Friend Registry As StreamSettingsStore
+    Friend MultiCorder As MultiCorderStatus
+    Friend ProgramSound As ProgramAudio
+    Friend Transitions As TransitionStore
+    Friend StreamSettings As StreamSettingsStore
     Friend Resolver As AppResolver
     Friend Monitor As AppMonitor
     Friend Gate As AppGate
     Friend Probe As AppProbe
     Friend Queue As AppQueue
-    Friend Theme As ExternalController
+    Friend Controller As ExternalController
     Friend Renderer As ProgramRenderer
-    Friend Encoder As PanelDock
+    Friend Panels As PanelDock
     Friend Decoder As AppDecoder
     Friend Sink As AppSink
     Friend Source As AppSource
-    Friend Layout As i
+    Friend Activators As ActivatorStore
     Friend Profile As DataSourceCollection
     Friend Bundle As AppBundle
     Friend Session As AppSession
     Friend Channel As SrtManager
-    Friend Root As r
+    Friend Root As AppRoot
 End Module

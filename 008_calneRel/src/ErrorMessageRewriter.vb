@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Timer: rewrites the built-in error texts; the built-in text stands.
+''' The type of AppState.ErrorTexts: rewrites the built-in error texts; the built-in text stands.
 ''' </summary>
 Friend Class ErrorMessageRewriter
 

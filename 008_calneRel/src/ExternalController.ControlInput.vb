@@ -1,4 +1,4 @@
-' The replay part of AppState.Theme (ExternalController): the jog, shuttle and wheel input of a
+' The replay part of AppState.Controller (ExternalController): the jog, shuttle and wheel input of a
 ' replay controller, passed on as ControlReceived (a device raises it through Receive).
 Partial Friend Class ExternalController
 

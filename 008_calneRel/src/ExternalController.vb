@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Theme.
+''' The type of AppState.Controller.
 ''' </summary>
 Friend Class ExternalController
 

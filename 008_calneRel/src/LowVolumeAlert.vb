@@ -30,8 +30,8 @@ Friend Class LowVolumeAlert
     Protected Overrides Function ProcessInternal() As Boolean
         ' If the buffer, levels or channel entry is missing, the count is left as it was, so a gap
         ' neither advances nor resets a quiet run.
-        If _channelIndex >= 0 AndAlso AppState.Buffer IsNot Nothing AndAlso AppState.Buffer.Audio IsNot Nothing AndAlso AppState.Buffer.Audio.Levels IsNot Nothing Then
-            Dim channels As ChannelLevels() = AppState.Buffer.Audio.Levels.Channels
+        If _channelIndex >= 0 AndAlso AppState.ProgramSound IsNot Nothing AndAlso AppState.ProgramSound.Audio IsNot Nothing AndAlso AppState.ProgramSound.Audio.Levels IsNot Nothing Then
+            Dim channels As ChannelLevels() = AppState.ProgramSound.Audio.Levels.Channels
             If channels IsNot Nothing AndAlso channels.Length > _channelIndex Then
                 Dim level As ChannelLevels = channels(_channelIndex)
                 If level IsNot Nothing Then

@@ -110,7 +110,7 @@ Friend Class MixInput
 
         Me.m_FadeButton.Name = FadeButtonName
         Me.m_FadeButton.ContextMenuStrip = Me.m_contextMenu
-        AppState.Cache.FillMenu(Me.m_contextMenu, Me.m_FadeButton, False)
+        AppState.Transitions.FillMenu(Me.m_contextMenu, Me.m_FadeButton, False)
 
     End Sub
     Private Sub RefreshCombos()
@@ -170,7 +170,7 @@ Friend Class MixInput
             ' A cut uses a rate of 255, so the first rendered frame reaches 255 and swaps at once.
             ' The duration is ignored for cuts.
             If transition = calneRel.TransitionEffect.Cut Then Me.m_topImageOpacityRatePerFrame = 255
-            Me.m_transition = AppState.Cache.CreateEffect(transition)
+            Me.m_transition = AppState.Transitions.CreateEffect(transition)
             Me.m_transitionEffect = transition
             Me.m_topImageOpacity = 0
             Me.Start()
@@ -302,7 +302,7 @@ Friend Class MixInput
         duration = 0
         ' l may fill in the duration stored for the button. If it leaves 0, StartTransition uses
         ' 500.
-        AppState.Cache.GetTransition(Me.m_FadeButton, transition, duration)
+        AppState.Transitions.GetTransition(Me.m_FadeButton, transition, duration)
         Me.StartTransition(transition, duration)
     End Sub
 
@@ -310,7 +310,7 @@ Friend Class MixInput
         Get
             Dim transition As calneRel.TransitionEffect = calneRel.TransitionEffect.Fade
             Dim duration As Integer = 0
-            AppState.Cache.GetTransition(Me.m_FadeButton, transition, duration)
+            AppState.Transitions.GetTransition(Me.m_FadeButton, transition, duration)
             Dim _preview As Integer
             Dim _output As Integer
             ' With no source selected, 0 is stored, which the setter skips on load.
@@ -344,7 +344,7 @@ Friend Class MixInput
                     If durationNode IsNot Nothing Then
                         Dim _duration As Integer = 0
                         If Integer.TryParse(durationNode.InnerText, _duration) Then
-                            AppState.Cache.StoreTransition(Me.m_FadeButton, transition, _duration)
+                            AppState.Transitions.StoreTransition(Me.m_FadeButton, transition, _duration)
                         End If
                     End If
                 End If
@@ -534,8 +534,8 @@ Friend Class MixInput
             Me.m_panel = Nothing
         End If
         If Me.m_contextMenu IsNot Nothing Then
-            If AppState.Cache IsNot Nothing Then
-                AppState.Cache.ForgetMenu(Me.m_contextMenu)
+            If AppState.Transitions IsNot Nothing Then
+                AppState.Transitions.ForgetMenu(Me.m_contextMenu)
             End If
 
             Me.m_contextMenu.Dispose()

@@ -1,4 +1,4 @@
-' The replay part of AppState.Dispatcher: whether the recorder of several cameras is running, which
+' The replay part of AppState.MultiCorder: whether the recorder of several cameras is running, which
 ' the replay may not record beside.
 Partial Friend Class MultiCorderStatus
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Dispatcher.
+''' The type of AppState.MultiCorder.
 ''' </summary>
 Friend Class MultiCorderStatus
 

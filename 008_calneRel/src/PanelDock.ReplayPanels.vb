@@ -1,4 +1,4 @@
-' The replay part of AppState.Encoder: the docked panels under the main window's inputs.
+' The replay part of AppState.Panels: the docked panels under the main window's inputs.
 Partial Friend Class PanelDock
 
     ''' <summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Encoder.
+''' The type of AppState.Panels.
 ''' </summary>
 Friend Class PanelDock
 

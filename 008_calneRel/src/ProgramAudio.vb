@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Buffer.
+''' The type of AppState.ProgramSound.
 ''' </summary>
 Friend Class ProgramAudio
 

@@ -274,7 +274,7 @@ Partial Friend Class RenderHost
     ''' </summary>
     Private Sub ReadSound(ByVal channels As InputSwitcher)
         Dim renderer As ProgramRenderer = AppState.Renderer
-        Dim buffer As ProgramAudio = AppState.Buffer
+        Dim buffer As ProgramAudio = AppState.ProgramSound
         If renderer Is Nothing OrElse buffer Is Nothing Then Return
         m_Frames += 1
         Dim first As Long = m_Blocks

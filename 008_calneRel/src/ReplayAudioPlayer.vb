@@ -124,7 +124,7 @@ Friend Class ReplayAudioStream
 End Class
 
 ''' <summary>
-''' The program's audio output (AppState.Buffer.AudioOutput): the players playing to it.
+''' The program's audio output (AppState.ProgramSound.AudioOutput): the players playing to it.
 ''' </summary>
 Friend Class AudioOutput
 

@@ -735,7 +735,7 @@ Friend Class ReplayChannel
         ' The audio buffer covers AppState.Host.AudioLatency plus the decode buffer. Example: 8 frames of
         ' 400000 ticks add 3200000.
         _audioBufferTicks = AppState.Host.AudioLatency + _bufferFrames * _recorder.FrameDurationTicks
-        _player = New ReplayAudioPlayer(AppState.Buffer.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
+        _player = New ReplayAudioPlayer(AppState.ProgramSound.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
         _player.Stream.AutoPlay = False
         _player.Stream.SetFormat(_session.GetAudioFormat())
         DirectCast(_player, AudioConfig).c = True
@@ -912,7 +912,7 @@ Friend Class ReplayChannel
     End Sub
 
     Public Sub SetTransition(effect As calneRel.TransitionEffect)
-        _transition = AppState.Cache.CreateEffect(effect)
+        _transition = AppState.Transitions.CreateEffect(effect)
     End Sub
 
     Private Function GetSourceTexture() As calneRel.calneRelTexture

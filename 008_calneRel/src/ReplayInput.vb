@@ -116,7 +116,7 @@ Friend Class ReplayInput
         AppHost.Automation.Pause()
         AppHost.Automation.ResetTimer()
 
-        If AppState.Dispatcher IsNot Nothing AndAlso AppState.Dispatcher.IsRunning Then
+        If AppState.MultiCorder IsNot Nothing AndAlso AppState.MultiCorder.IsRunning Then
             Throw New VMIXException(VMIXError.REPLAY_MULTICORDER_ERROR, "ReplayInput_New", Nothing)
         End If
 
@@ -147,9 +147,9 @@ Friend Class ReplayInput
         ' construction leaves no active instance behind.
         instance = Me
 
-        m_Panel = AppState.Encoder.NewPanel
+        m_Panel = AppState.Panels.NewPanel
         m_Panel.SetContent(m_ReplayUI)
-        m_ReplayController = AppState.Theme
+        m_ReplayController = AppState.Controller
 
     End Sub
 
@@ -496,13 +496,13 @@ Friend Class ReplayInput
                 channelType = AudioChannelType.FG
         End Select
 
-        Dim sinks As SinkRegistry = AppState.Buffer.Audio.Mixer.GetSinks(channelType)
-        Dim audioFormat As AudioFormat = AppState.Buffer.Audio.Mixer.GetFormat(channelType)
+        Dim sinks As SinkRegistry = AppState.ProgramSound.Audio.Mixer.GetSinks(channelType)
+        Dim audioFormat As AudioFormat = AppState.ProgramSound.Audio.Mixer.GetFormat(channelType)
         ' If the chosen bus has no sinks, Master is used for both the sinks and the format, so the
         ' two always come from the same channel.
         If sinks Is Nothing Then
-            sinks = AppState.Buffer.Audio.Mixer.GetSinks(AudioChannelType.Master)
-            audioFormat = AppState.Buffer.Audio.Mixer.GetFormat(AudioChannelType.Master)
+            sinks = AppState.ProgramSound.Audio.Mixer.GetSinks(AudioChannelType.Master)
+            audioFormat = AppState.ProgramSound.Audio.Mixer.GetFormat(AudioChannelType.Master)
         End If
 
         ' The recorder's audio stream takes its channel count, sample rate and bit depth from the
@@ -516,7 +516,7 @@ Friend Class ReplayInput
         If AppHost.MainForm.InvokeRequired Then
             AppHost.MainForm.BeginInvoke(New NotifyCallback(Sub() Me.QueueRefresh()))
         Else
-            AppState.Encoder.ShowPanel(m_Panel)
+            AppState.Panels.ShowPanel(m_Panel)
         End If
     End Sub
 
@@ -562,12 +562,12 @@ Friend Class ReplayInput
     Private Sub ReplayForm_FormClose(sender As Object, e As EventArgs) Handles m_ReplayForm.FormClose
         If m_Panel IsNot Nothing Then
             m_Panel.Visible = False
-            AppState.Encoder.RefreshPanels()
+            AppState.Panels.RefreshPanels()
         End If
     End Sub
 
     Private Sub ReplayForm_FormDock(sender As Object, e As EventArgs) Handles m_ReplayForm.FormDock
-        AppState.Encoder.DockPanel(m_Panel)
+        AppState.Panels.DockPanel(m_Panel)
     End Sub
 
 #End Region
@@ -625,7 +625,7 @@ Friend Class ReplayInput
     ''' The setting is saved only while the panel is visible.
     ''' </summary>
     Private Sub ReplayUI_PreviewEnabledChanged(sender As Object, e As EventArgs) Handles m_ReplayUI.DragStarted
-        If AppState.Encoder.IsPanelVisible(m_Panel) Then
+        If AppState.Panels.IsPanelVisible(m_Panel) Then
             My.Settings.ReplayPreviewEnabled = m_ReplayUI.PreviewEnabled
             My.Settings.Save()
             m_ReplayForm.PreviewPanel.Visible = m_ReplayUI.PreviewEnabled

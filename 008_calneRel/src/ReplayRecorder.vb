@@ -295,7 +295,7 @@ Friend Class ReplayRecorder
         For index As Integer = 0 To Me.m_VideoShaders.Length - 1
             Me.m_VideoShaders(index) = AppState.Host.Shaders.a()
             If shaderNodes IsNot Nothing And shaderNodes.Count > index Then
-                AppState.Scheduler.ReadSettings(Me.m_VideoShaders(index), shaderNodes.Item(index), True)
+                AppState.ShaderSettings.ReadSettings(Me.m_VideoShaders(index), shaderNodes.Item(index), True)
             End If
             If AppState.Host.IsFullRange Then
                 Me.m_VideoShaders(index).n = True
@@ -315,7 +315,7 @@ Friend Class ReplayRecorder
         document.LoadXml("<videoShaders></videoShaders>")
         For index As Integer = 0 To Me.m_VideoShaders.Length - 1
             Dim node As XmlNode = document.CreateElement("videoShader")
-            AppState.Scheduler.WriteSettings(Me.m_VideoShaders(index), node)
+            AppState.ShaderSettings.WriteSettings(Me.m_VideoShaders(index), node)
             document.DocumentElement.AppendChild(node)
         Next
         Me.m_Session.VideoShaders = document.OuterXml

@@ -69,7 +69,7 @@ Friend Class SrtInput
         _UpdateDimensions(32, 32)
 
         ' Create new audio engine for the input
-        AudioEngine = New vMixAudioEngineInputSource(AppState.Buffer.ChannelType, "SRT", CInt(BrowserLauncher.GetSampleRate(AppState.Host.AudioSettings)))
+        AudioEngine = New vMixAudioEngineInputSource(AppState.ProgramSound.ChannelType, "SRT", CInt(BrowserLauncher.GetSampleRate(AppState.Host.AudioSettings)))
         Audio = AudioEngine
 
         ' Setup default panel

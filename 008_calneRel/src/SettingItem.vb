@@ -1,5 +1,5 @@
 ''' <summary>
-''' The stored settings of one SRT output slot (AppState.Registry.GetStreamSetting). Index is the
+''' The stored settings of one SRT output slot (AppState.StreamSettings.GetStreamSetting). Index is the
 ''' zero-based slot the item is stored under; bandwidths are in bits per second.
 ''' </summary>
 Public Class SettingItem

@@ -1,4 +1,4 @@
-' The replay part of AppState.Scheduler: a shader's settings to and from XML.
+' The replay part of AppState.ShaderSettings: a shader's settings to and from XML.
 Partial Friend Class ShaderSettingsXml
 
     ''' <summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Scheduler.
+''' The type of AppState.ShaderSettings.
 ''' </summary>
 Friend Class ShaderSettingsXml
 

@@ -893,8 +893,8 @@ Partial Friend Class ShortcutManager
 
 
         ' Activators are applied only when the template carried them and a layout exists.
-        If Not String.IsNullOrEmpty(template.ActivatorsXML) AndAlso AppState.Layout IsNot Nothing Then
-            AppState.Layout.k(template.ActivatorsXML, False)
+        If Not String.IsNullOrEmpty(template.ActivatorsXML) AndAlso AppState.Activators IsNot Nothing Then
+            AppState.Activators.LoadActivators(template.ActivatorsXML, False)
         End If
     End Sub
 

@@ -90,7 +90,7 @@ Friend Class SrtManager
             Next
         End If
         For count As Integer = 0 To total - 1
-            Dim sRT As SettingItem = AppState.Registry.GetStreamSetting(count)
+            Dim sRT As SettingItem = AppState.StreamSettings.GetStreamSetting(count)
             Dim item3 As ToolStripMenuItem = CType(item.DropDownItems(count), ToolStripMenuItem)
             If CanSetupExtRec(sRT) Then
                 If sRT.IsEnabled Then
@@ -142,7 +142,7 @@ Friend Class SrtManager
     End Sub
 
     Public Sub ToggleSession(index As Integer)
-        Dim srt As SettingItem = AppState.Registry.GetStreamSetting(index)
+        Dim srt As SettingItem = AppState.StreamSettings.GetStreamSetting(index)
         SetEnabled(index, Not srt.IsEnabled)
     End Sub
 
@@ -152,10 +152,10 @@ Friend Class SrtManager
     ''' to the caller.
     ''' </summary>
     Public Sub SetEnabled(index As Integer, enabled As Boolean)
-        Dim srt As SettingItem = AppState.Registry.GetStreamSetting(index)
+        Dim srt As SettingItem = AppState.StreamSettings.GetStreamSetting(index)
         If enabled Then ValidateHost(srt.Type, srt.Hostname)
         srt.IsEnabled = enabled
-        AppState.Registry.SetStreamSetting(srt)
+        AppState.StreamSettings.SetStreamSetting(srt)
         RefreshAll(True)
     End Sub
 
@@ -302,7 +302,7 @@ Friend Class SrtManager
     Private Sub SetupExtRec(index As Integer, log As Boolean)
         Try
             If AppState.Renderer(index) IsNot Nothing Then
-                Dim srt As SettingItem = AppState.Registry.GetStreamSetting(index)
+                Dim srt As SettingItem = AppState.StreamSettings.GetStreamSetting(index)
                 If srt.IsEnabled Then
                     If _outputs(index) Is Nothing Then _
                          _outputs(index) = New SrtOutput("Out" & index + 1)

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml.Serialization
 
 ''' <summary>
-''' The type of AppState.Registry: the stream settings store. It keeps one SettingItem per SRT
+''' The type of AppState.StreamSettings: the stream settings store. It keeps one SettingItem per SRT
 ''' output slot in an XML file and hands out copies.
 ''' </summary>
 Friend Class StreamSettingsStore

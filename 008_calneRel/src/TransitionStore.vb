@@ -1,5 +1,5 @@
 ''' <summary>
-''' The type of AppState.Cache: the transition effects (CreateEffect) and, for each transition button, the
+''' The type of AppState.Transitions: the transition effects (CreateEffect) and, for each transition button, the
 ''' transition and duration it runs, chosen from the button's context menu.
 ''' </summary>
 Friend Class TransitionStore

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The transition effects (IDrawable) that AppState.Cache.CreateEffect makes for a TransitionEffect. Draw
+''' The transition effects (IDrawable) that AppState.Transitions.CreateEffect makes for a TransitionEffect. Draw
 ''' takes the progress and works out how the outgoing picture (index, transform) and the incoming
 ''' one (total, projection) are drawn at that point. The mix passes the progress as 0 to 255 (its
 ''' values are 0 or above 1), the replay channels as 0 to 1.

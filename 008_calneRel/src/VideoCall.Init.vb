@@ -39,7 +39,7 @@ Partial Friend Class VideoCall
         Me._TextureHasChanged(host.CreateColorTexture(Color.Black), SlimDX.Direct3D9.Format.A8R8G8B8)
         Me.m_VideoDecimate = New WebRTCDecimator(host.FrameRate.Duration)
         Me.m_AudioRender = New DirectSoundSource
-        Me.Audio = New vMixAudioEngineInputSource(AppState.Buffer.ChannelType, "Call", Me.OutputFormat.SampleRate)
+        Me.Audio = New vMixAudioEngineInputSource(AppState.ProgramSound.ChannelType, "Call", Me.OutputFormat.SampleRate)
         Me.Audio.SetFormat(Me.OutputFormat)
 
         Me.m_Session = New WebRTCSession(password, hostMode, callerName, Me)

@@ -960,7 +960,7 @@ Partial Friend Class VideoCall
     ''' stream is only rebuilt if one already exists.
     ''' </summary>
     Public Sub SelectAudioSource(ByVal a As Integer)
-        AppState.Buffer.Output.Audio.SetCallSource(a)
+        AppState.ProgramSound.Output.Audio.SetCallSource(a)
         If a <> Me.m_SelectedAudioSource Then
             SetVideoCallAudioSource(Me.m_SelectedAudioSource, False)
             Me.m_SelectedAudioSource = a

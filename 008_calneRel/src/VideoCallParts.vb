@@ -183,7 +183,7 @@ Friend Class AudioSourceSelector
         m_Stream = stream
         m_Index = index
         If index = 0 Then
-            m_Sinks = AppState.Buffer.Audio.Mixer.GetSinks(calneRel.AudioChannelType.Master)
+            m_Sinks = AppState.ProgramSound.Audio.Mixer.GetSinks(calneRel.AudioChannelType.Master)
             m_Sinks.b(Me)
         End If
     End Sub

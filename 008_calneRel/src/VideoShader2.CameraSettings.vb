@@ -1,5 +1,5 @@
 ' VideoShader2's camera settings: each replay camera's colour settings, loaded from and saved to
-' the session (AppState.Scheduler.ReadSettings/WriteSettings). Over the memory renderer the draws take no part in them.
+' the session (AppState.ShaderSettings.ReadSettings/WriteSettings). Over the memory renderer the draws take no part in them.
 Partial Friend Class VideoShader2
 
     ''' <summary>

@@ -3,7 +3,7 @@ Imports System.Text
 Imports System.Threading
 
 ''' <summary>
-''' The type of AppState.Clock: the program's web server for the web remote and the API, on Port,
+''' The type of AppState.WebServer: the program's web server for the web remote and the API, on Port,
 ''' bound to 127.0.0.1. "/api" runs a function from the query (Function, Input, Value, ...) or,
 ''' without one, returns the state XML; "/" is the button page, where "?id=" runs that shortcut;
 ''' "/buttonimage?id=" is a button's image.

@@ -155,8 +155,8 @@ Class YouTubeStreamService
     End Function
     Private Function GetPort() As Integer
 
-        ' Port passed to AuthTokens; 8088 is used when AppState.Clock is Nothing.
-        Return If(AppState.Clock IsNot Nothing, AppState.Clock.Port, 8088)
+        ' Port passed to AuthTokens; 8088 is used when AppState.WebServer is Nothing.
+        Return If(AppState.WebServer IsNot Nothing, AppState.WebServer.Port, 8088)
     End Function
     Public Overrides Sub OnActiveChanged(request As ChannelRequest, active As Boolean)
         If active Then

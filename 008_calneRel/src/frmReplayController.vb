@@ -66,7 +66,7 @@ Friend Class frmReplayEventId
 End Class
 
 ''' <summary>
-''' The docked place of the replay panel in the main window (AppState.Encoder.NewPanel).
+''' The docked place of the replay panel in the main window (AppState.Panels.NewPanel).
 ''' </summary>
 Friend Class ReplayPanelHost
     Inherits Panel

@@ -50,11 +50,11 @@ Public Class AudioTests
                                                     received += e.Samples.SamplesPerChannel
                                                 End Sub
             Dim input As SrtInput = ToneInput(port)
-            Dim s As SettingItem = AppState.Registry.GetStreamSetting(0)
+            Dim s As SettingItem = AppState.StreamSettings.GetStreamSetting(0)
             s.Type = SRTType.Caller
             s.Hostname = "127.0.0.1"
             s.Port = outPort
-            AppState.Registry.SetStreamSetting(s)
+            AppState.StreamSettings.SetStreamSetting(s)
             AppState.Channel.SetEnabled(0, True)
             WaitFor(Function() received >= 48000)
             ' The input is in Preview only: the output's second of sound is silence.

@@ -59,40 +59,40 @@ Public Class MixCallTests
 
     <Fact>
     Public Sub LowVolumeAlertRaisedAfterQuietPollsAndClearedByALevelAtTheThreshold()
-        Dim saved As ProgramAudio = AppState.Buffer
+        Dim saved As ProgramAudio = AppState.ProgramSound
         Try
             Dim alert As New LowVolumeAlert With {.ChannelIndex = 0, .Threshold = 0.1F, .NumSecondsToProcess = 3}
-            AppState.Buffer = Levels(0.05F, 0.02F)
+            AppState.ProgramSound = Levels(0.05F, 0.02F)
             Assert.False(alert.Process())
             Assert.False(alert.Process())
             Assert.True(alert.Process())
             Assert.True(alert.Process())
-            AppState.Buffer = Levels(0.05F, 0.1F)
+            AppState.ProgramSound = Levels(0.05F, 0.1F)
             Assert.False(alert.Process())
-            AppState.Buffer = Levels(0.05F, 0.02F)
+            AppState.ProgramSound = Levels(0.05F, 0.02F)
             Assert.False(alert.Process())
         Finally
-            AppState.Buffer = saved
+            AppState.ProgramSound = saved
         End Try
     End Sub
 
     <Fact>
     Public Sub LowVolumeAlertKeepsItsCountOverAGapInTheLevels()
-        Dim saved As ProgramAudio = AppState.Buffer
+        Dim saved As ProgramAudio = AppState.ProgramSound
         Try
             Dim alert As New LowVolumeAlert With {.ChannelIndex = 1, .Threshold = 0.1F, .NumSecondsToProcess = 2}
             Dim quiet As ProgramAudio = Levels(0.05F, 0.02F)
             quiet.Audio.Levels.Channels = {New ChannelLevels, quiet.Audio.Levels.Channels(0)}
-            AppState.Buffer = quiet
+            AppState.ProgramSound = quiet
             Assert.False(alert.Process())
-            AppState.Buffer = Levels(0.05F, 0.02F)
+            AppState.ProgramSound = Levels(0.05F, 0.02F)
             Assert.False(alert.Process())
-            AppState.Buffer = quiet
+            AppState.ProgramSound = quiet
             Assert.True(alert.Process())
             alert.Enabled = False
             Assert.False(alert.Process())
         Finally
-            AppState.Buffer = saved
+            AppState.ProgramSound = saved
         End Try
     End Sub
 

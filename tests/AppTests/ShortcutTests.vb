@@ -49,12 +49,12 @@ Public Class ShortcutTests
         ShortcutManager.SaveTemplate(file, Template(replacement))
         Dim activators As String = Path.ChangeExtension(file, ".vMixActivators")
         IO.File.WriteAllText(activators, "<activators><activator /></activators>")
-        AppState.Layout = New i
+        AppState.Activators = New ActivatorStore
         manager.ApplyTemplate(ShortcutManager.LoadTemplate(file))
         IO.File.Delete(file)
         IO.File.Delete(activators)
 
-        Assert.Equal("<activators><activator /></activators>", AppState.Layout.ActivatorsXML)
+        Assert.Equal("<activators><activator /></activators>", AppState.Activators.ActivatorsXML)
 
         Assert.Null(manager.FindById(old.ID.ToString))
         Assert.Equal("SetDynamicValue2", manager.FindByKey(vMixKeys.F6).Function)
@@ -137,22 +137,22 @@ Public Class ShortcutTests
     Public Sub SrtOutputFunctionsStartAndStopTheOutput()
         Dim file As String = Path.Combine(Path.GetTempPath(), "srt-" & Guid.NewGuid().ToString("N") & ".xml")
         SrtManager.ListenAddress = IPAddress.Loopback
-        AppState.Registry = New StreamSettingsStore(file)
+        AppState.StreamSettings = New StreamSettingsStore(file)
         Dim f As frmmain = ShowMain()
         Try
             Dim d As New NameValueCollection
             d("Function") = "StartSRTOutput"
             Assert.True(AppState.Bridge.HandleRequest(d))
-            Assert.True(AppState.Registry.GetStreamSetting(0).IsEnabled)
+            Assert.True(AppState.StreamSettings.GetStreamSetting(0).IsEnabled)
             Assert.Equal(SRTStatus.Enabled, AppState.Channel.GetStatus())
 
             d("Function") = "StopSRTOutput"
             Assert.True(AppState.Bridge.HandleRequest(d))
-            Assert.False(AppState.Registry.GetStreamSetting(0).IsEnabled)
+            Assert.False(AppState.StreamSettings.GetStreamSetting(0).IsEnabled)
             Assert.Equal(SRTStatus.Disabled, AppState.Channel.GetStatus())
         Finally
             f.Close()
-            AppState.Registry = Nothing
+            AppState.StreamSettings = Nothing
             IO.File.Delete(file)
         End Try
     End Sub

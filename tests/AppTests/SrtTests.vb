@@ -18,7 +18,7 @@ Public MustInherit Class ProgramOutputTests
     ''' </summary>
     Public Sub New()
         SrtManager.ListenAddress = IPAddress.Loopback
-        AppState.Registry = New StreamSettingsStore(_file)
+        AppState.StreamSettings = New StreamSettingsStore(_file)
         AppState.Renderer = New ProgramRenderer(New Size(64, 36), 25, 48000, 2)
         _form = New frmmain()
         AppHost.MainForm = _form
@@ -29,7 +29,7 @@ Public MustInherit Class ProgramOutputTests
     Public Sub Dispose() Implements IDisposable.Dispose
         _form.Close()
         AppHost.MainForm = Nothing
-        AppState.Registry = Nothing
+        AppState.StreamSettings = Nothing
         AppState.Renderer = Nothing
         IO.File.Delete(_file)
     End Sub
@@ -48,11 +48,11 @@ Public Class SrtTests
     Inherits ProgramOutputTests
 
     Private Shared Sub SetCaller(host As String, port As Integer)
-        Dim s As SettingItem = AppState.Registry.GetStreamSetting(0)
+        Dim s As SettingItem = AppState.StreamSettings.GetStreamSetting(0)
         s.Type = SRTType.Caller
         s.Hostname = host
         s.Port = port
-        AppState.Registry.SetStreamSetting(s)
+        AppState.StreamSettings.SetStreamSetting(s)
     End Sub
 
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
@@ -98,7 +98,7 @@ Public Class SrtTests
         End SyncLock
         Assert.True(pixel.R > 240 AndAlso pixel.G < 16 AndAlso pixel.B < 16, pixel.ToString())
         Assert.Equal(SRTStatus.EnabledAndConnected, AppState.Channel.GetStatus())
-        Assert.True(AppState.Registry.GetStreamSetting(0).IsEnabled)
+        Assert.True(AppState.StreamSettings.GetStreamSetting(0).IsEnabled)
         WaitFor(Function() _form.pctSRT.BackColor = Color.DarkRed)
         Assert.True(_form.pctSRT.Visible)
         Assert.Equal(Color.DarkRed, _form.pctSRT.BackColor)
@@ -132,7 +132,7 @@ Public Class SrtTests
         add.PerformClick()
         add.PerformClick()
         Dim inputs As SrtInput() = AppState.Channel.GetInputs().Cast(Of SrtInput).ToArray()
-        Dim ports As Integer() = inputs.Select(Function(i) i.Port).Concat({AppState.Registry.GetStreamSetting(0).Port}).ToArray()
+        Dim ports As Integer() = inputs.Select(Function(i) i.Port).Concat({AppState.StreamSettings.GetStreamSetting(0).Port}).ToArray()
         Assert.Equal(3, ports.Distinct().Count())
         Array.ForEach(inputs, Sub(i) AppState.Channels.RemoveInput(i))
         AppState.Channel.SetEnabled(0, False)
@@ -209,7 +209,7 @@ Public Class SrtTests
         Assert.Equal(CALNERELError.INVALID_HOSTNAME, ex.ErrorCode)
         SetCaller("::1", 9000)
         Assert.Throws(Of VCException)(Sub() AppState.Channel.SetEnabled(0, True))
-        Assert.False(AppState.Registry.GetStreamSetting(0).IsEnabled)
+        Assert.False(AppState.StreamSettings.GetStreamSetting(0).IsEnabled)
         Assert.Equal(SRTStatus.Disabled, AppState.Channel.GetStatus())
     End Sub
 

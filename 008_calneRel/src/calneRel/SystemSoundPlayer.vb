@@ -14,7 +14,7 @@ Public Class SystemSoundPlayer
 	Public Shared Sub Play(name As String)
 		Try
 			If My.Settings.NotificationSounds Then
-				If AppState.Buffer IsNot Nothing Then AppState.Buffer.RestartDotTimer()
+				If AppState.ProgramSound IsNot Nothing Then AppState.ProgramSound.RestartDotTimer()
 				' Name is read as a system sound alias; an unknown alias plays nothing rather than
 				' the default beep.
 				PlaySoundW(name, IntPtr.Zero, SND_ALIAS Or SND_NODEFAULT)

@@ -18,7 +18,7 @@ Partial Class frmmain
     ''' edition or licence gate) is not added and the error is shown.
     ''' </summary>
     Private Sub AddMixAndCallEntries()
-        If AppState.Cache Is Nothing Then AppState.Cache = New TransitionStore
+        If AppState.Transitions Is Nothing Then AppState.Transitions = New TransitionStore
         cmAddInput.Items.Add("Mix", Nothing, Sub() AddInputOrShowError(Function() New MixInput(Guid.NewGuid)))
         cmAddInput.Items.Add("Video Call", Nothing, Sub() AddInputOrShowError(Function() NewHostCall()))
     End Sub

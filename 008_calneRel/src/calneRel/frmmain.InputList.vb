@@ -22,7 +22,7 @@ Partial Class frmmain
         Try
             Dim defaults As New SettingItem
             Dim used As List(Of Integer) = AppState.Channels.Inputs.OfType(Of SrtInput).Select(Function(i) i.Port).Concat(
-                Enumerable.Range(0, StreamSettingsStore.StreamCount).Select(Function(i) AppState.Registry.GetStreamSetting(i)).Where(Function(s) s.IsEnabled AndAlso s.Type = SRTType.Listener).Select(Function(s) s.Port)).ToList()
+                Enumerable.Range(0, StreamSettingsStore.StreamCount).Select(Function(i) AppState.StreamSettings.GetStreamSetting(i)).Where(Function(s) s.IsEnabled AndAlso s.Type = SRTType.Listener).Select(Function(s) s.Port)).ToList()
             Dim port As Integer = Enumerable.Range(9000, 65536 - 9000).First(Function(p) Not used.Contains(p))
             AppState.Channels.AddInput(New SrtInput(Guid.NewGuid, StreamType.SRTListener, "", port, defaults.LatencyMS, 0, defaults.PassPhrase, defaults.KeySize, defaults.StreamID, defaults.Hardware), True, True, True)
         Catch ex As Exception

@@ -1,7 +1,7 @@
 Namespace calneRel
 ''' <summary>
 ''' The main window's part in the shortcuts: the start creates the shortcut store
-''' (AppState.Bridge) and the web server (AppState.Clock); the Shortcuts button shows the desktop
+''' (AppState.Bridge) and the web server (AppState.WebServer); the Shortcuts button shows the desktop
 ''' shortcut buttons.
 ''' </summary>
 Partial Class frmmain
@@ -9,9 +9,9 @@ Partial Class frmmain
     Private Sub Shortcuts_Load(sender As Object, e As EventArgs)
         If AppState.Logger Is Nothing Then AppState.Logger = New TraceLogger
         AppState.Bridge = New ShortcutManager()
-        AppState.Clock = New WebServer
+        AppState.WebServer = New WebServer
         Try
-            AppState.Clock.Start()
+            AppState.WebServer.Start()
         Catch ex As Exception
             Logger.WriteLine("WebServer", ex.ToString)
         End Try

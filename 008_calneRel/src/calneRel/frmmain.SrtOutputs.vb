@@ -50,7 +50,7 @@ Partial Class frmmain
     ''' </summary>
     Private Sub pctSRT_Click(sender As Object, e As EventArgs) Handles pctSRT.Click
         Try
-            Dim item As SettingItem = AppState.Registry.GetStreamSetting(0)
+            Dim item As SettingItem = AppState.StreamSettings.GetStreamSetting(0)
             Using f As New frmSRTQuality
                 f.VideoCodecComboBox.Items.AddRange(New Object() {SRTVideoCodec.H264, SRTVideoCodec.HEVC})
                 f.VideoCodecComboBox.SelectedItem = item.VideoCodec
@@ -61,7 +61,7 @@ Partial Class frmmain
                 item.VideoBandwidth = CInt(f.VideoBitrateTextBox.Text) * 1000
                 item.AudioBandwidth = CInt(f.AudioBitrateTextBox.Text) * 1000
             End Using
-            AppState.Registry.SetStreamSetting(item)
+            AppState.StreamSettings.SetStreamSetting(item)
             AppState.Channel.RefreshAll(True)
         Catch ex As Exception
             Logger.Show(ex, "SRT.Quality")

@@ -41,7 +41,7 @@ Public Class CALNERELException
     End Sub
 
     ''' <summary>
-    ''' The message is built once, here, from the code, including any rewrite AppState.Timer gives
+    ''' The message is built once, here, from the code, including any rewrite AppState.ErrorTexts gives
     ''' at this moment. A later change to Timer does not alter an exception that already exists.
     ''' </summary>
     Public Sub New(ByVal e As CALNERELError, ByVal source As String, ByVal innerException As Exception)
@@ -510,12 +510,12 @@ Public Class CALNERELException
             Case Else
                 sError = e.ToString
         End Select
-        ' When AppState.Timer exists, its GetErrorMessage receives both the code and the built-in
+        ' When AppState.ErrorTexts exists, its GetErrorMessage receives both the code and the built-in
         ' text, and whatever it returns becomes the final message. When Timer is Nothing, the
         ' built-in text is returned as is. The check runs on every call, so the same code can give
         ' different text before and after Timer is set.
-        If AppState.Timer IsNot Nothing Then
-            Return AppState.Timer.GetErrorMessage(e, sError)
+        If AppState.ErrorTexts IsNot Nothing Then
+            Return AppState.ErrorTexts.GetErrorMessage(e, sError)
         Else
             Return sError
         End If

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The type of AppState.Layout.
+''' The type of AppState.Activators.
 ''' </summary>
-Friend Class i
+Friend Class ActivatorStore
 
     ''' <summary>
     ''' The activators (controller event to function mappings) as XML.
@@ -11,7 +11,7 @@ Friend Class i
     ''' <summary>
     ''' Takes activators from XML: they replace the current ones, or with append are added to them.
     ''' </summary>
-    Friend Sub k(ByVal xml As String, ByVal append As Boolean)
+    Friend Sub LoadActivators(ByVal xml As String, ByVal append As Boolean)
         If Not append OrElse String.IsNullOrEmpty(ActivatorsXML) Then
             ActivatorsXML = xml
             Return

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The type of AppState.Root.
 ''' </summary>
-Friend Class r
+Friend Class AppRoot
 
 End Class
