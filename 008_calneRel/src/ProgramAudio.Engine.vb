@@ -1,4 +1,4 @@
-' The replay part of AppState.Buffer: the audio output the replay players play to, and the audio
+' The replay part of AppState.ProgramSound: the audio output the replay players play to, and the audio
 ' engine whose mixer hands the master and bus audio to its sinks.
 Partial Friend Class ProgramAudio
 
@@ -6,17 +6,10 @@ Partial Friend Class ProgramAudio
 
     Friend ReadOnly Audio As New AudioEngine()
 
-    ''' <summary>
-    ''' Buffer.BlockCopy, which the audio code reaches through AppState.Buffer's name.
-    ''' </summary>
-    Friend Shared Sub BlockCopy(ByVal source As Array, ByVal sourceOffset As Integer, ByVal target As Array, ByVal targetOffset As Integer, ByVal count As Integer)
-        System.Buffer.BlockCopy(source, sourceOffset, target, targetOffset, count)
-    End Sub
-
 End Class
 
 ''' <summary>
-''' The audio engine (AppState.Buffer.Audio) and its mixer.
+''' The audio engine (AppState.ProgramSound.Audio) and its mixer.
 ''' </summary>
 Friend Class AudioEngine
     Public ReadOnly Mixer As New AudioMixerOutputs()
