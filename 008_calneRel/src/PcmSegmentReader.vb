@@ -37,7 +37,7 @@ Class PcmSegmentReader
 
     Public ReadOnly Property DecoderHandle As System.IntPtr
         Get
-            If _decoder IsNot Nothing Then Return _decoder.b
+            If _decoder IsNot Nothing Then Return _decoder.Handle
             Return IntPtr.Zero
         End Get
     End Property
@@ -235,9 +235,9 @@ Class PcmSegmentReader
     ''' </summary>
     Private Sub FlushDecoder()
         If Not _previewMode AndAlso _lastPosition >= 0 Then
-            Dim m As DecodeResult = _decoder.c(_sampleBuffer)
-            If Not m.a Then
-                m = _decoder.d()
+            Dim m As DecodeResult = _decoder.Decode(_sampleBuffer)
+            If Not m.IsEmpty Then
+                m = _decoder.TakePicture()
             End If
         End If
     End Sub
@@ -245,7 +245,7 @@ Class PcmSegmentReader
     ''' <summary>
     ''' When pos repeats the last position, it moves one _seekStep in the playback direction. Any
     ''' other pos flushes the decoder after the block is queued. Returns True only when the last
-    ''' decode call reports m.a as False.
+    ''' decode call reports m.IsEmpty as False.
     ''' </summary>
     Public Overrides Function BeginReadFrame(ByVal pos As Long, ByVal reverse As Boolean, ByVal preview As Boolean) As Boolean
 
@@ -264,7 +264,7 @@ Class PcmSegmentReader
         Dim read As Int32 = ReadBlock(pos, reverse)
 
         If read > 0 Then
-            _sampleBuffer.b(_buffer, read)
+            _sampleBuffer.CopyFrom(_buffer, read)
 
             If (concat) Then
                 FlushDecoder()
@@ -274,9 +274,9 @@ Class PcmSegmentReader
             '2' decode may take longer than input pump
             '   -> next decode request can be issued before previous decode completed
             'decode input buffer
-            Dim m As DecodeResult = _decoder.c(_sampleBuffer)
+            Dim m As DecodeResult = _decoder.Decode(_sampleBuffer)
 
-            If m.a Then
+            If m.IsEmpty Then
                 ' The output belongs to the block just queued, so record its position before
                 ' ReadBlock moves _currentPosition.
                 _decodedPosition = _currentPosition
@@ -288,11 +288,11 @@ Class PcmSegmentReader
                 End If
 
                 If read > 0 Then
-                    _sampleBuffer.b(_buffer, read)
+                    _sampleBuffer.CopyFrom(_buffer, read)
 
                     _lastPosition = _currentPosition
 
-                    m = _decoder.c(_sampleBuffer)
+                    m = _decoder.Decode(_sampleBuffer)
 
                 Else
                     Return False
@@ -303,7 +303,7 @@ Class PcmSegmentReader
                 _lastPosition = _currentPosition
             End If
 
-            If m.a Then
+            If m.IsEmpty Then
                 Return False
             End If
 
@@ -314,30 +314,30 @@ Class PcmSegmentReader
     End Function
 
     ''' <summary>
-    ''' Returns Nothing when the decoder reports outb.a. Field order maps 1 to progressive, 2 to
+    ''' Returns Nothing when the decoder reports outb.IsEmpty. Field order maps 1 to progressive, 2 to
     ''' upper first, and anything else to lower first.
     ''' </summary>
     Public Overrides Function EndReadFrame() As FrameInfo
 
-        Dim outb As DecodeResult = _decoder.d()
+        Dim outb As DecodeResult = _decoder.TakePicture()
 
-        If Not outb.a Then
+        If Not outb.IsEmpty Then
 
             Dim sl As New FrameInfo()
             sl.Timestamp = _decodedPosition
-            sl.Pointer = outb.b.c
-            sl.Width = outb.b.e
-            sl.Height = outb.b.k
-            sl.ImageSize = outb.b.g.Size
-            sl.ActiveRect = outb.b.g
-            sl.ClipRect = outb.b.g
+            sl.Pointer = outb.Picture.Pointer
+            sl.Width = outb.Picture.Width
+            sl.Height = outb.Picture.Stride
+            sl.ImageSize = outb.Picture.Area.Size
+            sl.ActiveRect = outb.Picture.Area
+            sl.ClipRect = outb.Picture.Area
             sl.Stride = DecodeFormat.g
 
-            If outb.b.d = 1 Then
+            If outb.Picture.FieldOrder = 1 Then
 
                 sl.FieldOrder = calneRel.FieldOrder.Progressive
 
-            ElseIf outb.b.d = 2 Then
+            ElseIf outb.Picture.FieldOrder = 2 Then
 
                 sl.FieldOrder = calneRel.FieldOrder.UpperFieldFirst
 
@@ -347,7 +347,7 @@ Class PcmSegmentReader
 
             End If
 
-            sl.DisplaySize = outb.b.l
+            sl.DisplaySize = outb.Picture.DisplaySize
 
             Return sl
 
