@@ -2,8 +2,8 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 
 ''' <summary>
-''' A camera of a replay session: an input of the input list, by its key (Id) and title (Name). e
-''' is set for an empty slot; d binds it to the session's frame size.
+''' A camera of a replay session: an input of the input list, by its key (Id) and title (Name). IsEmpty
+''' is set for an empty slot; SetSession binds it to the session's frame size.
 ''' </summary>
 Friend Class CameraSource
 
@@ -29,7 +29,7 @@ Friend Class CameraSource
         Return New CameraSource(ReplayDeviceType.Output, input.Number) With {.Name = input.DisplayTitle, .Id = input.ID.ToString()}
     End Function
 
-    Public ReadOnly Property e As Boolean
+    Public ReadOnly Property IsEmpty As Boolean
         Get
             Return DeviceType = ReplayDeviceType.None OrElse String.IsNullOrEmpty(Id)
         End Get
@@ -40,7 +40,7 @@ Friend Class CameraSource
     ''' </summary>
     Public ReadOnly Property Input As CallPanelBase
         Get
-            If Me.e OrElse AppState.Channels Is Nothing Then Return Nothing
+            If Me.IsEmpty OrElse AppState.Channels Is Nothing Then Return Nothing
             Dim key As Guid
             If Guid.TryParse(Id, key) Then Return AppState.Channels.FindInput(key)
             Return Nothing
@@ -61,7 +61,7 @@ Friend Class CameraSource
 
     Friend Session As RecordingSession
 
-    Public Sub d(ByVal session As RecordingSession)
+    Public Sub SetSession(ByVal session As RecordingSession)
         Me.Session = session
     End Sub
 
@@ -69,7 +69,7 @@ Friend Class CameraSource
     ''' Writes the source into the first slot of the session that holds it, or the first empty one.
     ''' </summary>
     Public Sub ApplyTo(ByVal session As RecordingSession)
-        If Me.e Then Return
+        If Me.IsEmpty Then Return
         For index As Integer = 0 To session.CameraCount - 1
             If session(index).SourceId = Id Then Return
         Next
@@ -108,7 +108,7 @@ Friend Class CameraSource
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
         Dim other As CameraSource = TryCast(obj, CameraSource)
         If other Is Nothing Then Return False
-        If Me.e AndAlso other.e Then Return False
+        If Me.IsEmpty AndAlso other.IsEmpty Then Return False
         Return other.Id = Id
     End Function
 
@@ -117,7 +117,7 @@ Friend Class CameraSource
     End Function
 
     Public Overrides Function ToString() As String
-        If Me.e Then Return "None"
+        If Me.IsEmpty Then Return "None"
         Return Name
     End Function
 
@@ -125,9 +125,9 @@ End Class
 
 ''' <summary>
 ''' The live tap of one camera of a replay session: it configures the recorder's stream for the
-''' slot (32-bit pictures of the session size) and, once started (e), takes the input's picture
-''' every frame duration, scaled to the session size, to the recorder. e also gives the input's
-''' texture for the live picture, d the slot's shader.
+''' slot (32-bit pictures of the session size) and, once started (StartAndGetTexture), takes the input's picture
+''' every frame duration, scaled to the session size, to the recorder. StartAndGetTexture also gives the input's
+''' texture for the live picture, GetShader the slot's shader.
 ''' </summary>
 Friend Class ChannelOutput
     Implements IDisposable
@@ -161,7 +161,7 @@ Friend Class ChannelOutput
     ''' <summary>
     ''' Starts taking pictures (once) and gives the input's texture.
     ''' </summary>
-    Public Function e() As calneRel.calneRelTexture
+    Public Function StartAndGetTexture() As calneRel.calneRelTexture
         If Not m_Running AndAlso Not m_Disposed Then
             m_Running = True
             m_Thread = New Thread(AddressOf Me.Capture) With {.IsBackground = True, .Name = "Replay camera " & (m_Index + 1)}
@@ -172,13 +172,13 @@ Friend Class ChannelOutput
         Return input.Texture
     End Function
 
-    Public Sub f()
+    Public Sub StopCapture()
         m_Running = False
         If m_Thread IsNot Nothing AndAlso Thread.CurrentThread IsNot m_Thread Then m_Thread.Join(2000)
         m_Thread = Nothing
     End Sub
 
-    Public Function d() As VideoShader2
+    Public Function GetShader() As VideoShader2
         Return m_Recorder.VideoShaders(Math.Min(m_Index, m_Recorder.VideoShaders.Length - 1))
     End Function
 
@@ -234,7 +234,7 @@ Friend Class ChannelOutput
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Disposed = True
-        Me.f()
+        Me.StopCapture()
         SyncLock m_FrameLock
             If m_Frame <> IntPtr.Zero Then Marshal.FreeHGlobal(m_Frame)
             m_Frame = IntPtr.Zero

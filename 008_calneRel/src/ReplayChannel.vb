@@ -953,8 +953,8 @@ Friend Class ReplayChannel
                 If outputs IsNot Nothing Then
                     output = outputs(_selectedAngles(0))
                     If output IsNot Nothing Then
-                        texture = output.e()
-                        If texture IsNot Nothing Then AppState.Host.DrawTexture(texture, AppState.Host.DrawLevels()(255), output.d(), _matrix.Matrix, False)
+                        texture = output.StartAndGetTexture()
+                        If texture IsNot Nothing Then AppState.Host.DrawTexture(texture, AppState.Host.DrawLevels()(255), output.GetShader(), _matrix.Matrix, False)
                     End If
                 End If
                 Return

@@ -110,8 +110,8 @@ Friend Class ReplayRecorder
             Me.m_ChannelOutputs(index).Dispose()
             Me.m_ChannelOutputs(index) = Nothing
         End If
-        If Not source.e Then
-            source.d(Me.m_Session)
+        If Not source.IsEmpty Then
+            source.SetSession(Me.m_Session)
             Me.m_ChannelOutputs(index) = New ChannelOutput(source, Me, index)
         End If
     End Sub
@@ -558,7 +558,7 @@ Friend Class ReplayRecorder
         Me.m_Recording = True
         For Each output As ChannelOutput In Me.m_ChannelOutputs
             If output IsNot Nothing Then
-                output.e()
+                output.StartAndGetTexture()
             End If
         Next
     End Sub
@@ -818,7 +818,7 @@ Friend Class ReplayRecorder
             Next
             For Each output As ChannelOutput In Me.m_ChannelOutputs
                 If output IsNot Nothing Then
-                    output.f()
+                    output.StopCapture()
                 End If
             Next
         End If
