@@ -4,14 +4,14 @@ Partial Public Class AudioStream
     ''' <summary>
     ''' The playback speed, 1 for normal; the replay channels set their play speed.
     ''' </summary>
-    Friend a As Double = 1
+    Friend Speed As Double = 1
 
     Friend Paused As Boolean = True
 
     ''' <summary>
     ''' Pauses the stream; what is queued stays.
     ''' </summary>
-    Friend Overridable Sub d()
+    Friend Overridable Sub Pause()
         Paused = True
     End Sub
 

@@ -58,7 +58,7 @@ Friend Class ReplayAudioStream
 
     Public Sub Write(ByVal data As Byte(), ByVal player As ReplayAudioPlayer, ByVal flags As Integer)
         If data Is Nothing Then Return
-        If MuteSlowMotion AndAlso a <> 1 Then data = New Byte(data.Length - 1) {}
+        If MuteSlowMotion AndAlso Speed <> 1 Then data = New Byte(data.Length - 1) {}
         SyncLock m_Queue
             Me.Drain()
             m_Queue.Enqueue(data)
@@ -91,10 +91,10 @@ Friend Class ReplayAudioStream
         End SyncLock
     End Sub
 
-    Friend Overrides Sub d()
+    Friend Overrides Sub Pause()
         SyncLock m_Queue
             Me.Drain()
-            MyBase.d()
+            MyBase.Pause()
             m_Clock.Reset()
         End SyncLock
     End Sub
@@ -113,7 +113,7 @@ Friend Class ReplayAudioStream
     ''' </summary>
     Private Sub Drain()
         If Paused Then Return
-        m_Played += m_Clock.Elapsed.TotalSeconds * m_BytesPerSecond * Math.Max(0.01, a)
+        m_Played += m_Clock.Elapsed.TotalSeconds * m_BytesPerSecond * Math.Max(0.01, Speed)
         m_Clock.Restart()
         While m_Queue.Count > 0 AndAlso m_Played >= m_Queue.Peek().Length
             m_Played -= m_Queue.Dequeue().Length

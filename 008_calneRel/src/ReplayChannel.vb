@@ -531,7 +531,7 @@ Friend Class ReplayChannel
                     ' still owed.
                     If _framesToDecode <= 0 Then
                         If request.FlushAudio Then
-                            CType(stream, AudioStream).d()
+                            CType(stream, AudioStream).Pause()
                             stream.Flush()
                             m_RenderState.AudioFlushed()
                             ' The flushed stream is refilled with zeroed blocks covering
@@ -886,7 +886,7 @@ Friend Class ReplayChannel
                     Dim audio As ReplayAudioPlayer = _player
                     ' Audio runs only while playing and the stream has data in h; otherwise it is
                     ' paused.
-                    If _playing AndAlso audio.Stream.QueuedBlocks > 0 Then audio.Stream.Play() Else DirectCast(audio.Stream, AudioStream).d()
+                    If _playing AndAlso audio.Stream.QueuedBlocks > 0 Then audio.Stream.Play() Else DirectCast(audio.Stream, AudioStream).Pause()
                     If _framesToDecode > 0 Then _framesToDecode -= 1
                     RefreshDisplay()
                     Return True
@@ -989,7 +989,7 @@ Friend Class ReplayChannel
     Private Sub UpdatePlayerRate()
         Dim stream As AudioStream = GetAudioStream()
         If stream IsNot Nothing Then
-            If _dataPlaying Then stream.a = 1 Else stream.a = _speed
+            If _dataPlaying Then stream.Speed = 1 Else stream.Speed = _speed
         End If
     End Sub
 
@@ -1059,7 +1059,7 @@ Friend Class ReplayChannel
             _playing = False
             SyncRenderer()
             Dim stream As AudioStream = GetAudioStream()
-            If stream IsNot Nothing Then stream.d()
+            If stream IsNot Nothing Then stream.Pause()
             SetFramesPerStep(1)
             RaiseStatus(ReplayChange.i)
         End If
@@ -1091,7 +1091,7 @@ Friend Class ReplayChannel
     Public Sub Pause()
         _playing = False
         Dim stream As AudioStream = GetAudioStream()
-        If stream IsNot Nothing Then stream.d()
+        If stream IsNot Nothing Then stream.Pause()
         RaiseStatus(ReplayChange.i)
     End Sub
 

@@ -546,7 +546,7 @@ Friend Class ReplayRecorder
         ' stream end 3,000,000,000 give an offset of 2,000,000,000; elapsed time starts at
         ' 3,000,000,000 and the first new segment begins at 15,000,000,000.
         Dim streamEnd As Long = Me.m_Channels(0).GetStreamEnd()
-        Me.m_ClockOffset = Me.m_Clock.a() - streamEnd
+        Me.m_ClockOffset = Me.m_Clock.ElapsedTicks() - streamEnd
         Me.m_NextSegmentTime = streamEnd + ReplayRecorder.SegmentDuration
         For index As Integer = 0 To Me.m_StreamCount - 1
             If Me.m_Streams(index) IsNot Nothing Then
@@ -875,7 +875,7 @@ Friend Class ReplayRecorder
     End Property
 
     Friend Function GetElapsedTicks() As Long
-        Return Me.m_Clock.a() - Me.m_ClockOffset
+        Return Me.m_Clock.ElapsedTicks() - Me.m_ClockOffset
     End Function
 
     Private Sub StartNewSegment()
