@@ -1,16 +1,16 @@
-' The input base's members for the replay inputs: the channel an input shows (AttachChannel, bol.q),
+' The input base's members for the replay inputs: the channel an input shows (AttachChannel, m_ChannelBinding.Channel),
 ' its file, speed and aspect ratio, its panel preview, and the members ReplayInput and
 ' ReplayPreviewInput override or call.
 Partial Friend Class CallPanelBase
 
     ''' <summary>
-    ''' The replay channel the input shows (q).
+    ''' The replay channel the input shows (Channel).
     ''' </summary>
-    Protected bol As ChannelBinding
+    Protected m_ChannelBinding As ChannelBinding
     ''' <summary>
     ''' The render host the input draws on.
     ''' </summary>
-    Protected edj As RenderHost
+    Protected m_RenderHost As RenderHost
     ''' <summary>
     ''' The speed slider of the input's panel, where it has one.
     ''' </summary>
@@ -59,7 +59,7 @@ Partial Friend Class CallPanelBase
     ''' <summary>
     ''' The input's own title under the engine's name (the replay input's without its " - A").
     ''' </summary>
-    Public ReadOnly Property zj As String
+    Public ReadOnly Property OwnTitle As String
         Get
             Return Me.Title
         End Get
@@ -94,7 +94,7 @@ Partial Friend Class CallPanelBase
         Me.ContextMenuStrip.Items.Add("Remove", Nothing, Sub() If AppState.Channels IsNot Nothing Then AppState.Channels.RemoveInput(Me))
     End Sub
 
-    Protected Sub zm()
+    Protected Sub EnsureMenu()
         Me.InitializeMenu()
     End Sub
 
@@ -106,7 +106,7 @@ Partial Friend Class CallPanelBase
     ''' Shows the channel: its output texture is the input's.
     ''' </summary>
     Public Sub AttachChannel(ByVal channel As ReplayChannel)
-        bol = New ChannelBinding(channel)
+        m_ChannelBinding = New ChannelBinding(channel)
         If channel IsNot Nothing Then vTextures(0) = channel.OutputTexture
         Me.UpdatePlayState()
     End Sub
@@ -124,8 +124,8 @@ Partial Friend Class CallPanelBase
 
     Public ReadOnly Property MainChannel As ReplayChannel
         Get
-            If bol Is Nothing Then Return Nothing
-            Return bol.q
+            If m_ChannelBinding Is Nothing Then Return Nothing
+            Return m_ChannelBinding.Channel
         End Get
     End Property
 
@@ -233,12 +233,12 @@ Partial Friend Class CallPanelBase
 End Class
 
 ''' <summary>
-''' The channel an input shows (q).
+''' The channel an input shows (Channel).
 ''' </summary>
 Friend Class ChannelBinding
-    Public ReadOnly q As ReplayChannel
+    Public ReadOnly Channel As ReplayChannel
 
     Public Sub New(ByVal channel As ReplayChannel)
-        q = channel
+        Me.Channel = channel
     End Sub
 End Class

@@ -224,7 +224,7 @@ Partial Friend MustInherit Class CallPanelBase
     ''' showing a replay channel draws the channel's frame into its texture here.
     ''' </summary>
     Public Overridable Sub Render()
-        If bol IsNot Nothing AndAlso bol.q IsNot Nothing Then bol.q.RenderFrame(0)
+        If m_ChannelBinding IsNot Nothing AndAlso m_ChannelBinding.Channel IsNot Nothing Then m_ChannelBinding.Channel.RenderFrame(0)
         Dim buffer As vMix2DTextureFromBuffer = Alloc
         If buffer IsNot Nothing AndAlso buffer.Present() Then Me._ReadyToPresent(Size.Empty)
     End Sub

@@ -27,24 +27,24 @@ Class ReplayPreviewInput
         If _replayInput IsNot Nothing Then _replayInput.AssignSecondaryInput(Me, False)
 
 
-        zm()
+        EnsureMenu()
         RefreshTitle()
         ' Set last, so GetCurrent never returns a half-built instance.
         _current = Me
 
-        edj = AppState.Host.Host
+        m_RenderHost = AppState.Host.Host
 
     End Sub
 
     Protected Overrides Function GetCurrentChannel() As ReplayChannel
-        If bol IsNot Nothing Then Return bol.q
+        If m_ChannelBinding IsNot Nothing Then Return m_ChannelBinding.Channel
         Return Nothing
     End Function
 
 
     Public Sub SetSource(ByVal channel As ReplayInput)
         _replayInput = channel
-        Me._Title = channel.zj
+        Me._Title = channel.OwnTitle
     End Sub
 
 
@@ -57,10 +57,10 @@ Class ReplayPreviewInput
         Get
             If _replayInput IsNot Nothing Then
                 ' The title follows the source input, with " - B" appended.
-                Return _replayInput.zj & " - B"
+                Return _replayInput.OwnTitle & " - B"
             End If
 
-            Return Me.zj & " - B"
+            Return Me.OwnTitle & " - B"
         End Get
         Set(ByVal value As String)
             MyBase.DisplayTitle = value
