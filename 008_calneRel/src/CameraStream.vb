@@ -211,7 +211,7 @@ Friend MustInherit Class CameraStream
     ''' The frame as the codec stores it; 32-bit pictures are converted to UYVY first.
     ''' </summary>
     Private Function Encode(ByVal frame As FrameInfo) As Byte()
-        If m_InputFormat.g = SlimDX.Direct3D9.Format.UYVY Then Return qzzzzzo.CodecEncodeUYVY(m_Codec, frame.Pointer, m_Pitch)
+        If m_InputFormat.TextureFormat = SlimDX.Direct3D9.Format.UYVY Then Return qzzzzzo.CodecEncodeUYVY(m_Codec, frame.Pointer, m_Pitch)
         Dim width As Integer = m_FrameSize.Width
         Dim height As Integer = m_FrameSize.Height
         Dim row(m_Pitch - 1) As Byte

@@ -271,7 +271,7 @@ Partial Class CodecSegmentReader
 
     Public Overrides ReadOnly Property DecodeFormat As SampleFormat
         Get
-            Return SampleFormat.p
+            Return SampleFormat.VmxAvi
         End Get
     End Property
 

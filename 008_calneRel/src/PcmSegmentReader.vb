@@ -331,7 +331,7 @@ Class PcmSegmentReader
             sl.ImageSize = outb.Picture.Area.Size
             sl.ActiveRect = outb.Picture.Area
             sl.ClipRect = outb.Picture.Area
-            sl.Stride = DecodeFormat.g
+            sl.Stride = DecodeFormat.TextureFormat
 
             If outb.Picture.FieldOrder = 1 Then
 
@@ -384,7 +384,7 @@ Class PcmSegmentReader
 
     Public Overrides ReadOnly Property DecodeFormat As SampleFormat
         Get
-            Return SampleFormat.q
+            Return SampleFormat.Mpeg
         End Get
     End Property
 

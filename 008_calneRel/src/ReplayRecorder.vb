@@ -715,7 +715,7 @@ Friend Class ReplayRecorder
             Me.m_Streams(index) = New EncodedCameraStream(Me, Me.m_Session(index), Me.m_Session.Format.FrameSize, inputFormat, pitch, Me.m_Session.Format.FrameRate, Me.m_Session.Format.FieldOrder, Me.m_Session.Format.Bitrate, flag, sampleRate, bitRate, channels, isFloat, index, delay, sharedHandle, extraFlag)
         End If
         Me.WriteLog("ConfiguredCamera: " & index + 1)
-        Dim surfaceFormat As SlimDX.Direct3D9.Format = inputFormat.g
+        Dim surfaceFormat As SlimDX.Direct3D9.Format = inputFormat.TextureFormat
         Me.WriteLog("  Format: " & surfaceFormat.ToString)
         Me.WriteLog("  Pitch: " & pitch)
         Me.WriteLog("  SampleRate: " & sampleRate)
@@ -867,9 +867,9 @@ Friend Class ReplayRecorder
 
         Get
             If Me.m_Session.Format.FileFormat = ReplayFileFormat.VMXAVI Then
-                Return SampleFormat.p.g
+                Return SampleFormat.VmxAvi.TextureFormat
             Else
-                Return SampleFormat.q.g
+                Return SampleFormat.Mpeg.TextureFormat
             End If
         End Get
     End Property

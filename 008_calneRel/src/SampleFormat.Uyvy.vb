@@ -8,12 +8,12 @@ Partial Friend Class SampleFormat
     ''' <summary>
     ''' Frames of VMXAVI sessions: UYVY, 2 bytes a pixel, as the codec stand-in decodes them.
     ''' </summary>
-    Public Shared ReadOnly p As New SampleFormat(UYVY, Format.UYVY)
+    Public Shared ReadOnly VmxAvi As New SampleFormat(UYVY, Format.UYVY)
 
     ''' <summary>
     ''' Frames of MPEG sessions, decoded to the same UYVY layout.
     ''' </summary>
-    Public Shared ReadOnly q As New SampleFormat(UYVY, Format.UYVY)
+    Public Shared ReadOnly Mpeg As New SampleFormat(UYVY, Format.UYVY)
 
     ''' <summary>
     ''' Set when the frames are to be drawn without a colour conversion of their own.
@@ -32,7 +32,7 @@ Partial Friend Class SampleFormat
     ''' <summary>
     ''' The texture format.
     ''' </summary>
-    Public ReadOnly Property g As Format
+    Public ReadOnly Property TextureFormat As Format
         Get
             Return SlimDXFormat
         End Get
