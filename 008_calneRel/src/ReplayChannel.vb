@@ -786,10 +786,10 @@ Friend Class ReplayChannel
             If Not highPerformance Then AppConfig.a.HighPerformanceMode = True
             isCodec = False
             If _session.Format.FileFormat = calneRel.Replay.ReplayFileFormat.VMXAVI Then isCodec = True
-            _decoder = New DecodedFrameQueue(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.c(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
+            _decoder = New DecodedFrameQueue(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.FromDuration(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
             AppConfig.a.HighPerformanceMode = highPerformance
             ' The decoder rate is speed times this factor, and SetSpeed reapplies it.
-            _rateFactor = CSng(AppState.Host.FrameRate.b * _decoder.OutputFramesPerFrame / frameDuration)
+            _rateFactor = CSng(AppState.Host.FrameRate.FrameDuration * _decoder.OutputFramesPerFrame / frameDuration)
             _decoder.Rate = CSng(_speed * _rateFactor)
             texture = _decoder.Texture
             ' The output texture copies the decoded texture's size and format as a default-pool

@@ -16,13 +16,13 @@ Partial Friend Class VideoFormatItem
         End Get
     End Property
 
-    Public ReadOnly Property b As Integer
+    Public ReadOnly Property FrameDuration As Integer
         Get
             Return CInt(Duration)
         End Get
     End Property
 
-    Public Shared Function c(ByVal duration As Integer, ByVal interlaced As Boolean) As VideoFormatItem
+    Public Shared Function FromDuration(ByVal duration As Integer, ByVal interlaced As Boolean) As VideoFormatItem
         Return FromInterval(duration, interlaced)
     End Function
 
