@@ -1219,7 +1219,7 @@ Friend Class ReplayChannel
             clipLabel = _session.GetEventListName(clip.ListIndex)
             Dim inTime As New Date
             Dim outTime As New Date
-            ' The in offset is positive after the in point. The out offset counts down to clip.a.
+            ' The in offset is positive after the in point. The out offset counts down to clip.EndPoint.
             Dim inOffset As Long = CLng((position - clip.InPoint) / 10000)
             Dim inSign As String = "+"
             If inOffset < 0 Then

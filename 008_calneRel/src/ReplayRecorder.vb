@@ -105,7 +105,7 @@ Friend Class ReplayRecorder
 
     Public Sub SetCameraSource(index As Integer, source As CameraSource)
         If Me.m_ChannelOutputs(index) IsNot Nothing Then
-            ' The old output is disposed before replacement; when source.e is True the slot stays
+            ' The old output is disposed before replacement; when source.IsEmpty is True the slot stays
             ' empty.
             Me.m_ChannelOutputs(index).Dispose()
             Me.m_ChannelOutputs(index) = Nothing
