@@ -1271,21 +1271,21 @@ Partial Friend Class ReplayControl
         'tReplayPosition
         '
         Me.ZoomSlider.BackColor = System.Drawing.Color.FromArgb(CType(CType(40, Byte), Integer), CType(CType(81, Byte), Integer), CType(CType(155, Byte), Integer))
-        Me.ZoomSlider.d = System.Drawing.Color.DarkGray
+        Me.ZoomSlider.SliderTickColor = System.Drawing.Color.DarkGray
         Me.ZoomSlider.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ZoomSlider.f = 1
+        Me.ZoomSlider.LargeScrollStep = 1
         Me.ZoomSlider.Location = New System.Drawing.Point(0, 0)
-        Me.ZoomSlider.h = 100
-        Me.ZoomSlider.i = 0
+        Me.ZoomSlider.RangeMaximum = 100
+        Me.ZoomSlider.RangeMinimum = 0
         Me.ZoomSlider.Name = "tReplayPosition"
-        Me.ZoomSlider.b = System.Windows.Forms.Orientation.Horizontal
+        Me.ZoomSlider.SliderOrientation = System.Windows.Forms.Orientation.Horizontal
         Me.ZoomSlider.Size = New System.Drawing.Size(1160, 39)
-        Me.ZoomSlider.e = 1
+        Me.ZoomSlider.SmallScrollStep = 1
         Me.ZoomSlider.TabIndex = 10
-        Me.ZoomSlider.c = System.Drawing.Color.DarkGray
-        Me.ZoomSlider.g = 1
-        Me.ZoomSlider.a = System.Windows.Forms.TickStyle.BottomRight
-        Me.ZoomSlider.j = 0
+        Me.ZoomSlider.SliderBarColor = System.Drawing.Color.DarkGray
+        Me.ZoomSlider.TickInterval = 1
+        Me.ZoomSlider.TickPlacement = System.Windows.Forms.TickStyle.BottomRight
+        Me.ZoomSlider.ClampedValue = 0
         '
         'cMoveMenu
         '
@@ -1364,21 +1364,21 @@ Partial Friend Class ReplayControl
         '
         'tSpeed
         '
-        Me.VolumeSlider.d = System.Drawing.Color.DarkGray
-        Me.VolumeSlider.f = 1
+        Me.VolumeSlider.SliderTickColor = System.Drawing.Color.DarkGray
+        Me.VolumeSlider.LargeScrollStep = 1
         Me.VolumeSlider.Location = New System.Drawing.Point(194, 6)
-        Me.VolumeSlider.h = 100
-        Me.VolumeSlider.i = 0
+        Me.VolumeSlider.RangeMaximum = 100
+        Me.VolumeSlider.RangeMinimum = 0
         Me.VolumeSlider.Name = "tSpeed"
-        Me.VolumeSlider.b = System.Windows.Forms.Orientation.Horizontal
+        Me.VolumeSlider.SliderOrientation = System.Windows.Forms.Orientation.Horizontal
         Me.VolumeSlider.Size = New System.Drawing.Size(97, 30)
-        Me.VolumeSlider.e = 1
+        Me.VolumeSlider.SmallScrollStep = 1
         Me.VolumeSlider.TabIndex = 16
         Me.VolumeSlider.Text = "UiReplayTrackbar1"
-        Me.VolumeSlider.c = System.Drawing.Color.DarkGray
-        Me.VolumeSlider.g = 10
-        Me.VolumeSlider.a = System.Windows.Forms.TickStyle.BottomRight
-        Me.VolumeSlider.j = 100
+        Me.VolumeSlider.SliderBarColor = System.Drawing.Color.DarkGray
+        Me.VolumeSlider.TickInterval = 10
+        Me.VolumeSlider.TickPlacement = System.Windows.Forms.TickStyle.BottomRight
+        Me.VolumeSlider.ClampedValue = 100
         '
         'cmdSpeed75
         '

@@ -45,12 +45,12 @@ Partial Friend Class ReplayControl
 
         ' The values are written, and SelectionChanged raised, only when something differs.
         ' Repeated calls from the timer therefore raise no event while nothing changes.
-        If DirectCast(ThumbnailView, Label).Text <> labelString Or ZoomSlider.h <> outendaudio Or ZoomSlider.i <> outstartaudio Or ZoomSlider.j <> bmp Or ZoomSlider.g <> outmins Then
+        If DirectCast(ThumbnailView, Label).Text <> labelString Or ZoomSlider.RangeMaximum <> outendaudio Or ZoomSlider.RangeMinimum <> outstartaudio Or ZoomSlider.ClampedValue <> bmp Or ZoomSlider.TickInterval <> outmins Then
             DirectCast(ThumbnailView, Label).Text = labelString
-            ZoomSlider.i = outstartaudio
-            ZoomSlider.h = outendaudio
-            ZoomSlider.j = bmp
-            ZoomSlider.g = outmins
+            ZoomSlider.RangeMinimum = outstartaudio
+            ZoomSlider.RangeMaximum = outendaudio
+            ZoomSlider.ClampedValue = bmp
+            ZoomSlider.TickInterval = outmins
 
 
             RaiseEvent PositionChanged(Me, EventArgs.Empty)
@@ -304,7 +304,7 @@ Partial Friend Class ReplayControl
     End Sub
     Private Sub ZoomSlider_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomSlider.Scroll
 
-        RequestRefresh(BrowserLauncher.zh(ZoomSlider.j))
+        RequestRefresh(BrowserLauncher.zh(ZoomSlider.ClampedValue))
 
     End Sub
 
@@ -574,9 +574,9 @@ foundit:
         Else
             ' A button lights only when its Tag equals the speed times 100 exactly. A speed of 0.5
             ' lights the button tagged 50, and a speed with no matching Tag lights none.
-            VolumeSlider.j = CType(_playbackSpeed * 100, Integer)
+            VolumeSlider.ClampedValue = CType(_playbackSpeed * 100, Integer)
             For Each itm As ActionButton In _eventButtons
-                If itm.Tag = VolumeSlider.j Then
+                If itm.Tag = VolumeSlider.ClampedValue Then
                     SetButtonState(itm, True)
                 Else
                     SetButtonState(itm, False)
@@ -588,7 +588,7 @@ foundit:
 
     Private Sub Titlebutton_Previous_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VolumeSlider.Scroll
         ' Slider value 75 becomes speed 0.75.
-        _playbackSpeed = VolumeSlider.j / 100
+        _playbackSpeed = VolumeSlider.ClampedValue / 100
 
         If _playbackSpeed < 0 Then _playbackSpeed = 0
         Dim db As New ReplayChannelEventArgs

@@ -1,13 +1,14 @@
 ''' <summary>
-''' The replay panel's sliders (position, speed): the FaderBar under the short names the replay
-''' designer sets, a tick style, b orientation, c bar and d tick colour, e small and f large
-''' step, g tick spacing, h maximum, i minimum, j value. The panel listens to Scroll, which only
-''' the user raises.
+''' The replay panel's sliders (position, speed): the FaderBar under the names the replay
+''' designer sets, TickPlacement the tick style, SliderOrientation the orientation, SliderBarColor
+''' and SliderTickColor the bar and tick colour, SmallScrollStep and LargeScrollStep the small and
+''' large step, TickInterval the tick spacing, RangeMaximum and RangeMinimum the maximum and
+''' minimum, ClampedValue the value. The panel listens to Scroll, which only the user raises.
 ''' </summary>
 Friend Class TrackBarBase
     Inherits calneRel.FaderBar
 
-    Public Property a As TickStyle
+    Public Property TickPlacement As TickStyle
         Get
             Return TickMarkStyle
         End Get
@@ -16,7 +17,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property b As Orientation
+    Public Property SliderOrientation As Orientation
         Get
             Return BarOrientation
         End Get
@@ -25,7 +26,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property c As Color
+    Public Property SliderBarColor As Color
         Get
             Return BarColor
         End Get
@@ -34,7 +35,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property d As Color
+    Public Property SliderTickColor As Color
         Get
             Return TickColor
         End Get
@@ -43,7 +44,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property e As Integer
+    Public Property SmallScrollStep As Integer
         Get
             Return SmallStep
         End Get
@@ -52,7 +53,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property f As Integer
+    Public Property LargeScrollStep As Integer
         Get
             Return LargeStep
         End Get
@@ -61,7 +62,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property g As Integer
+    Public Property TickInterval As Integer
         Get
             Return TickSpacing
         End Get
@@ -70,7 +71,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property h As Integer
+    Public Property RangeMaximum As Integer
         Get
             Return MaxValue
         End Get
@@ -79,7 +80,7 @@ Friend Class TrackBarBase
         End Set
     End Property
 
-    Public Property i As Integer
+    Public Property RangeMinimum As Integer
         Get
             Return MinValue
         End Get
@@ -91,7 +92,7 @@ Friend Class TrackBarBase
     ''' <summary>
     ''' The value, held inside minimum and maximum.
     ''' </summary>
-    Public Property j As Integer
+    Public Property ClampedValue As Integer
         Get
             Return CurrentValue
         End Get
