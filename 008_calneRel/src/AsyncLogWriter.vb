@@ -1,6 +1,6 @@
 ''' <summary>
 ''' A queue worked off on a background thread (the C# BackgroundQueue): Start starts the thread,
-''' d(item) queues an item, and event ItemCompleted hands each item over on that thread.
+''' QueueItem(item) queues an item, and event ItemCompleted hands each item over on that thread.
 ''' </summary>
 Friend Class AsyncLogWriter(Of T)
     Inherits BackgroundQueue(Of T)
@@ -18,7 +18,7 @@ Friend Class AsyncLogWriter(Of T)
         RaiseEvent ItemCompleted(Me, New LogWriteArgs(Of T)(e.Item, e.IsFlush))
     End Sub
 
-    Public Sub d(ByVal item As T)
+    Public Sub QueueItem(ByVal item As T)
         Me.Enqueue(item)
     End Sub
 

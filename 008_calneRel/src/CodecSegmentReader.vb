@@ -258,7 +258,7 @@ Partial Class CodecSegmentReader
 
             _decodePending = True
 
-            m_ThreadQueue.d(bf)
+            m_ThreadQueue.QueueItem(bf)
 
             ' True means queued, not decoded.
             Return True

@@ -1434,7 +1434,7 @@ Friend Class ReplayRecorder
     ''' </summary>
     Public Sub EnqueueTask(task As ThreadStart)
         If m_Tasks IsNot Nothing Then
-            m_Tasks.d(task)
+            m_Tasks.QueueItem(task)
         End If
     End Sub
 

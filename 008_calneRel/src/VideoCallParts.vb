@@ -399,7 +399,7 @@ Friend NotInheritable Class BackgroundWorkQueue
                 m_Started = True
             End If
         End SyncLock
-        Queue.d(work)
+        Queue.QueueItem(work)
     End Sub
 End Class
 
