@@ -795,9 +795,9 @@ Friend Class ReplayChannel
             ' The output texture copies the decoded texture's size and format as a default-pool
             ' render target.
             _outputTexture = New calneRel.calneRelTexture(AppState.Host.Device, texture.Width, texture.Height, 1, SlimDX.Direct3D9.Usage.RenderTarget, texture.Format, SlimDX.Direct3D9.Pool.Default)
-            ' Every recorder shader shares this channel's shader h.
+            ' Every recorder shader shares this channel's shader's SharedEffect.
             For Each videoShader In _recorder.VideoShaders
-                videoShader.h = _shader.h
+                videoShader.SharedEffect = _shader.SharedEffect
             Next
         End If
     End Sub

@@ -298,11 +298,11 @@ Friend Class ReplayRecorder
                 AppState.ShaderSettings.ReadSettings(Me.m_VideoShaders(index), shaderNodes.Item(index), True)
             End If
             If AppState.Host.IsFullRange Then
-                Me.m_VideoShaders(index).n = True
+                Me.m_VideoShaders(index).IsFullRange = True
             Else
-                Me.m_VideoShaders(index).n = False
+                Me.m_VideoShaders(index).IsFullRange = False
             End If
-            Me.m_VideoShaders(index).zb = True
+            Me.m_VideoShaders(index).SavedWithSession = True
         Next
         Me.m_FallbackShader = AppState.Host.Shaders.a()
     End Sub

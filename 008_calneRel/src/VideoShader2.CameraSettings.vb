@@ -10,16 +10,16 @@ Partial Friend Class VideoShader2
     ''' <summary>
     ''' Set where the host draws in full range (AppState.Host.IsFullRange).
     ''' </summary>
-    Friend n As Boolean
+    Friend IsFullRange As Boolean
 
     ''' <summary>
     ''' Set on the replay cameras' shaders: their settings are saved with the session.
     ''' </summary>
-    Friend zb As Boolean
+    Friend SavedWithSession As Boolean
 
     ''' <summary>
     ''' The effect the shader draws with; the replay shaders of one session share one.
     ''' </summary>
-    Friend h As Object = New Object()
+    Friend SharedEffect As Object = New Object()
 
 End Class
