@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Reads a music file (WAV: 16-bit PCM or 32-bit float) and converts it (a) to an audio format:
+''' Reads a music file (WAV: 16-bit PCM or 32-bit float) and converts it (ConvertTo) to an audio format:
 ''' its sample rate (linear interpolation), channel count (the file's channels repeated or cut)
 ''' and sample type.
 ''' </summary>
@@ -52,7 +52,7 @@ Friend Class AudioFileReader
     ''' <summary>
     ''' The whole file in the format, interleaved.
     ''' </summary>
-    Public Function a(ByVal format As AudioFormat) As MemoryStream
+    Public Function ConvertTo(ByVal format As AudioFormat) As MemoryStream
         Dim result As New MemoryStream()
         Dim writer As New BinaryWriter(result)
         Dim sourceFrames As Integer = m_Samples(0).Length

@@ -472,7 +472,7 @@ Friend Class ReplayRecorder
             Dim path As String
             Using reader As AudioFileReader = New AudioFileReader(musicFile)
                 Dim targetFormat As AudioFormat = Me.m_Session.GetAudioFormat()
-                audioData = reader.a(targetFormat)
+                audioData = reader.ConvertTo(targetFormat)
                 path = Me.GetMusicFilePath()
                 ' Checked before the target file is opened, so a file that is too short leaves the
                 ' existing audio.raw in place.
