@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class AppHost
     ''' Disposes a texture, buffer or other render object once the frame being rendered is done
     ''' with it.
     ''' </summary>
-    Friend Shared Sub b(ByVal o As Object)
+    Friend Shared Sub ReleaseAfterFrame(ByVal o As Object)
         Dim disposable As IDisposable = TryCast(o, IDisposable)
         If disposable Is Nothing Then Return
         Dim host As RenderHost = AppState.Host

@@ -63,7 +63,7 @@ Friend NotInheritable Class TextureLoader
             Finally
                 img.UnlockBits(data)
             End Try
-            If texture IsNot Nothing Then AppHost.b(texture)
+            If texture IsNot Nothing Then AppHost.ReleaseAfterFrame(texture)
             texture = tex
         End Using
     End Sub

@@ -483,10 +483,10 @@ Partial Friend MustInherit Class CallPanelBase
     ''' Releases the input's textures between frames.
     ''' </summary>
     Protected Overridable Sub DisposeEnd()
-        If Alloc IsNot Nothing Then AppHost.b(Alloc)
+        If Alloc IsNot Nothing Then AppHost.ReleaseAfterFrame(Alloc)
         Alloc = Nothing
         For i As Integer = 0 To vTextures.Length - 1
-            If vTextures(i) IsNot Nothing Then AppHost.b(vTextures(i))
+            If vTextures(i) IsNot Nothing Then AppHost.ReleaseAfterFrame(vTextures(i))
             vTextures(i) = Nothing
         Next
     End Sub

@@ -186,9 +186,9 @@ Friend Class DecodedFrameQueue
         m_Disposed = True
         Me.Clear()
         For Each extra As calneRel.calneRelTexture In m_Texture.ExtraTextures
-            AppHost.b(extra)
+            AppHost.ReleaseAfterFrame(extra)
         Next
-        AppHost.b(m_Texture)
+        AppHost.ReleaseAfterFrame(m_Texture)
     End Sub
 
 End Class

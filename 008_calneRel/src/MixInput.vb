@@ -576,19 +576,19 @@ Friend Class MixInput
         End If
 
         If Me.m_childATexture IsNot Nothing Then
-            AppHost.b(Me.m_childATexture)
+            AppHost.ReleaseAfterFrame(Me.m_childATexture)
             Me.m_childATexture = Nothing
         End If
         If Me.m_childBTexture IsNot Nothing Then
-            AppHost.b(Me.m_childBTexture)
+            AppHost.ReleaseAfterFrame(Me.m_childBTexture)
             Me.m_childBTexture = Nothing
         End If
         If Me.m_blankInfo IsNot Nothing Then
-            AppHost.b(Me.m_blankInfo)
+            AppHost.ReleaseAfterFrame(Me.m_blankInfo)
             Me.m_blankInfo = Nothing
         End If
         If Me.m_shader IsNot Nothing Then
-            AppHost.b(Me.m_shader)
+            AppHost.ReleaseAfterFrame(Me.m_shader)
             Me.m_shader = Nothing
         End If
         MyBase.DisposeEnd()

@@ -118,7 +118,7 @@ Friend Class MultiViewRenderer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        AppHost.b(m_Picture)
+        AppHost.ReleaseAfterFrame(m_Picture)
     End Sub
 
 End Class

@@ -1751,7 +1751,7 @@ Friend Class ReplayChannel
             _decoder = Nothing
         End If
         If _outputTexture IsNot Nothing Then
-            AppHost.b(_outputTexture)
+            AppHost.ReleaseAfterFrame(_outputTexture)
             _outputTexture = Nothing
         End If
 

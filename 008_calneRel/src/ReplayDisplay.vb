@@ -36,7 +36,7 @@ Class ReplayDisplay
 
     Protected Overrides Sub DisposeInternal(ByVal disposing As Boolean)
         If _target IsNot Nothing Then
-            AppHost.b(_target)
+            AppHost.ReleaseAfterFrame(_target)
             _target = Nothing
         End If
 

@@ -445,7 +445,7 @@ Friend Class ReplayInput
         Dim previous As MultiViewRenderer = m_MultiViewRenderer
         If m_MultiViewRenderer Is Nothing OrElse m_MultiViewRenderer.SlotCount <> m_Player.SlotCount Then
             m_MultiViewRenderer = New MultiViewRenderer(AppState.Host.Device, m_ReplayScreen, m_Player.SlotCount, m_Player.FirstChannel, m_Player.SecondChannel)
-            If previous IsNot Nothing Then AppHost.b(previous)
+            If previous IsNot Nothing Then AppHost.ReleaseAfterFrame(previous)
         End If
         If m_ReplayForm IsNot Nothing Then m_ReplayForm.Ratio = m_MultiViewRenderer.GetAspectRatio()
     End Sub

@@ -276,11 +276,11 @@ Friend Class SrtInput
                 ' The old buffer and texture are released only after the new ones are installed
                 ' and announced, so the renderer never points at freed objects.
                 If oldBuffer IsNot Nothing Then
-                    AppHost.b(oldBuffer)
+                    AppHost.ReleaseAfterFrame(oldBuffer)
                 End If
 
                 If oldTexture IsNot Nothing Then
-                    AppHost.b(oldTexture)
+                    AppHost.ReleaseAfterFrame(oldTexture)
                 End If
 
             End If

@@ -290,7 +290,7 @@ Friend Class FrameEncoder
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If m_Texture IsNot Nothing Then AppHost.b(m_Texture)
+        If m_Texture IsNot Nothing Then AppHost.ReleaseAfterFrame(m_Texture)
         m_Texture = Nothing
     End Sub
 End Class
