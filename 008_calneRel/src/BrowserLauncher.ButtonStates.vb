@@ -5,14 +5,14 @@ Partial Friend Class BrowserLauncher
     ''' <summary>
     ''' Milliseconds to 100 ns ticks.
     ''' </summary>
-    Friend Shared Function zh(ByVal milliseconds As Long) As Long
+    Friend Shared Function MillisecondsToTicks(ByVal milliseconds As Long) As Long
         Return milliseconds * 10000
     End Function
 
     ''' <summary>
     ''' 100 ns ticks to whole milliseconds.
     ''' </summary>
-    Friend Shared Function zi(ByVal ticks As Long) As Long
+    Friend Shared Function TicksToMilliseconds(ByVal ticks As Long) As Long
         Return ticks \ 10000
     End Function
 
@@ -20,7 +20,7 @@ Partial Friend Class BrowserLauncher
     ''' A toggle button on (highlighted) or off.
     ''' </summary>
     Friend Shared Sub SetActiveState(ByVal button As Control, ByVal active As Boolean)
-        zt(button, active)
+        Highlight(button, active)
     End Sub
 
     Friend Shared Sub SetButtonState(ByVal button As Control, ByVal checked As Boolean, ByVal blink As Boolean)
@@ -50,7 +50,7 @@ Partial Friend Class BrowserLauncher
     End Sub
 
     Friend Shared Function ToTicks(ByVal milliseconds As Long) As Long
-        Return zh(milliseconds)
+        Return MillisecondsToTicks(milliseconds)
     End Function
 
     ''' <summary>

@@ -14,7 +14,7 @@ Partial Friend Class BrowserLauncher
     ''' Fills the combo with "no source" (titled fallback) and every input but owner (unless
     ''' includeOwner), and selects the entry of selected.
     ''' </summary>
-    Public Shared Sub k(ByVal combo As ComboBox, ByVal owner As CallPanelBase, ByVal selected As CallPanelBase, ByVal includeOwner As Boolean, ByVal fallback As String)
+    Public Shared Sub FillSourceCombo(ByVal combo As ComboBox, ByVal owner As CallPanelBase, ByVal selected As CallPanelBase, ByVal includeOwner As Boolean, ByVal fallback As String)
         If combo Is Nothing Then Return
         combo.BeginUpdate()
         Try
@@ -37,7 +37,7 @@ Partial Friend Class BrowserLauncher
     ''' <summary>
     ''' How far (of 255) a transition of duration ms moves each frame of the format.
     ''' </summary>
-    Public Shared Function zzz(ByVal duration As Integer, ByVal format As VideoFormatItem) As Single
+    Public Shared Function OpacityStepPerFrame(ByVal duration As Integer, ByVal format As VideoFormatItem) As Single
         Return CSng(255 * (format.Duration / TimeSpan.TicksPerMillisecond) / duration)
     End Function
 

@@ -8,7 +8,7 @@ Partial Friend Class BrowserLauncher
     ''' <summary>
     ''' Lights a control (on) or returns it to the theme's button colour (off).
     ''' </summary>
-    Friend Shared Sub zt(ByVal control As Control, ByVal highlight As Boolean)
+    Friend Shared Sub Highlight(ByVal control As Control, ByVal highlight As Boolean)
         control.BackColor = If(highlight, HighlightColour, ButtonTheme.a.d)
     End Sub
 

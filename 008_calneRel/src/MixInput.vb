@@ -118,8 +118,8 @@ Friend Class MixInput
             ' Setting the combos' contents raises SelectedIndexChanged. This flag makes the
             ' handlers ignore those events. Finally resets it even when filling fails.
             Me.m_updatingList = True
-            BrowserLauncher.k(Me.m_PreviewCombo, Me, Me.m_topImageInfo, False, "None")
-            BrowserLauncher.k(Me.m_OutputCombo, Me, Me.m_bottomImageInfo, False, "None")
+            BrowserLauncher.FillSourceCombo(Me.m_PreviewCombo, Me, Me.m_topImageInfo, False, "None")
+            BrowserLauncher.FillSourceCombo(Me.m_OutputCombo, Me, Me.m_bottomImageInfo, False, "None")
         Finally
             Me.m_updatingList = False
         End Try
@@ -166,7 +166,7 @@ Friend Class MixInput
             ' A duration of 0 or less, or 10000 or more, falls back to 500.
             If duration <= 0 Or duration >= 10000 Then duration = 500
 
-            Me.m_topImageOpacityRatePerFrame = BrowserLauncher.zzz(duration, AppState.Host.FrameRate)
+            Me.m_topImageOpacityRatePerFrame = BrowserLauncher.OpacityStepPerFrame(duration, AppState.Host.FrameRate)
             ' A cut uses a rate of 255, so the first rendered frame reaches 255 and swaps at once.
             ' The duration is ignored for cuts.
             If transition = calneRel.TransitionEffect.Cut Then Me.m_topImageOpacityRatePerFrame = 255

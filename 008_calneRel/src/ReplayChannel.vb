@@ -240,13 +240,13 @@ Friend Class ReplayChannel
                     If point < clip.InPoint Then point = clip.InPoint
                     clip.OutPoint = point
                     ' The seek shows the trimmed frame, measured from the oldest segment.
-                    SeekToOffset(BrowserLauncher.zi(clip.OutPoint - _recorder.OldestSegmentTicks))
+                    SeekToOffset(BrowserLauncher.TicksToMilliseconds(clip.OutPoint - _recorder.OldestSegmentTicks))
                 Else
                     If point > clip.OutPoint Then point = clip.OutPoint
                     If point = Long.MaxValue Then Return
                     If point < 0 Then point = 0
                     clip.InPoint = point
-                    SeekToOffset(BrowserLauncher.zi(clip.InPoint - _recorder.OldestSegmentTicks))
+                    SeekToOffset(BrowserLauncher.TicksToMilliseconds(clip.InPoint - _recorder.OldestSegmentTicks))
                 End If
                 Dim args As New ReplayEventArgs(ReplayChange.j)
                 args.Clip = clip
@@ -608,7 +608,7 @@ Friend Class ReplayChannel
                                 _dataPlaying = False
                                 ' Leaving data mode restores the stream's f from the audio buffer
                                 ' length and goes back to the speed-based rate.
-                                stream.LatencyMilliseconds = CInt(BrowserLauncher.zi(_audioBufferTicks))
+                                stream.LatencyMilliseconds = CInt(BrowserLauncher.TicksToMilliseconds(_audioBufferTicks))
                                 UpdatePlayerRate()
                             End If
                             WriteAudioBlocks(frame)
@@ -728,14 +728,14 @@ Friend Class ReplayChannel
         ' The interval is clamped to 100..2000 ms, so 50 becomes 100.
         If interval < 100 Then interval = 100 'don't go below 100ms
         If interval > 2000 Then interval = 2000
-        m_RenderState.SetTransition(TransitionNames.ToEffect(_session.EventTransition), BrowserLauncher.zh(interval), _session.MatchReplaySpeed)
+        m_RenderState.SetTransition(TransitionNames.ToEffect(_session.EventTransition), BrowserLauncher.MillisecondsToTicks(interval), _session.MatchReplaySpeed)
     End Sub
 
     Private Sub CreatePlayer()
         ' The audio buffer covers AppState.Host.AudioLatency plus the decode buffer. Example: 8 frames of
         ' 400000 ticks add 3200000.
         _audioBufferTicks = AppState.Host.AudioLatency + _bufferFrames * _recorder.FrameDurationTicks
-        _player = New ReplayAudioPlayer(AppState.ProgramSound.AudioOutput, "Replay", CInt(BrowserLauncher.zi(_audioBufferTicks)))
+        _player = New ReplayAudioPlayer(AppState.ProgramSound.AudioOutput, "Replay", CInt(BrowserLauncher.TicksToMilliseconds(_audioBufferTicks)))
         _player.Stream.AutoPlay = False
         _player.Stream.SetFormat(_session.GetAudioFormat())
         DirectCast(_player, AudioConfig).c = True
@@ -1028,19 +1028,19 @@ Friend Class ReplayChannel
     End Function
 
     Public Function GetRemainingTime() As Long
-        If _recorder IsNot Nothing Then Return BrowserLauncher.zi(_recorder.ChannelPosition - _recorder.OldestSegmentTicks)
+        If _recorder IsNot Nothing Then Return BrowserLauncher.TicksToMilliseconds(_recorder.ChannelPosition - _recorder.OldestSegmentTicks)
         Return 0
     End Function
 
     Public Function GetCurrentOffset() As Long
-        Return BrowserLauncher.zi(DisplayPosition - _recorder.OldestSegmentTicks)
+        Return BrowserLauncher.TicksToMilliseconds(DisplayPosition - _recorder.OldestSegmentTicks)
     End Function
 
     Public Sub SeekToOffset(offset As Long)
-        ' Negative offsets clamp to 0. The offset is converted with zh and measured from the
+        ' Negative offsets clamp to 0. The offset is converted with MillisecondsToTicks and measured from the
         ' oldest segment, mirroring GetCurrentOffset.
         If offset < 0 Then offset = 0
-        Dim position As Long = BrowserLauncher.zh(offset) + _recorder.OldestSegmentTicks
+        Dim position As Long = BrowserLauncher.MillisecondsToTicks(offset) + _recorder.OldestSegmentTicks
         If offset = 0 Then SeekTo(position, True, True, False, -1) Else SeekTo(position, True, True, False, -1)
     End Sub
 

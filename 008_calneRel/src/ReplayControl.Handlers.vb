@@ -304,7 +304,7 @@ Partial Friend Class ReplayControl
     End Sub
     Private Sub ZoomSlider_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomSlider.Scroll
 
-        RequestRefresh(BrowserLauncher.zh(ZoomSlider.ClampedValue))
+        RequestRefresh(BrowserLauncher.MillisecondsToTicks(ZoomSlider.ClampedValue))
 
     End Sub
 
@@ -369,7 +369,7 @@ Partial Friend Class ReplayControl
                 OpenButton.Image = My.Resources.zzk
             End If
 
-            BrowserLauncher.zt(NoteLabel, _expanded)
+            BrowserLauncher.Highlight(NoteLabel, _expanded)
 
         End If
     End Sub
@@ -379,17 +379,17 @@ Partial Friend Class ReplayControl
         Else
             ' Exactly one of the three labels gets True in each mode.
             If _channelMode = calneRel.Replay.ReplayChannelMode.AB Then
-                BrowserLauncher.zt(OffsetLabel, True)
-                BrowserLauncher.zt(HeightLabel, False)
-                BrowserLauncher.zt(WidthLabel, False)
+                BrowserLauncher.Highlight(OffsetLabel, True)
+                BrowserLauncher.Highlight(HeightLabel, False)
+                BrowserLauncher.Highlight(WidthLabel, False)
             ElseIf _channelMode = calneRel.Replay.ReplayChannelMode.A Then
-                BrowserLauncher.zt(OffsetLabel, False)
-                BrowserLauncher.zt(HeightLabel, True)
-                BrowserLauncher.zt(WidthLabel, False)
+                BrowserLauncher.Highlight(OffsetLabel, False)
+                BrowserLauncher.Highlight(HeightLabel, True)
+                BrowserLauncher.Highlight(WidthLabel, False)
             Else
-                BrowserLauncher.zt(OffsetLabel, False)
-                BrowserLauncher.zt(HeightLabel, False)
-                BrowserLauncher.zt(WidthLabel, True)
+                BrowserLauncher.Highlight(OffsetLabel, False)
+                BrowserLauncher.Highlight(HeightLabel, False)
+                BrowserLauncher.Highlight(WidthLabel, True)
             End If
         End If
     End Sub

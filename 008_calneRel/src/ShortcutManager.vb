@@ -426,7 +426,7 @@ Partial Friend Class ShortcutManager
             Dim button As ActionButton = CType(timer.Tag, ActionButton)
 
             If button IsNot Nothing Then
-                BrowserLauncher.zt(button, False)
+                BrowserLauncher.Highlight(button, False)
             End If
         End Using
     End Sub
@@ -437,7 +437,7 @@ Partial Friend Class ShortcutManager
             ' events on webcontrols get run on background thread, so have to run on Form thread
             AppHost.MainForm.BeginInvoke(New NotifyCallback(Sub() StartFlash(button, duration)))
         Else
-            BrowserLauncher.zt(button, True)
+            BrowserLauncher.Highlight(button, True)
 
             Dim timer As Timer = New Timer()
             ' Duration is in milliseconds and must be at least 1, or setting the Windows Forms

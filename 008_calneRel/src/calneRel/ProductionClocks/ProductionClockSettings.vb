@@ -66,9 +66,9 @@ Public Structure ProductionClockSettings
 
                 xml_setting = xml_root.SelectSingleNode("TimeZoneOffset")
                 If xml_setting IsNot Nothing Then
-                    ' Read through BrowserLauncher.zzzx and written with AppHost.FormatProvider, unlike the
+                    ' Read through BrowserLauncher.ParseSettingNumber and written with AppHost.FormatProvider, unlike the
                     ' other numbers. Change both sides together.
-                    TimeZoneOffset = BrowserLauncher.zzzx(xml_setting.InnerText)
+                    TimeZoneOffset = BrowserLauncher.ParseSettingNumber(xml_setting.InnerText)
                 Else
                     TimeZoneOffset = 0
                 End If
