@@ -31,14 +31,14 @@ Partial Friend Class BrowserLauncher
     ''' A checked button (recording, marking, live) in red while on; blink is not drawn here.
     ''' </summary>
     Friend Shared Sub SetCheckState(ByVal button As Control, ByVal checked As Boolean, ByVal blink As Boolean)
-        button.BackColor = If(checked, Color.FromArgb(180, 20, 20), ButtonTheme.a.d)
+        button.BackColor = If(checked, Color.FromArgb(180, 20, 20), ButtonTheme.Current.FaceColour)
     End Sub
 
     ''' <summary>
     ''' A button in the colour while highlighted, in the theme's face colour otherwise.
     ''' </summary>
     Friend Shared Sub SetHighlight(ByVal button As Control, ByVal highlight As Boolean, ByVal colour As Color)
-        button.BackColor = If(highlight, colour, ButtonTheme.a.d)
+        button.BackColor = If(highlight, colour, ButtonTheme.Current.FaceColour)
     End Sub
 
     ''' <summary>

@@ -9,7 +9,7 @@ Partial Friend Class BrowserLauncher
     ''' Lights a control (on) or returns it to the theme's button colour (off).
     ''' </summary>
     Friend Shared Sub Highlight(ByVal control As Control, ByVal highlight As Boolean)
-        control.BackColor = If(highlight, HighlightColour, ButtonTheme.a.d)
+        control.BackColor = If(highlight, HighlightColour, ButtonTheme.Current.FaceColour)
     End Sub
 
     ''' <summary>

@@ -1,10 +1,10 @@
-' ButtonTheme's accent: the accent colour of the selected list button, and c, which
+' ButtonTheme's accent: the accent colour of the selected list button, and StyleButtons, which
 ' gives a control's styled buttons the theme.
 Partial Friend Class ButtonTheme
 
     Friend Shared ReadOnly Accent As Color = Color.FromArgb(0, 140, 60)
 
-    Friend Shared Sub c(ByVal control As Control)
+    Friend Shared Sub StyleButtons(ByVal control As Control)
         ApplyTheme(control)
     End Sub
 

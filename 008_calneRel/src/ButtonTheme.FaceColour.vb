@@ -6,11 +6,11 @@ Partial Friend Class ButtonTheme
     ''' <summary>
     ''' The theme in use.
     ''' </summary>
-    Friend Shared ReadOnly a As New ButtonTheme
+    Friend Shared ReadOnly Current As New ButtonTheme
 
     ''' <summary>
     ''' Button face colour, as the main window's buttons.
     ''' </summary>
-    Friend d As Color = Color.FromArgb(26, 60, 117)
+    Friend FaceColour As Color = Color.FromArgb(26, 60, 117)
 
 End Class

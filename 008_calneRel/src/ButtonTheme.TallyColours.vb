@@ -3,8 +3,8 @@
 ''' </summary>
 Partial Friend Class ButtonTheme
 
-    Friend Shared esy As Color = Color.FromArgb(0, 140, 60)
+    Friend Shared PreviewTitleColour As Color = Color.FromArgb(0, 140, 60)
 
-    Friend Shared esz As Color = Color.FromArgb(180, 20, 20)
+    Friend Shared OutputTitleColour As Color = Color.FromArgb(180, 20, 20)
 
 End Class

@@ -84,10 +84,10 @@ Friend Class MixInput
         Me.m_panel = New Panel
         Me.m_panel.Width = ListViewStyler.Scale(200)
         Me.m_previewTitle = Me.CreateTitle("Preview")
-        Me.m_previewTitle.BackColor = ButtonTheme.esy
+        Me.m_previewTitle.BackColor = ButtonTheme.PreviewTitleColour
         Me.m_outputTitle = Me.CreateTitle("Output")
         Me.m_outputTitle.Left = ListViewStyler.Scale(100)
-        Me.m_outputTitle.BackColor = ButtonTheme.esz
+        Me.m_outputTitle.BackColor = ButtonTheme.OutputTitleColour
         Me.m_panel.Controls.Add(Me.m_previewTitle)
         Me.m_panel.Controls.Add(Me.m_outputTitle)
         Me.m_PreviewCombo = Me.CreateCombo()
@@ -134,7 +134,7 @@ Friend Class MixInput
         button.Width = ListViewStyler.Scale(98)
         button.Height = ListViewStyler.ScaleHeight(35)
         button.Text = text
-        button.BackColor = ButtonTheme.a.d
+        button.BackColor = ButtonTheme.Current.FaceColour
         Return button
     End Function
     Private Function CreateCombo() As ComboBox

@@ -425,7 +425,7 @@ Partial Friend Class ReplayControl
 
     Private Sub AttachRecorder(ByVal a As ReplayRecorder)
 
-        ButtonTheme.c(Me)
+        ButtonTheme.StyleButtons(Me)
         ' These arrays must be built before the calls that read them. UpdateSpeedButtons loops
         ' over _eventButtons, and For Each over Nothing would throw. _host is assigned only after
         ' RefreshChannels, RefreshButtons and UpdateSpeedButtons have run.

@@ -647,7 +647,7 @@ Partial Friend Class ShortcutManager
     Private Sub AddButton(sc As Shortcut, panel As Panel)
 
         Dim button As ActionButton = New ActionButton
-        button.BackColor = ButtonTheme.a.d
+        button.BackColor = ButtonTheme.Current.FaceColour
         button.Width = 115
         button.Height = 70
         button.Text = sc(False)
