@@ -27,7 +27,7 @@ Partial Friend MustInherit Class CallPanelBase
     ''' </summary>
     Public ReadOnly Property VideoShader As VideoShader2
         Get
-            If m_VideoShader Is Nothing AndAlso AppState.Host IsNot Nothing Then m_VideoShader = AppState.Host.Shaders.a()
+            If m_VideoShader Is Nothing AndAlso AppState.Host IsNot Nothing Then m_VideoShader = AppState.Host.Shaders.NewShader()
             Return m_VideoShader
         End Get
     End Property

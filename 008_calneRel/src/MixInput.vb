@@ -8,7 +8,7 @@ Friend Class MixInput
     Private m_childBTexture As InputCopy
     Private m_transition As IDrawable
     Private m_matrix As New calneRel.MatrixPosition
-    Private m_shader As VideoShader2 = AppState.Host.Shaders.a()
+    Private m_shader As VideoShader2 = AppState.Host.Shaders.NewShader()
     Private m_transitionEffect As calneRel.TransitionEffect = calneRel.TransitionEffect.Cut
     Private m_topImageInfo As CallPanelBase
     Private m_bottomImageInfo As CallPanelBase

@@ -87,7 +87,7 @@ End Class
 ''' Makes VideoShader2s (AppState.Host.Shaders).
 ''' </summary>
 Friend Class ShaderCache
-    Public Function a() As VideoShader2
+    Public Function NewShader() As VideoShader2
         Return New VideoShader2()
     End Function
 End Class

@@ -754,7 +754,7 @@ Friend Class ReplayChannel
 
     Private Sub CreateDecoder()
         If _decoder Is Nothing Then
-            _shader = AppState.Host.Shaders.a()
+            _shader = AppState.Host.Shaders.NewShader()
             Dim format As Integer
             Dim order As calneRel.FieldOrder
             Dim highPerformance As Boolean

@@ -293,7 +293,7 @@ Friend Class ReplayRecorder
         Dim shaderNodes As XmlNodeList = document.SelectNodes("//videoShader")
         Me.m_VideoShaders = New VideoShader2(ReplayRecorder.MaxChannelOutputs - 1) {}
         For index As Integer = 0 To Me.m_VideoShaders.Length - 1
-            Me.m_VideoShaders(index) = AppState.Host.Shaders.a()
+            Me.m_VideoShaders(index) = AppState.Host.Shaders.NewShader()
             If shaderNodes IsNot Nothing And shaderNodes.Count > index Then
                 AppState.ShaderSettings.ReadSettings(Me.m_VideoShaders(index), shaderNodes.Item(index), True)
             End If
@@ -304,7 +304,7 @@ Friend Class ReplayRecorder
             End If
             Me.m_VideoShaders(index).SavedWithSession = True
         Next
-        Me.m_FallbackShader = AppState.Host.Shaders.a()
+        Me.m_FallbackShader = AppState.Host.Shaders.NewShader()
     End Sub
 
     ''' <summary>
