@@ -3,12 +3,12 @@ Option Explicit On
 
 ' The replay session settings: the default frame rate of a new session, the recent session
 ' folders, and the performance mode the replay decoders are built in. AppConfig names this class;
-' a is its default instance.
+' Instance is its default instance.
 Namespace My
 
     Partial Friend NotInheritable Class MySettings
 
-        Public Shared ReadOnly Property a() As MySettings
+        Public Shared ReadOnly Property Instance() As MySettings
             Get
                 Return [Default]
             End Get
