@@ -3,10 +3,10 @@ Imports System.IO
 Imports System.Net
 Imports System.Xml
 ''' <summary>
-''' Google sign-in tokens for YouTube: a is the refresh token, b the access token and c the time it
-''' expires. d signs in through the browser, whose answer comes back to
+''' Google sign-in tokens for YouTube: the refresh token, the access token and the time it
+''' expires. SignIn goes through the browser, whose answer comes back to
 ''' http://127.0.0.1:port/oauth2callback/ with a code that the token address turns into both tokens.
-''' f renews an expired access token from the refresh token.
+''' CheckSignedIn renews an expired access token from the refresh token.
 ''' </summary>
 Friend Class AuthTokens
     Friend Shared SignInAddress As String = AppHost.ServiceAddress("GoogleSignIn", "https://accounts.google.com")
@@ -22,19 +22,19 @@ Friend Class AuthTokens
         _port = port
     End Sub
 
-    ReadOnly Property a As String
+    ReadOnly Property RefreshToken As String
         Get
             Return _refreshToken
         End Get
     End Property
 
-    ReadOnly Property b As String
+    ReadOnly Property AccessToken As String
         Get
             Return _token
         End Get
     End Property
 
-    ReadOnly Property c As Date
+    ReadOnly Property ExpiresAt As Date
         Get
             Return _expires
         End Get
@@ -59,7 +59,7 @@ Friend Class AuthTokens
     ''' Waits for the browser's answer; an answer without a code (the user declined) or none at all
     ''' throws, and the tokens held stay as they were.
     ''' </summary>
-    Sub d(scope As String)
+    Sub SignIn(scope As String)
         Dim redirect As String = "http://127.0.0.1:" & _port & "/oauth2callback/"
         Dim url As String = SignInAddress & "/o/oauth2/auth?response_type=code&access_type=offline&client_id=" & ClientId & "&redirect_uri=" & Uri.EscapeDataString(redirect) & "&scope=" & Uri.EscapeDataString(scope)
         Dim answer As NameValueCollection = AppHost.SignInLoopback(url, redirect)
@@ -79,7 +79,7 @@ Friend Class AuthTokens
         ReadAccessToken(reply)
     End Sub
 
-    Sub e()
+    Sub SignOut()
         Reset()
     End Sub
 
@@ -87,7 +87,7 @@ Friend Class AuthTokens
     ''' Signed in means a refresh token is held. An access token that is missing or expires within a
     ''' minute is renewed first; a refused renewal throws the service's error.
     ''' </summary>
-    Function f() As Boolean
+    Function CheckSignedIn() As Boolean
         If String.IsNullOrEmpty(_refreshToken) Then Return False
         If String.IsNullOrEmpty(_token) OrElse _expires < Now.AddMinutes(1) Then
             Dim post As New NameValueCollection

@@ -26,15 +26,15 @@ Class YouTubeStreamService
         Dim node As XmlNode = xmlDoc.CreateElement("xml")
 
         Dim cnode As XmlNode = xmlDoc.CreateElement("refresh_token")
-        cnode.InnerText = auth.a
+        cnode.InnerText = auth.RefreshToken
         node.AppendChild(cnode)
 
         cnode = xmlDoc.CreateElement("token")
-        cnode.InnerText = auth.b
+        cnode.InnerText = auth.AccessToken
         node.AppendChild(cnode)
 
         cnode = xmlDoc.CreateElement("tokenExpires")
-        cnode.InnerText = auth.c.ToString("s", AppHost.FormatProvider)
+        cnode.InnerText = auth.ExpiresAt.ToString("s", AppHost.FormatProvider)
         node.AppendChild(cnode)
 
         cnode = xmlDoc.CreateElement("autoBroadcastId")
@@ -97,9 +97,9 @@ Class YouTubeStreamService
                 autoBroadcastId = node.InnerText
             End If
 
-            ' The token and expiry are restored only when auth.a is non-empty after loading. A
+            ' The token and expiry are restored only when auth.RefreshToken is non-empty after loading. A
             ' missing or unparsable expiry passes a default Date.
-            If Not String.IsNullOrEmpty(auth.a) Then
+            If Not String.IsNullOrEmpty(auth.RefreshToken) Then
                 node = xmlDoc.SelectSingleNode("//token")
                 Dim token As String = ""
                 Dim expiration As New Date
@@ -116,11 +116,11 @@ Class YouTubeStreamService
     End Sub
 
     Public Sub Authorize()
-        auth.d("email https://www.googleapis.com/auth/youtube")
+        auth.SignIn("email https://www.googleapis.com/auth/youtube")
 
     End Sub
     Public Sub SignOut()
-        auth.e()
+        auth.SignOut()
     End Sub
     ''' <summary>
     ''' Shows up to 10 broadcasts of any status, leaves out completed ones, and preselects the saved
@@ -129,8 +129,8 @@ Class YouTubeStreamService
     Public Sub LoadBroadcasts(cb As ComboBox)
         cb.Items.Clear()
         cb.BeginUpdate()
-        If auth.f() Then
-            Dim personalApi As New YouTubeApiClient(auth.b)
+        If auth.CheckSignedIn() Then
+            Dim personalApi As New YouTubeApiClient(auth.AccessToken)
             Dim broadcasts As calneRel.YouTube.YouTubeBroadcast() = personalApi.ListBroadcasts(calneRel.YouTube.YTBroadcastStatus.all, 10)
             For Each br As calneRel.YouTube.YouTubeBroadcast In broadcasts
                 If br.LiveCycleStatus <> calneRel.YouTube.YTLifeCycleStatus.complete Then
@@ -147,8 +147,8 @@ Class YouTubeStreamService
         BrowserLauncher.FillEnumComboBox(cb, Me.privacyStatus, CInt(Me.privacyStatus))
     End Sub
     Public Function GetAccount() As String
-        If auth.f() Then
-            Dim personalApi As New YouTubeApiClient(auth.b)
+        If auth.CheckSignedIn() Then
+            Dim personalApi As New YouTubeApiClient(auth.AccessToken)
             Return personalApi.GetAccountEmail
         End If
         Return ""
@@ -165,8 +165,8 @@ Class YouTubeStreamService
             ' autoBroadcastId is cleared either way, so the end is tried once.
             If Not String.IsNullOrEmpty(autoBroadcastId) Then
                 Try
-                    If auth.f() Then
-                        Dim personalApi As New YouTubeApiClient(auth.b)
+                    If auth.CheckSignedIn() Then
+                        Dim personalApi As New YouTubeApiClient(auth.AccessToken)
                         personalApi.EndBroadcast(autoBroadcastId)
                     End If
                 Catch ex As Exception
@@ -238,8 +238,8 @@ Class YouTubeStreamService
     ''' </summary>
     Public Overrides Function Start(e As ChannelRequest) As Boolean
         Me.m = e.d
-        If auth.f() Then
-            Dim personalApi As New YouTubeApiClient(auth.b)
+        If auth.CheckSignedIn() Then
+            Dim personalApi As New YouTubeApiClient(auth.AccessToken)
             Dim event_ As calneRel.YouTube.YouTubeBroadcastAndStream
             If String.IsNullOrEmpty(broadcastId) Then
                 If String.IsNullOrEmpty(title) Then
