@@ -1,9 +1,9 @@
 ''' <summary>
-''' One start of a stream: the channel chosen (d), and the RTMP address (g) and stream key (h) that
-''' the provider's Start fills in.
+''' One start of a stream: the channel chosen, and the RTMP address and stream key that the
+''' provider's Start fills in.
 ''' </summary>
 Friend Class ChannelRequest
-    Public d As String
-    Public g As String
-    Public h As String
+    Public Channel As String
+    Public RtmpAddress As String
+    Public StreamKey As String
 End Class

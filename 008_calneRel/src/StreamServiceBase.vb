@@ -9,7 +9,7 @@ Friend MustInherit Class StreamServiceBase
     ''' The channel of the request being handled; a provider keeps it across its calls and hands it
     ''' back on the request.
     ''' </summary>
-    Protected m As String
+    Protected ActiveChannel As String
     Friend ReadOnly Name As String
 
     Sub New(node As XmlNode)
@@ -38,7 +38,7 @@ Friend MustInherit Class StreamServiceBase
     Public Overridable ReadOnly Property Info As ProviderSettings
         Get
             Dim settings As New ProviderSettings
-            settings.c = Name & " Settings"
+            settings.Caption = Name & " Settings"
             settings.d = True
             settings.e = True
             settings.h = True

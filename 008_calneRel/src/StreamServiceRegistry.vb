@@ -82,14 +82,14 @@ Friend NotInheritable Class StreamServiceRegistry
     ''' </summary>
     Friend Shared Function Start(provider As StreamServiceBase) As ChannelRequest
         If Not provider.CanStart Then
-            Throw New InvalidOperationException("Please configure the stream first by clicking " & provider.Info.c & ".")
+            Throw New InvalidOperationException("Please configure the stream first by clicking " & provider.Info.Caption & ".")
         End If
         Dim request As New ChannelRequest
         If _channels.ContainsKey(provider) Then
             Dim channels As New XmlDocument
             channels.LoadXml(_channels(provider))
             Dim channel As XmlNode = channels.SelectSingleNode("channels/channel/@name")
-            If channel IsNot Nothing Then request.d = channel.Value
+            If channel IsNot Nothing Then request.Channel = channel.Value
         End If
         Try
             provider.OnActiveChanged(request, True)

@@ -160,7 +160,7 @@ Class YouTubeStreamService
     End Function
     Public Overrides Sub OnActiveChanged(request As ChannelRequest, active As Boolean)
         If active Then
-            Me.m = request.d
+            Me.ActiveChannel = request.Channel
             ' Ends the broadcast made by the last automatic start. Failures are only logged, and
             ' autoBroadcastId is cleared either way, so the end is tried once.
             If Not String.IsNullOrEmpty(autoBroadcastId) Then
@@ -173,7 +173,7 @@ Class YouTubeStreamService
                     Logger.WriteLine("YouTube.StopStream", ex.ToString())
                 End Try
                 autoBroadcastId = ""
-                request.d = Me.m
+                request.Channel = Me.ActiveChannel
             End If
         End If
     End Sub
@@ -237,7 +237,7 @@ Class YouTubeStreamService
     ''' chosen event is missing, has no bound stream, or is complete.
     ''' </summary>
     Public Overrides Function Start(e As ChannelRequest) As Boolean
-        Me.m = e.d
+        Me.ActiveChannel = e.Channel
         If auth.CheckSignedIn() Then
             Dim personalApi As New YouTubeApiClient(auth.AccessToken)
             Dim event_ As calneRel.YouTube.YouTubeBroadcastAndStream
@@ -249,10 +249,10 @@ Class YouTubeStreamService
                 ' A broadcast chosen in settings is never ended here.
                 event_ = personalApi.CreateBroadcastAndStream(title, Now, Me.privacyStatus)
                 If event_ IsNot Nothing Then
-                    e.g = event_.Stream.IngestionAddress
-                    e.h = event_.Stream.StreamName
+                    e.RtmpAddress = event_.Stream.IngestionAddress
+                    e.StreamKey = event_.Stream.StreamName
                     autoBroadcastId = event_.Broadcast.BroadcastId
-                    e.d = Me.m
+                    e.Channel = Me.ActiveChannel
                 Else
                     Throw New calneRel.YouTube.YouTubeException("Could not create a stream on YouTube, check to make sure your account is enabled for streaming.")
                 End If
@@ -269,9 +269,9 @@ Class YouTubeStreamService
                     Throw New calneRel.YouTube.YouTubeException("The selected Event is completed. Select a new event from YouTube settings.")
                 End If
                 Dim stream As calneRel.YouTube.YouTubeStream = personalApi.GetStream(event_book_.BoundStreamId)
-                e.g = stream.IngestionAddress
-                e.h = stream.StreamName
-                e.d = Me.m
+                e.RtmpAddress = stream.IngestionAddress
+                e.StreamKey = stream.StreamName
+                e.Channel = Me.ActiveChannel
             End If
         Else
             Throw New calneRel.YouTube.YouTubeException("Please configure the stream first by clicking YouTube Settings.")
@@ -307,7 +307,7 @@ Class YouTubeStreamService
             settings.d = False
             settings.e = False
             settings.h = False
-            settings.c = "YouTube Settings"
+            settings.Caption = "YouTube Settings"
             settings.i = False
             Return settings
         End Get

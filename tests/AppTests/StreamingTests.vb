@@ -94,8 +94,8 @@ Public Class StreamingTests
         Dim first As Dictionary(Of String, Object) = youTube.Broadcasts.Single()
         Dim stream As Dictionary(Of String, Object) = youTube.Streams.Single()
         Dim ingestion As Dictionary(Of String, Object) = CType(CType(stream("cdn"), Dictionary(Of String, Object))("ingestionInfo"), Dictionary(Of String, Object))
-        Assert.Equal(ingestion("ingestionAddress"), request.g)
-        Assert.Equal(ingestion("streamName"), request.h)
+        Assert.Equal(ingestion("ingestionAddress"), request.RtmpAddress)
+        Assert.Equal(ingestion("streamName"), request.StreamKey)
         Assert.Equal("Morning show", CType(first("snippet"), Dictionary(Of String, Object))("title"))
         Assert.Equal("unlisted", CType(first("status"), Dictionary(Of String, Object))("privacyStatus"))
         Assert.Equal(stream("id"), CType(first("contentDetails"), Dictionary(Of String, Object))("boundStreamId"))
@@ -126,8 +126,8 @@ Public Class StreamingTests
         Dim request As ChannelRequest = StreamServiceRegistry.Start(service)
 
         Assert.Equal({"Evening news"}, listed)
-        Assert.Equal("Stream Now", request.d)
-        Assert.Equal(evening.Stream.StreamName, request.h)
+        Assert.Equal("Stream Now", request.Channel)
+        Assert.Equal(evening.Stream.StreamName, request.StreamKey)
         Assert.Equal(2, youTube.Broadcasts.Count)
     End Sub
 
@@ -169,8 +169,8 @@ Public Class StreamingTests
         Dim source As Dictionary(Of String, Object) = twitter.Sources.Single()
         Dim broadcast As Dictionary(Of String, Object) = twitter.Broadcasts.Single()
         Assert.Equal("calneRelStream", source("name"))
-        Assert.Equal(source("rtmp_url"), request.g)
-        Assert.Equal(source("rtmp_stream_key"), request.h)
+        Assert.Equal(source("rtmp_url"), request.RtmpAddress)
+        Assert.Equal(source("rtmp_stream_key"), request.StreamKey)
         Assert.Equal("RUNNING", broadcast("state"))
         Assert.Equal("Morning show", broadcast("title"))
         Assert.True(session.b())

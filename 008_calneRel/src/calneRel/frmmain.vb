@@ -191,7 +191,7 @@ Partial Class frmmain
     Private Sub cmdStreamingSetup_Click(sender As Object, e As EventArgs) Handles cmdStreamingSetup.Click
         cmStreamingSetup.Items.Clear()
         For Each provider As StreamServiceBase In StreamServiceRegistry.Providers
-            Dim item As ToolStripItem = cmStreamingSetup.Items.Add(provider.Info.c)
+            Dim item As ToolStripItem = cmStreamingSetup.Items.Add(provider.Info.Caption)
             item.Tag = provider
             AddHandler item.Click, AddressOf StreamingSettings_Click
         Next
@@ -234,7 +234,7 @@ Partial Class frmmain
             End If
             _streamRequest = StreamServiceRegistry.Start(provider)
             _streamProvider = provider
-            MainToolTip.SetToolTip(cmdStreaming, provider.Name & ": " & _streamRequest.g)
+            MainToolTip.SetToolTip(cmdStreaming, provider.Name & ": " & _streamRequest.RtmpAddress)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Stream", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

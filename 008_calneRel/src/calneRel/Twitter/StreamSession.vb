@@ -92,13 +92,13 @@ Friend Class StreamSession
     ''' Creates and publishes a broadcast; its source's address and key go on the request.
     ''' </summary>
     Public Overrides Function Start(request As ChannelRequest) As Boolean
-        Me.m = request.d
+        Me.ActiveChannel = request.Channel
         api.CheckLogin()
         Dim sb As TwitterSourceAndBroadcast = api.CreateAndStartBroadcast(settings.BroadcastTitle, Globalization.CultureInfo.CurrentCulture.TwoLetterISOLanguageName)
         settings.BroadcastId = sb.Broadcast.ID
-        request.g = sb.Source.RTMPUrl
-        request.h = sb.Source.RTMPStreamKey
-        request.d = Me.m
+        request.RtmpAddress = sb.Source.RTMPUrl
+        request.StreamKey = sb.Source.RTMPStreamKey
+        request.Channel = Me.ActiveChannel
         Return True
     End Function
 
