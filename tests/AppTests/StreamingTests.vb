@@ -159,7 +159,7 @@ Public Class StreamingTests
     <Fact>
     Public Sub TwitterBroadcastStartsWithTheOutputAndEndsWhenItStops()
         Dim session As StreamSession = CType(Provider("Twitter"), StreamSession)
-        session.f()
+        session.SignIn()
         Dim state As XElement = XElement.Parse(session.State)
         state.Element("broadcastTitle").Value = "Morning show"
         session.State = state.ToString()
@@ -173,12 +173,12 @@ Public Class StreamingTests
         Assert.Equal(source("rtmp_stream_key"), request.StreamKey)
         Assert.Equal("RUNNING", broadcast("state"))
         Assert.Equal("Morning show", broadcast("title"))
-        Assert.True(session.b())
+        Assert.True(session.IsBroadcasting())
 
         StreamServiceRegistry.Stop(session, request)
 
         Assert.Equal("ENDED", broadcast("state"))
-        Assert.False(session.b())
+        Assert.False(session.IsBroadcasting())
         StreamServiceRegistry.Start(session)
         Assert.Single(twitter.Sources)
     End Sub
@@ -189,18 +189,18 @@ Public Class StreamingTests
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("th-TH")
         Try
-            session.f()
-            session.d()
+            session.SignIn()
+            session.RefreshAccount()
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
-        Assert.Equal("Presenter", session.a.Name)
+        Assert.Equal("Presenter", session.Account.Name)
     End Sub
 
     <Fact>
     Public Sub TwitterWithoutAnAnswerGivesTwitterException()
         Dim session As StreamSession = CType(Provider("Twitter"), StreamSession)
-        session.f()
+        session.SignIn()
         Dim state As XElement = XElement.Parse(session.State)
         state.Element("broadcastTitle").Value = "Morning show"
         session.State = state.ToString()

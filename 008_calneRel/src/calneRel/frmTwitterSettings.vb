@@ -8,7 +8,7 @@ Public Class frmTwitterSettings
 
     Private Sub cmdLogout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoginButton.Click
         Try
-            Session.f()
+            Session.SignIn()
             RefreshSettings()
         Catch ex As Exception
             ShowError(ex)
@@ -16,8 +16,8 @@ Public Class frmTwitterSettings
     End Sub
 
     Sub RefreshSettings()
-        Session.d()
-        Dim au As TwitterUser = Session.a
+        Session.RefreshAccount()
+        Dim au As TwitterUser = Session.Account
         If au IsNot Nothing Then
             Me.AccountTextBox.Text = au.Name
             Me.LoginButton.Text = "Change"
@@ -54,7 +54,7 @@ Public Class frmTwitterSettings
     End Sub
 
     Private Sub UpdateExistingStream()
-        If Session.b() Then
+        If Session.IsBroadcasting() Then
             Me.ExistingPanel.Visible = True
             ' Disabling the container blocks login and title edits until the panel is cleared.
             Me.ContainerPanel.Enabled = False
@@ -67,7 +67,7 @@ Public Class frmTwitterSettings
     Private Sub cmdEndStream_Click(sender As System.Object, e As System.EventArgs) Handles EndStreamButton.Click
 
         Try
-            Session.c()
+            Session.EndBroadcast()
             UpdateExistingStream()
         Catch ex As Exception
             ShowError(ex)

@@ -17,9 +17,9 @@ Friend Class StreamSession
     Private ReadOnly settings As New TwitterSettings
 
     ''' <summary>
-    ''' The signed-in account as d last read it; Nothing when signed out.
+    ''' The signed-in account as RefreshAccount last read it; Nothing when signed out.
     ''' </summary>
-    Friend a As TwitterUser
+    Friend Account As TwitterUser
 
     Sub New(node As XmlNode)
         MyBase.New(node)
@@ -28,7 +28,7 @@ Friend Class StreamSession
     ''' <summary>
     ''' True while the broadcast this session started has not ended.
     ''' </summary>
-    Friend Function b() As Boolean
+    Friend Function IsBroadcasting() As Boolean
         If String.IsNullOrEmpty(settings.BroadcastId) Then Return False
         Return Not api.IsBroadcastEnded(api.GetCurrentUserID(), settings.BroadcastId)
     End Function
@@ -36,7 +36,7 @@ Friend Class StreamSession
     ''' <summary>
     ''' Ends the broadcast this session started; it is forgotten even when the service refuses.
     ''' </summary>
-    Friend Sub c()
+    Friend Sub EndBroadcast()
         If Not String.IsNullOrEmpty(settings.BroadcastId) Then
             Dim id As String = settings.BroadcastId
             settings.BroadcastId = ""
@@ -47,11 +47,11 @@ Friend Class StreamSession
     ''' <summary>
     ''' Reads the account again; a token the service refuses counts as signed out.
     ''' </summary>
-    Friend Sub d()
-        a = Nothing
+    Friend Sub RefreshAccount()
+        Account = Nothing
         If String.IsNullOrEmpty(api.Token) Then Return
         Try
-            a = api.GetCurrentUser()
+            Account = api.GetCurrentUser()
         Catch ex As TwitterException
             Logger.WriteLine("Twitter.Refresh", ex.Message)
         End Try
@@ -61,7 +61,7 @@ Friend Class StreamSession
     ''' Signs in through the browser; the service sends it back to a free port of this machine with
     ''' the token and verifier that become the access token.
     ''' </summary>
-    Friend Sub f()
+    Friend Sub SignIn()
         Dim port As New TcpListener(IPAddress.Loopback, 0)
         port.Start()
         Dim callback As String = "http://127.0.0.1:" & CType(port.LocalEndpoint, IPEndPoint).Port & "/"
@@ -103,7 +103,7 @@ Friend Class StreamSession
     End Function
 
     Public Overrides Sub OnActiveChanged(request As ChannelRequest, active As Boolean)
-        If Not active Then c()
+        If Not active Then EndBroadcast()
     End Sub
 
     ''' <summary>
