@@ -855,7 +855,7 @@ foundit:
 
         If params.Channels.Length > 0 Then
             ' The event is raised only after the operator answers Yes.
-            If MessageDialogs.h("Delete " & params.Channels.Length & " selected events?", vbQuestion + vbYesNo, Nothing) = MsgBoxResult.Yes Then
+            If MessageDialogs.ShowQuestion("Delete " & params.Channels.Length & " selected events?", vbQuestion + vbYesNo, Nothing) = MsgBoxResult.Yes Then
                 RaiseEvent ExportRequested(Me, params)
             End If
         End If

@@ -9,12 +9,12 @@ Partial Public Module MessageDialogs
     ''' <summary>
     ''' Shows text with the buttons and icon of style, over owner; gives the button chosen.
     ''' </summary>
-    Public Function h(ByVal text As String, ByVal style As MsgBoxStyle, ByVal owner As IWin32Window) As MsgBoxResult
+    Public Function ShowQuestion(ByVal text As String, ByVal style As MsgBoxStyle, ByVal owner As IWin32Window) As MsgBoxResult
         Return MsgBox(text, style)
     End Function
 
     Public Function ShowMessage(ByVal text As String, ByVal style As MsgBoxStyle, ByVal owner As IWin32Window) As MsgBoxResult
-        Return h(text, style, owner)
+        Return ShowQuestion(text, style, owner)
     End Function
 
 End Module
