@@ -1575,7 +1575,7 @@ Partial Friend Class ReplayControl
         Me.SeekBar.Location = New System.Drawing.Point(151, 3)
         Me.SeekBar.Name = "cmdPlayEventsMenu"
         Me.SeekBar.c = 0
-        Me.SeekBar.a = False
+        Me.SeekBar.MenuOnClick = False
         Me.SeekBar.Size = New System.Drawing.Size(105, 40)
         Me.SeekBar.TabIndex = 22
         Me.SeekBar.Text = "Play Events"

@@ -15,7 +15,7 @@ Public Class PresetButton
     ''' <summary>
     ''' ShowMenuOnClick under the replay designer's name.
     ''' </summary>
-    Public Property a As Boolean
+    Public Property MenuOnClick As Boolean
         Get
             Return ShowMenuOnClick
         End Get
