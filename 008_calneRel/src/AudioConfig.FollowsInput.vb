@@ -4,6 +4,6 @@ Partial Public Class AudioConfig
     ''' <summary>
     ''' Set on a player whose audio follows its input's audio settings (volume, mute, buses).
     ''' </summary>
-    Friend c As Boolean
+    Friend FollowsInput As Boolean
 
 End Class

@@ -738,7 +738,7 @@ Friend Class ReplayChannel
         _player = New ReplayAudioPlayer(AppState.ProgramSound.AudioOutput, "Replay", CInt(BrowserLauncher.TicksToMilliseconds(_audioBufferTicks)))
         _player.Stream.AutoPlay = False
         _player.Stream.SetFormat(_session.GetAudioFormat())
-        DirectCast(_player, AudioConfig).c = True
+        DirectCast(_player, AudioConfig).FollowsInput = True
         UpdateMuteState()
     End Sub
 
