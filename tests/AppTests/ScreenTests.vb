@@ -73,7 +73,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub DelaySetsTheDelayFromTheSliderAndFromTheTextBox()
         Dim dg As New AudioDelayFilter With {.Delay = TimeUtility.MillisecondsToTime(250)}
-        Using f As New frmDelay With {.dg = dg}
+        Using f As New frmDelay With {.DelayFilter = dg}
             f.Show()
             Assert.Equal(250, f.tDelay.Value)
 

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 Namespace calneRel
 Public Class frmDelay
-    Friend dg As AudioDelayFilter
+    Friend DelayFilter As AudioDelayFilter
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
@@ -27,8 +27,8 @@ Public Class frmDelay
             txtDelay.Text = tDelay.Value
         End If
         ' Without a filter, the slider only updates the text box.
-        If Not dg Is Nothing Then
-            dg.Delay = TimeUtility.MillisecondsToTime(tDelay.Value)
+        If Not DelayFilter Is Nothing Then
+            DelayFilter.Delay = TimeUtility.MillisecondsToTime(tDelay.Value)
         End If
     End Sub
 
@@ -40,10 +40,10 @@ Public Class frmDelay
         TopMost = True
         ThemeStore.InitializeComponentWithStore(Me)
 
-        If Not dg Is Nothing Then
+        If Not DelayFilter Is Nothing Then
             ' A negative delay leaves the slider at its designer value.
-            If dg.Delay >= 0 Then
-                tDelay.Value = TimeUtility.TimeToMilliseconds(dg.Delay)
+            If DelayFilter.Delay >= 0 Then
+                tDelay.Value = TimeUtility.TimeToMilliseconds(DelayFilter.Delay)
             End If
         End If
     End Sub
