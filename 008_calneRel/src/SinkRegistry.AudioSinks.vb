@@ -1,16 +1,16 @@
 ' SinkRegistry's audio sinks: the device resources (the replay recorder's master audio sink)
-' registered to receive the mix's audio (b adds, c removes, GetSinks lists).
+' registered to receive the mix's audio (AddSink adds, RemoveSink removes, GetSinks lists).
 Partial Friend Class SinkRegistry
 
     Private ReadOnly m_Sinks As New List(Of IDeviceResource)
 
-    Public Sub b(ByVal sink As IDeviceResource)
+    Public Sub AddSink(ByVal sink As IDeviceResource)
         SyncLock m_Sinks
             m_Sinks.Add(sink)
         End SyncLock
     End Sub
 
-    Public Sub c(ByVal sink As IDeviceResource)
+    Public Sub RemoveSink(ByVal sink As IDeviceResource)
         SyncLock m_Sinks
             m_Sinks.Remove(sink)
         End SyncLock

@@ -15,13 +15,13 @@ Friend Class StreamSink
         _block = New Block
         _registry = registry
         ' Registered here and unregistered in DisposeInternal.
-        _registry.b(Me)
+        _registry.AddSink(Me)
     End Sub
 
     Protected Overrides Sub DisposeInternal(disposing As Boolean)
 
         If _registry IsNot Nothing Then
-            _registry.c(Me)
+            _registry.RemoveSink(Me)
             ' Cleared so a second dispose does not unregister again.
             _registry = Nothing
         End If

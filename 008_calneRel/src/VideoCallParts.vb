@@ -184,7 +184,7 @@ Friend Class AudioSourceSelector
         m_Index = index
         If index = 0 Then
             m_Sinks = AppState.ProgramSound.Audio.Mixer.GetSinks(calneRel.AudioChannelType.Master)
-            m_Sinks.b(Me)
+            m_Sinks.AddSink(Me)
         End If
     End Sub
 
@@ -209,7 +209,7 @@ Friend Class AudioSourceSelector
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Session = Nothing
-        If m_Sinks IsNot Nothing Then m_Sinks.c(Me)
+        If m_Sinks IsNot Nothing Then m_Sinks.RemoveSink(Me)
         m_Sinks = Nothing
     End Sub
 
