@@ -780,14 +780,14 @@ Friend Class ReplayChannel
             Dim texture As calneRel.calneRelTexture
             Dim pixelFormat As New SampleFormat(CType(format, SlimDX.Direct3D9.Format))
             pixelFormat.m = True
-            highPerformance = AppConfig.Instance.HighPerformanceMode
+            highPerformance = AppConfig.Default.HighPerformanceMode
             ' High performance mode is forced on only while the decoder is built and is restored
             ' afterwards.
-            If Not highPerformance Then AppConfig.Instance.HighPerformanceMode = True
+            If Not highPerformance Then AppConfig.Default.HighPerformanceMode = True
             isCodec = False
             If _session.Format.FileFormat = calneRel.Replay.ReplayFileFormat.VMXAVI Then isCodec = True
             _decoder = New DecodedFrameQueue(AppState.Host.DecoderDevice, size, pixelFormat, VideoFormatItem.FromDuration(frameDuration, interlaced), width, AppState.Host.FrameRate, _bufferFrames, calneRel.DeinterlaceType.Discard, _shader, False, order, 2, isCodec)
-            AppConfig.Instance.HighPerformanceMode = highPerformance
+            AppConfig.Default.HighPerformanceMode = highPerformance
             ' The decoder rate is speed times this factor, and SetSpeed reapplies it.
             _rateFactor = CSng(AppState.Host.FrameRate.FrameDuration * _decoder.OutputFramesPerFrame / frameDuration)
             _decoder.Rate = CSng(_speed * _rateFactor)

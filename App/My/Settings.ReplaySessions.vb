@@ -2,17 +2,10 @@ Option Strict On
 Option Explicit On
 
 ' The replay session settings: the default frame rate of a new session, the recent session
-' folders, and the performance mode the replay decoders are built in. AppConfig names this class;
-' Instance is its default instance.
+' folders, and the performance mode the replay decoders are built in. AppConfig names this class.
 Namespace My
 
     Partial Friend NotInheritable Class MySettings
-
-        Public Shared ReadOnly Property Instance() As MySettings
-            Get
-                Return [Default]
-            End Get
-        End Property
 
         <Global.System.Configuration.UserScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("False")>
