@@ -55,15 +55,6 @@ Partial Friend Class RenderHost
     End Property
 
     ''' <summary>
-    ''' The host an input draws on (the replay preview input keeps it).
-    ''' </summary>
-    Public ReadOnly Property Host As RenderHost
-        Get
-            Return Me
-        End Get
-    End Property
-
-    ''' <summary>
     ''' The Direct3D 9Ex device where the host has one; the memory device is a plain one.
     ''' </summary>
     Public ReadOnly Property DeviceEx As SlimDX.Direct3D9.Device

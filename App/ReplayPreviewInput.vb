@@ -32,7 +32,7 @@ Class ReplayPreviewInput
         ' Set last, so GetCurrent never returns a half-built instance.
         _current = Me
 
-        m_RenderHost = AppState.Host.Host
+        m_RenderHost = AppState.Host
 
     End Sub
 
