@@ -178,16 +178,16 @@ Partial Friend Class ReplayControl
         'cmdEvents20
         '
         Me.LocationLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.LocationLabel.f = Nothing
+        Me.LocationLabel.ActiveImage = Nothing
         Me.LocationLabel.FlatAppearance.BorderSize = 0
         Me.LocationLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.LocationLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.LocationLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.LocationLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.LocationLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LocationLabel.ForeColor = System.Drawing.Color.White
         Me.LocationLabel.Location = New System.Drawing.Point(706, 43)
         Me.LocationLabel.Name = "cmdEvents20"
-        Me.LocationLabel.c = 0
+        Me.LocationLabel.CornerRadius = 0
         Me.LocationLabel.Size = New System.Drawing.Size(37, 33)
         Me.LocationLabel.TabIndex = 41
         Me.LocationLabel.Text = "20"
@@ -196,16 +196,16 @@ Partial Friend Class ReplayControl
         'cmdEvents19
         '
         Me.ModeLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.ModeLabel.f = Nothing
+        Me.ModeLabel.ActiveImage = Nothing
         Me.ModeLabel.FlatAppearance.BorderSize = 0
         Me.ModeLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ModeLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ModeLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ModeLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ModeLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ModeLabel.ForeColor = System.Drawing.Color.White
         Me.ModeLabel.Location = New System.Drawing.Point(669, 43)
         Me.ModeLabel.Name = "cmdEvents19"
-        Me.ModeLabel.c = 0
+        Me.ModeLabel.CornerRadius = 0
         Me.ModeLabel.Size = New System.Drawing.Size(37, 33)
         Me.ModeLabel.TabIndex = 40
         Me.ModeLabel.Text = "19"
@@ -214,16 +214,16 @@ Partial Friend Class ReplayControl
         'cmdEvents18
         '
         Me.ThemeLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.ThemeLabel.f = Nothing
+        Me.ThemeLabel.ActiveImage = Nothing
         Me.ThemeLabel.FlatAppearance.BorderSize = 0
         Me.ThemeLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ThemeLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ThemeLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ThemeLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ThemeLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ThemeLabel.ForeColor = System.Drawing.Color.White
         Me.ThemeLabel.Location = New System.Drawing.Point(632, 43)
         Me.ThemeLabel.Name = "cmdEvents18"
-        Me.ThemeLabel.c = 0
+        Me.ThemeLabel.CornerRadius = 0
         Me.ThemeLabel.Size = New System.Drawing.Size(37, 33)
         Me.ThemeLabel.TabIndex = 39
         Me.ThemeLabel.Text = "18"
@@ -232,16 +232,16 @@ Partial Friend Class ReplayControl
         'cmdEvents17
         '
         Me.ScopeLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.ScopeLabel.f = Nothing
+        Me.ScopeLabel.ActiveImage = Nothing
         Me.ScopeLabel.FlatAppearance.BorderSize = 0
         Me.ScopeLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ScopeLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ScopeLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ScopeLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ScopeLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ScopeLabel.ForeColor = System.Drawing.Color.White
         Me.ScopeLabel.Location = New System.Drawing.Point(595, 43)
         Me.ScopeLabel.Name = "cmdEvents17"
-        Me.ScopeLabel.c = 0
+        Me.ScopeLabel.CornerRadius = 0
         Me.ScopeLabel.Size = New System.Drawing.Size(37, 33)
         Me.ScopeLabel.TabIndex = 38
         Me.ScopeLabel.Text = "17"
@@ -250,16 +250,16 @@ Partial Friend Class ReplayControl
         'cmdEvents16
         '
         Me.RegionLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.RegionLabel.f = Nothing
+        Me.RegionLabel.ActiveImage = Nothing
         Me.RegionLabel.FlatAppearance.BorderSize = 0
         Me.RegionLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.RegionLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.RegionLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.RegionLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.RegionLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RegionLabel.ForeColor = System.Drawing.Color.White
         Me.RegionLabel.Location = New System.Drawing.Point(558, 43)
         Me.RegionLabel.Name = "cmdEvents16"
-        Me.RegionLabel.c = 0
+        Me.RegionLabel.CornerRadius = 0
         Me.RegionLabel.Size = New System.Drawing.Size(37, 33)
         Me.RegionLabel.TabIndex = 37
         Me.RegionLabel.Text = "16"
@@ -268,16 +268,16 @@ Partial Friend Class ReplayControl
         'cmdEvents15
         '
         Me.LanguageLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.LanguageLabel.f = Nothing
+        Me.LanguageLabel.ActiveImage = Nothing
         Me.LanguageLabel.FlatAppearance.BorderSize = 0
         Me.LanguageLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.LanguageLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.LanguageLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.LanguageLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.LanguageLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LanguageLabel.ForeColor = System.Drawing.Color.White
         Me.LanguageLabel.Location = New System.Drawing.Point(521, 43)
         Me.LanguageLabel.Name = "cmdEvents15"
-        Me.LanguageLabel.c = 0
+        Me.LanguageLabel.CornerRadius = 0
         Me.LanguageLabel.Size = New System.Drawing.Size(37, 33)
         Me.LanguageLabel.TabIndex = 36
         Me.LanguageLabel.Text = "15"
@@ -286,16 +286,16 @@ Partial Friend Class ReplayControl
         'cmdEvents14
         '
         Me.FormatLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.FormatLabel.f = Nothing
+        Me.FormatLabel.ActiveImage = Nothing
         Me.FormatLabel.FlatAppearance.BorderSize = 0
         Me.FormatLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.FormatLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.FormatLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.FormatLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.FormatLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormatLabel.ForeColor = System.Drawing.Color.White
         Me.FormatLabel.Location = New System.Drawing.Point(484, 43)
         Me.FormatLabel.Name = "cmdEvents14"
-        Me.FormatLabel.c = 0
+        Me.FormatLabel.CornerRadius = 0
         Me.FormatLabel.Size = New System.Drawing.Size(37, 33)
         Me.FormatLabel.TabIndex = 35
         Me.FormatLabel.Text = "14"
@@ -304,16 +304,16 @@ Partial Friend Class ReplayControl
         'cmdEvents13
         '
         Me.EncodingLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.EncodingLabel.f = Nothing
+        Me.EncodingLabel.ActiveImage = Nothing
         Me.EncodingLabel.FlatAppearance.BorderSize = 0
         Me.EncodingLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.EncodingLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.EncodingLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.EncodingLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.EncodingLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.EncodingLabel.ForeColor = System.Drawing.Color.White
         Me.EncodingLabel.Location = New System.Drawing.Point(447, 43)
         Me.EncodingLabel.Name = "cmdEvents13"
-        Me.EncodingLabel.c = 0
+        Me.EncodingLabel.CornerRadius = 0
         Me.EncodingLabel.Size = New System.Drawing.Size(37, 33)
         Me.EncodingLabel.TabIndex = 34
         Me.EncodingLabel.Text = "13"
@@ -322,16 +322,16 @@ Partial Friend Class ReplayControl
         'cmdEvents12
         '
         Me.SourceLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.SourceLabel.f = Nothing
+        Me.SourceLabel.ActiveImage = Nothing
         Me.SourceLabel.FlatAppearance.BorderSize = 0
         Me.SourceLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.SourceLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.SourceLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.SourceLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.SourceLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SourceLabel.ForeColor = System.Drawing.Color.White
         Me.SourceLabel.Location = New System.Drawing.Point(410, 43)
         Me.SourceLabel.Name = "cmdEvents12"
-        Me.SourceLabel.c = 0
+        Me.SourceLabel.CornerRadius = 0
         Me.SourceLabel.Size = New System.Drawing.Size(37, 33)
         Me.SourceLabel.TabIndex = 33
         Me.SourceLabel.Text = "12"
@@ -340,16 +340,16 @@ Partial Friend Class ReplayControl
         'cmdEvents11
         '
         Me.TargetLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.TargetLabel.f = Nothing
+        Me.TargetLabel.ActiveImage = Nothing
         Me.TargetLabel.FlatAppearance.BorderSize = 0
         Me.TargetLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.TargetLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.TargetLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.TargetLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.TargetLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TargetLabel.ForeColor = System.Drawing.Color.White
         Me.TargetLabel.Location = New System.Drawing.Point(373, 43)
         Me.TargetLabel.Name = "cmdEvents11"
-        Me.TargetLabel.c = 0
+        Me.TargetLabel.CornerRadius = 0
         Me.TargetLabel.Size = New System.Drawing.Size(37, 33)
         Me.TargetLabel.TabIndex = 32
         Me.TargetLabel.Text = "11"
@@ -358,16 +358,16 @@ Partial Friend Class ReplayControl
         'cmdEvents10
         '
         Me.PriorityLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.PriorityLabel.f = Nothing
+        Me.PriorityLabel.ActiveImage = Nothing
         Me.PriorityLabel.FlatAppearance.BorderSize = 0
         Me.PriorityLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.PriorityLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.PriorityLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PriorityLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PriorityLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PriorityLabel.ForeColor = System.Drawing.Color.White
         Me.PriorityLabel.Location = New System.Drawing.Point(336, 43)
         Me.PriorityLabel.Name = "cmdEvents10"
-        Me.PriorityLabel.c = 0
+        Me.PriorityLabel.CornerRadius = 0
         Me.PriorityLabel.Size = New System.Drawing.Size(37, 33)
         Me.PriorityLabel.TabIndex = 31
         Me.PriorityLabel.Text = "10"
@@ -376,16 +376,16 @@ Partial Friend Class ReplayControl
         'cmdEvents9
         '
         Me.DetailLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.DetailLabel.f = Nothing
+        Me.DetailLabel.ActiveImage = Nothing
         Me.DetailLabel.FlatAppearance.BorderSize = 0
         Me.DetailLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.DetailLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.DetailLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.DetailLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.DetailLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DetailLabel.ForeColor = System.Drawing.Color.White
         Me.DetailLabel.Location = New System.Drawing.Point(299, 43)
         Me.DetailLabel.Name = "cmdEvents9"
-        Me.DetailLabel.c = 0
+        Me.DetailLabel.CornerRadius = 0
         Me.DetailLabel.Size = New System.Drawing.Size(37, 33)
         Me.DetailLabel.TabIndex = 30
         Me.DetailLabel.Text = "9"
@@ -394,16 +394,16 @@ Partial Friend Class ReplayControl
         'cmdEvents8
         '
         Me.FooterLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.FooterLabel.f = Nothing
+        Me.FooterLabel.ActiveImage = Nothing
         Me.FooterLabel.FlatAppearance.BorderSize = 0
         Me.FooterLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.FooterLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.FooterLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.FooterLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.FooterLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FooterLabel.ForeColor = System.Drawing.Color.White
         Me.FooterLabel.Location = New System.Drawing.Point(262, 43)
         Me.FooterLabel.Name = "cmdEvents8"
-        Me.FooterLabel.c = 0
+        Me.FooterLabel.CornerRadius = 0
         Me.FooterLabel.Size = New System.Drawing.Size(37, 33)
         Me.FooterLabel.TabIndex = 29
         Me.FooterLabel.Text = "8"
@@ -412,16 +412,16 @@ Partial Friend Class ReplayControl
         'cmdEvents7
         '
         Me.ValueLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.ValueLabel.f = Nothing
+        Me.ValueLabel.ActiveImage = Nothing
         Me.ValueLabel.FlatAppearance.BorderSize = 0
         Me.ValueLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ValueLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ValueLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ValueLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ValueLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ValueLabel.ForeColor = System.Drawing.Color.White
         Me.ValueLabel.Location = New System.Drawing.Point(225, 43)
         Me.ValueLabel.Name = "cmdEvents7"
-        Me.ValueLabel.c = 0
+        Me.ValueLabel.CornerRadius = 0
         Me.ValueLabel.Size = New System.Drawing.Size(37, 33)
         Me.ValueLabel.TabIndex = 28
         Me.ValueLabel.Text = "7"
@@ -430,16 +430,16 @@ Partial Friend Class ReplayControl
         'cmdEvents6
         '
         Me.UnitLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.UnitLabel.f = Nothing
+        Me.UnitLabel.ActiveImage = Nothing
         Me.UnitLabel.FlatAppearance.BorderSize = 0
         Me.UnitLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.UnitLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.UnitLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.UnitLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.UnitLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.UnitLabel.ForeColor = System.Drawing.Color.White
         Me.UnitLabel.Location = New System.Drawing.Point(188, 43)
         Me.UnitLabel.Name = "cmdEvents6"
-        Me.UnitLabel.c = 0
+        Me.UnitLabel.CornerRadius = 0
         Me.UnitLabel.Size = New System.Drawing.Size(37, 33)
         Me.UnitLabel.TabIndex = 27
         Me.UnitLabel.Text = "6"
@@ -448,16 +448,16 @@ Partial Friend Class ReplayControl
         'cmdEvents5
         '
         Me.ScaleLabel.BackColor = System.Drawing.Color.DodgerBlue
-        Me.ScaleLabel.f = Nothing
+        Me.ScaleLabel.ActiveImage = Nothing
         Me.ScaleLabel.FlatAppearance.BorderSize = 0
         Me.ScaleLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ScaleLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ScaleLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ScaleLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ScaleLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ScaleLabel.ForeColor = System.Drawing.Color.White
         Me.ScaleLabel.Location = New System.Drawing.Point(151, 43)
         Me.ScaleLabel.Name = "cmdEvents5"
-        Me.ScaleLabel.c = 0
+        Me.ScaleLabel.CornerRadius = 0
         Me.ScaleLabel.Size = New System.Drawing.Size(37, 33)
         Me.ScaleLabel.TabIndex = 26
         Me.ScaleLabel.Text = "5"
@@ -478,17 +478,17 @@ Partial Friend Class ReplayControl
         'cmdSearchClear
         '
         Me.StatusLabel3.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.StatusLabel3.f = Nothing
+        Me.StatusLabel3.ActiveImage = Nothing
         Me.StatusLabel3.FlatAppearance.BorderSize = 0
         Me.StatusLabel3.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.StatusLabel3.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.StatusLabel3.b = System.Windows.Forms.FlatStyle.Flat
+        Me.StatusLabel3.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.StatusLabel3.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.StatusLabel3.ForeColor = System.Drawing.Color.White
         Me.StatusLabel3.Image = My.Resources.Resources.s
         Me.StatusLabel3.Location = New System.Drawing.Point(555, 5)
         Me.StatusLabel3.Name = "cmdSearchClear"
-        Me.StatusLabel3.c = 0
+        Me.StatusLabel3.CornerRadius = 0
         Me.StatusLabel3.Size = New System.Drawing.Size(24, 24)
         Me.StatusLabel3.TabIndex = 24
         Me.StatusLabel3.Tag = ""
@@ -497,17 +497,17 @@ Partial Friend Class ReplayControl
         'cmdSearch
         '
         Me.IconPicture.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.IconPicture.f = Nothing
+        Me.IconPicture.ActiveImage = Nothing
         Me.IconPicture.FlatAppearance.BorderSize = 0
         Me.IconPicture.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.IconPicture.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.IconPicture.b = System.Windows.Forms.FlatStyle.Flat
+        Me.IconPicture.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.IconPicture.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.IconPicture.ForeColor = System.Drawing.Color.White
         Me.IconPicture.Image = My.Resources.Resources.zzza
         Me.IconPicture.Location = New System.Drawing.Point(529, 5)
         Me.IconPicture.Name = "cmdSearch"
-        Me.IconPicture.c = 0
+        Me.IconPicture.CornerRadius = 0
         Me.IconPicture.Size = New System.Drawing.Size(24, 24)
         Me.IconPicture.TabIndex = 23
         Me.IconPicture.Tag = ""
@@ -516,16 +516,16 @@ Partial Friend Class ReplayControl
         'cmdReplayLive
         '
         Me.SearchButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.SearchButton.f = Nothing
+        Me.SearchButton.ActiveImage = Nothing
         Me.SearchButton.FlatAppearance.BorderSize = 0
         Me.SearchButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.SearchButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.SearchButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.SearchButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.SearchButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SearchButton.ForeColor = System.Drawing.Color.White
         Me.SearchButton.Location = New System.Drawing.Point(589, 3)
         Me.SearchButton.Name = "cmdReplayLive"
-        Me.SearchButton.c = 0
+        Me.SearchButton.CornerRadius = 0
         Me.SearchButton.Size = New System.Drawing.Size(90, 30)
         Me.SearchButton.TabIndex = 9
         Me.SearchButton.Text = "Live"
@@ -535,16 +535,16 @@ Partial Friend Class ReplayControl
         '
         Me.HelpLinkButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.HelpLinkButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.HelpLinkButton.f = Nothing
+        Me.HelpLinkButton.ActiveImage = Nothing
         Me.HelpLinkButton.FlatAppearance.BorderSize = 0
         Me.HelpLinkButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.HelpLinkButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.HelpLinkButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.HelpLinkButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.HelpLinkButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.HelpLinkButton.ForeColor = System.Drawing.Color.White
         Me.HelpLinkButton.Location = New System.Drawing.Point(1037, 3)
         Me.HelpLinkButton.Name = "cmdMonitors"
-        Me.HelpLinkButton.c = 0
+        Me.HelpLinkButton.CornerRadius = 0
         Me.HelpLinkButton.Size = New System.Drawing.Size(120, 30)
         Me.HelpLinkButton.TabIndex = 21
         Me.HelpLinkButton.Tag = "3"
@@ -555,16 +555,16 @@ Partial Friend Class ReplayControl
         'cmdEvents4
         '
         Me.PrimaryButton.BackColor = System.Drawing.Color.DodgerBlue
-        Me.PrimaryButton.f = Nothing
+        Me.PrimaryButton.ActiveImage = Nothing
         Me.PrimaryButton.FlatAppearance.BorderSize = 0
         Me.PrimaryButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.PrimaryButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.PrimaryButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PrimaryButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PrimaryButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PrimaryButton.ForeColor = System.Drawing.Color.White
         Me.PrimaryButton.Location = New System.Drawing.Point(114, 43)
         Me.PrimaryButton.Name = "cmdEvents4"
-        Me.PrimaryButton.c = 0
+        Me.PrimaryButton.CornerRadius = 0
         Me.PrimaryButton.Size = New System.Drawing.Size(37, 33)
         Me.PrimaryButton.TabIndex = 7
         Me.PrimaryButton.Text = "4"
@@ -573,16 +573,16 @@ Partial Friend Class ReplayControl
         'cmdEvents3
         '
         Me.SecondaryButton.BackColor = System.Drawing.Color.DodgerBlue
-        Me.SecondaryButton.f = Nothing
+        Me.SecondaryButton.ActiveImage = Nothing
         Me.SecondaryButton.FlatAppearance.BorderSize = 0
         Me.SecondaryButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.SecondaryButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.SecondaryButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.SecondaryButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.SecondaryButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SecondaryButton.ForeColor = System.Drawing.Color.White
         Me.SecondaryButton.Location = New System.Drawing.Point(77, 43)
         Me.SecondaryButton.Name = "cmdEvents3"
-        Me.SecondaryButton.c = 0
+        Me.SecondaryButton.CornerRadius = 0
         Me.SecondaryButton.Size = New System.Drawing.Size(37, 33)
         Me.SecondaryButton.TabIndex = 6
         Me.SecondaryButton.Text = "3"
@@ -591,16 +591,16 @@ Partial Friend Class ReplayControl
         'cmdEvents2
         '
         Me.TertiaryButton.BackColor = System.Drawing.Color.DodgerBlue
-        Me.TertiaryButton.f = Nothing
+        Me.TertiaryButton.ActiveImage = Nothing
         Me.TertiaryButton.FlatAppearance.BorderSize = 0
         Me.TertiaryButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.TertiaryButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.TertiaryButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.TertiaryButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.TertiaryButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TertiaryButton.ForeColor = System.Drawing.Color.White
         Me.TertiaryButton.Location = New System.Drawing.Point(40, 43)
         Me.TertiaryButton.Name = "cmdEvents2"
-        Me.TertiaryButton.c = 0
+        Me.TertiaryButton.CornerRadius = 0
         Me.TertiaryButton.Size = New System.Drawing.Size(37, 33)
         Me.TertiaryButton.TabIndex = 5
         Me.TertiaryButton.Text = "2"
@@ -609,16 +609,16 @@ Partial Friend Class ReplayControl
         'cmdEvents1
         '
         Me.CancelButton.BackColor = System.Drawing.Color.DodgerBlue
-        Me.CancelButton.f = Nothing
+        Me.CancelButton.ActiveImage = Nothing
         Me.CancelButton.FlatAppearance.BorderSize = 0
         Me.CancelButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.CancelButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.CancelButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.CancelButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.CancelButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CancelButton.ForeColor = System.Drawing.Color.White
         Me.CancelButton.Location = New System.Drawing.Point(3, 43)
         Me.CancelButton.Name = "cmdEvents1"
-        Me.CancelButton.c = 0
+        Me.CancelButton.CornerRadius = 0
         Me.CancelButton.Size = New System.Drawing.Size(37, 33)
         Me.CancelButton.TabIndex = 4
         Me.CancelButton.Text = "1"
@@ -695,16 +695,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle8
         '
         Me.RowContextMenu.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.RowContextMenu.f = Nothing
+        Me.RowContextMenu.ActiveImage = Nothing
         Me.RowContextMenu.FlatAppearance.BorderSize = 0
         Me.RowContextMenu.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.RowContextMenu.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.RowContextMenu.b = System.Windows.Forms.FlatStyle.Flat
+        Me.RowContextMenu.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.RowContextMenu.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RowContextMenu.ForeColor = System.Drawing.Color.White
         Me.RowContextMenu.Location = New System.Drawing.Point(433, 3)
         Me.RowContextMenu.Name = "cmdAAngle8"
-        Me.RowContextMenu.c = 0
+        Me.RowContextMenu.CornerRadius = 0
         Me.RowContextMenu.Size = New System.Drawing.Size(32, 28)
         Me.RowContextMenu.TabIndex = 34
         Me.RowContextMenu.Tag = "7"
@@ -714,16 +714,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle7
         '
         Me.CaptionLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.CaptionLabel.f = Nothing
+        Me.CaptionLabel.ActiveImage = Nothing
         Me.CaptionLabel.FlatAppearance.BorderSize = 0
         Me.CaptionLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.CaptionLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.CaptionLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.CaptionLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.CaptionLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CaptionLabel.ForeColor = System.Drawing.Color.White
         Me.CaptionLabel.Location = New System.Drawing.Point(398, 3)
         Me.CaptionLabel.Name = "cmdAAngle7"
-        Me.CaptionLabel.c = 0
+        Me.CaptionLabel.CornerRadius = 0
         Me.CaptionLabel.Size = New System.Drawing.Size(32, 28)
         Me.CaptionLabel.TabIndex = 33
         Me.CaptionLabel.Tag = "6"
@@ -733,16 +733,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle6
         '
         Me.MenuSeparator2.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.MenuSeparator2.f = Nothing
+        Me.MenuSeparator2.ActiveImage = Nothing
         Me.MenuSeparator2.FlatAppearance.BorderSize = 0
         Me.MenuSeparator2.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.MenuSeparator2.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.MenuSeparator2.b = System.Windows.Forms.FlatStyle.Flat
+        Me.MenuSeparator2.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.MenuSeparator2.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.MenuSeparator2.ForeColor = System.Drawing.Color.White
         Me.MenuSeparator2.Location = New System.Drawing.Point(363, 3)
         Me.MenuSeparator2.Name = "cmdAAngle6"
-        Me.MenuSeparator2.c = 0
+        Me.MenuSeparator2.CornerRadius = 0
         Me.MenuSeparator2.Size = New System.Drawing.Size(32, 28)
         Me.MenuSeparator2.TabIndex = 32
         Me.MenuSeparator2.Tag = "5"
@@ -752,16 +752,16 @@ Partial Friend Class ReplayControl
         'cmdBAngle5
         '
         Me.LimitLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.LimitLabel.f = Nothing
+        Me.LimitLabel.ActiveImage = Nothing
         Me.LimitLabel.FlatAppearance.BorderSize = 0
         Me.LimitLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.LimitLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.LimitLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.LimitLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.LimitLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LimitLabel.ForeColor = System.Drawing.Color.White
         Me.LimitLabel.Location = New System.Drawing.Point(328, 33)
         Me.LimitLabel.Name = "cmdBAngle5"
-        Me.LimitLabel.c = 0
+        Me.LimitLabel.CornerRadius = 0
         Me.LimitLabel.Size = New System.Drawing.Size(32, 28)
         Me.LimitLabel.TabIndex = 27
         Me.LimitLabel.Tag = "4"
@@ -771,16 +771,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle5
         '
         Me.TagLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.TagLabel.f = Nothing
+        Me.TagLabel.ActiveImage = Nothing
         Me.TagLabel.FlatAppearance.BorderSize = 0
         Me.TagLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.TagLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.TagLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.TagLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.TagLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TagLabel.ForeColor = System.Drawing.Color.White
         Me.TagLabel.Location = New System.Drawing.Point(328, 3)
         Me.TagLabel.Name = "cmdAAngle5"
-        Me.TagLabel.c = 0
+        Me.TagLabel.CornerRadius = 0
         Me.TagLabel.Size = New System.Drawing.Size(32, 28)
         Me.TagLabel.TabIndex = 31
         Me.TagLabel.Tag = "4"
@@ -790,16 +790,16 @@ Partial Friend Class ReplayControl
         'cmdBAngle6
         '
         Me.OwnerLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.OwnerLabel.f = Nothing
+        Me.OwnerLabel.ActiveImage = Nothing
         Me.OwnerLabel.FlatAppearance.BorderSize = 0
         Me.OwnerLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.OwnerLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.OwnerLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.OwnerLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.OwnerLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.OwnerLabel.ForeColor = System.Drawing.Color.White
         Me.OwnerLabel.Location = New System.Drawing.Point(363, 33)
         Me.OwnerLabel.Name = "cmdBAngle6"
-        Me.OwnerLabel.c = 0
+        Me.OwnerLabel.CornerRadius = 0
         Me.OwnerLabel.Size = New System.Drawing.Size(32, 28)
         Me.OwnerLabel.TabIndex = 28
         Me.OwnerLabel.Tag = "5"
@@ -809,16 +809,16 @@ Partial Friend Class ReplayControl
         'cmdBAngle7
         '
         Me.AuthorLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.AuthorLabel.f = Nothing
+        Me.AuthorLabel.ActiveImage = Nothing
         Me.AuthorLabel.FlatAppearance.BorderSize = 0
         Me.AuthorLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.AuthorLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.AuthorLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.AuthorLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.AuthorLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.AuthorLabel.ForeColor = System.Drawing.Color.White
         Me.AuthorLabel.Location = New System.Drawing.Point(398, 33)
         Me.AuthorLabel.Name = "cmdBAngle7"
-        Me.AuthorLabel.c = 0
+        Me.AuthorLabel.CornerRadius = 0
         Me.AuthorLabel.Size = New System.Drawing.Size(32, 28)
         Me.AuthorLabel.TabIndex = 29
         Me.AuthorLabel.Tag = "6"
@@ -828,16 +828,16 @@ Partial Friend Class ReplayControl
         'cmdBAngle8
         '
         Me.VersionLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.VersionLabel.f = Nothing
+        Me.VersionLabel.ActiveImage = Nothing
         Me.VersionLabel.FlatAppearance.BorderSize = 0
         Me.VersionLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.VersionLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.VersionLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.VersionLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.VersionLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.VersionLabel.ForeColor = System.Drawing.Color.White
         Me.VersionLabel.Location = New System.Drawing.Point(433, 33)
         Me.VersionLabel.Name = "cmdBAngle8"
-        Me.VersionLabel.c = 0
+        Me.VersionLabel.CornerRadius = 0
         Me.VersionLabel.Size = New System.Drawing.Size(32, 28)
         Me.VersionLabel.TabIndex = 30
         Me.VersionLabel.Tag = "7"
@@ -847,16 +847,16 @@ Partial Friend Class ReplayControl
         'cmdChannelAB
         '
         Me.OffsetLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.OffsetLabel.f = Nothing
+        Me.OffsetLabel.ActiveImage = Nothing
         Me.OffsetLabel.FlatAppearance.BorderSize = 0
         Me.OffsetLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.OffsetLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.OffsetLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.OffsetLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.OffsetLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.OffsetLabel.ForeColor = System.Drawing.Color.White
         Me.OffsetLabel.Location = New System.Drawing.Point(3, 18)
         Me.OffsetLabel.Name = "cmdChannelAB"
-        Me.OffsetLabel.c = 0
+        Me.OffsetLabel.CornerRadius = 0
         Me.OffsetLabel.Size = New System.Drawing.Size(47, 28)
         Me.OffsetLabel.TabIndex = 26
         Me.OffsetLabel.Text = "A|B"
@@ -865,16 +865,16 @@ Partial Friend Class ReplayControl
         'cmdChannelB
         '
         Me.WidthLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.WidthLabel.f = Nothing
+        Me.WidthLabel.ActiveImage = Nothing
         Me.WidthLabel.FlatAppearance.BorderSize = 0
         Me.WidthLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.WidthLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.WidthLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.WidthLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.WidthLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.WidthLabel.ForeColor = System.Drawing.Color.White
         Me.WidthLabel.Location = New System.Drawing.Point(90, 18)
         Me.WidthLabel.Name = "cmdChannelB"
-        Me.WidthLabel.c = 0
+        Me.WidthLabel.CornerRadius = 0
         Me.WidthLabel.Size = New System.Drawing.Size(32, 28)
         Me.WidthLabel.TabIndex = 25
         Me.WidthLabel.Text = "B"
@@ -883,16 +883,16 @@ Partial Friend Class ReplayControl
         'cmdChannelA
         '
         Me.HeightLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.HeightLabel.f = Nothing
+        Me.HeightLabel.ActiveImage = Nothing
         Me.HeightLabel.FlatAppearance.BorderSize = 0
         Me.HeightLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.HeightLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.HeightLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.HeightLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.HeightLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.HeightLabel.ForeColor = System.Drawing.Color.White
         Me.HeightLabel.Location = New System.Drawing.Point(54, 18)
         Me.HeightLabel.Name = "cmdChannelA"
-        Me.HeightLabel.c = 0
+        Me.HeightLabel.CornerRadius = 0
         Me.HeightLabel.Size = New System.Drawing.Size(32, 28)
         Me.HeightLabel.TabIndex = 24
         Me.HeightLabel.Text = "A"
@@ -901,16 +901,16 @@ Partial Friend Class ReplayControl
         'cmdReplayAPreview
         '
         Me.LogoPicture.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.LogoPicture.f = Nothing
+        Me.LogoPicture.ActiveImage = Nothing
         Me.LogoPicture.FlatAppearance.BorderSize = 0
         Me.LogoPicture.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.LogoPicture.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.LogoPicture.b = System.Windows.Forms.FlatStyle.Flat
+        Me.LogoPicture.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.LogoPicture.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LogoPicture.ForeColor = System.Drawing.Color.White
         Me.LogoPicture.Location = New System.Drawing.Point(150, 3)
         Me.LogoPicture.Name = "cmdReplayAPreview"
-        Me.LogoPicture.c = 0
+        Me.LogoPicture.CornerRadius = 0
         Me.LogoPicture.Size = New System.Drawing.Size(32, 28)
         Me.LogoPicture.TabIndex = 18
         Me.LogoPicture.Text = "P"
@@ -919,16 +919,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle4
         '
         Me.UndoButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.UndoButton.f = Nothing
+        Me.UndoButton.ActiveImage = Nothing
         Me.UndoButton.FlatAppearance.BorderSize = 0
         Me.UndoButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.UndoButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.UndoButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.UndoButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.UndoButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.UndoButton.ForeColor = System.Drawing.Color.White
         Me.UndoButton.Location = New System.Drawing.Point(293, 3)
         Me.UndoButton.Name = "cmdAAngle4"
-        Me.UndoButton.c = 0
+        Me.UndoButton.CornerRadius = 0
         Me.UndoButton.Size = New System.Drawing.Size(32, 28)
         Me.UndoButton.TabIndex = 23
         Me.UndoButton.Tag = "3"
@@ -938,16 +938,16 @@ Partial Friend Class ReplayControl
         'cmdReplayBPreview
         '
         Me.FilterButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.FilterButton.f = Nothing
+        Me.FilterButton.ActiveImage = Nothing
         Me.FilterButton.FlatAppearance.BorderSize = 0
         Me.FilterButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.FilterButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.FilterButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.FilterButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.FilterButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FilterButton.ForeColor = System.Drawing.Color.White
         Me.FilterButton.Location = New System.Drawing.Point(150, 33)
         Me.FilterButton.Name = "cmdReplayBPreview"
-        Me.FilterButton.c = 0
+        Me.FilterButton.CornerRadius = 0
         Me.FilterButton.Size = New System.Drawing.Size(32, 28)
         Me.FilterButton.TabIndex = 8
         Me.FilterButton.Text = "P"
@@ -956,16 +956,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle3
         '
         Me.RedoButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.RedoButton.f = Nothing
+        Me.RedoButton.ActiveImage = Nothing
         Me.RedoButton.FlatAppearance.BorderSize = 0
         Me.RedoButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.RedoButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.RedoButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.RedoButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.RedoButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RedoButton.ForeColor = System.Drawing.Color.White
         Me.RedoButton.Location = New System.Drawing.Point(258, 3)
         Me.RedoButton.Name = "cmdAAngle3"
-        Me.RedoButton.c = 0
+        Me.RedoButton.CornerRadius = 0
         Me.RedoButton.Size = New System.Drawing.Size(32, 28)
         Me.RedoButton.TabIndex = 22
         Me.RedoButton.Tag = "2"
@@ -975,16 +975,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle2
         '
         Me.CutButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.CutButton.f = Nothing
+        Me.CutButton.ActiveImage = Nothing
         Me.CutButton.FlatAppearance.BorderSize = 0
         Me.CutButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.CutButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.CutButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.CutButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.CutButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CutButton.ForeColor = System.Drawing.Color.White
         Me.CutButton.Location = New System.Drawing.Point(223, 3)
         Me.CutButton.Name = "cmdAAngle2"
-        Me.CutButton.c = 0
+        Me.CutButton.CornerRadius = 0
         Me.CutButton.Size = New System.Drawing.Size(32, 28)
         Me.CutButton.TabIndex = 21
         Me.CutButton.Tag = "1"
@@ -994,16 +994,16 @@ Partial Friend Class ReplayControl
         'cmdPAngle1
         '
         Me.StopButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.StopButton.f = Nothing
+        Me.StopButton.ActiveImage = Nothing
         Me.StopButton.FlatAppearance.BorderSize = 0
         Me.StopButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.StopButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.StopButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.StopButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.StopButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.StopButton.ForeColor = System.Drawing.Color.White
         Me.StopButton.Location = New System.Drawing.Point(188, 33)
         Me.StopButton.Name = "cmdPAngle1"
-        Me.StopButton.c = 0
+        Me.StopButton.CornerRadius = 0
         Me.StopButton.Size = New System.Drawing.Size(32, 28)
         Me.StopButton.TabIndex = 13
         Me.StopButton.Tag = "0"
@@ -1013,16 +1013,16 @@ Partial Friend Class ReplayControl
         'cmdAAngle1
         '
         Me.PasteButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.PasteButton.f = Nothing
+        Me.PasteButton.ActiveImage = Nothing
         Me.PasteButton.FlatAppearance.BorderSize = 0
         Me.PasteButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.PasteButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.PasteButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PasteButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PasteButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PasteButton.ForeColor = System.Drawing.Color.White
         Me.PasteButton.Location = New System.Drawing.Point(188, 3)
         Me.PasteButton.Name = "cmdAAngle1"
-        Me.PasteButton.c = 0
+        Me.PasteButton.CornerRadius = 0
         Me.PasteButton.Size = New System.Drawing.Size(32, 28)
         Me.PasteButton.TabIndex = 20
         Me.PasteButton.Tag = "0"
@@ -1032,16 +1032,16 @@ Partial Friend Class ReplayControl
         'cmdPAngle2
         '
         Me.PlayButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.PlayButton.f = Nothing
+        Me.PlayButton.ActiveImage = Nothing
         Me.PlayButton.FlatAppearance.BorderSize = 0
         Me.PlayButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.PlayButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.PlayButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PlayButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PlayButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PlayButton.ForeColor = System.Drawing.Color.White
         Me.PlayButton.Location = New System.Drawing.Point(223, 33)
         Me.PlayButton.Name = "cmdPAngle2"
-        Me.PlayButton.c = 0
+        Me.PlayButton.CornerRadius = 0
         Me.PlayButton.Size = New System.Drawing.Size(32, 28)
         Me.PlayButton.TabIndex = 14
         Me.PlayButton.Tag = "1"
@@ -1062,16 +1062,16 @@ Partial Friend Class ReplayControl
         'cmdPAngle3
         '
         Me.NextButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.NextButton.f = Nothing
+        Me.NextButton.ActiveImage = Nothing
         Me.NextButton.FlatAppearance.BorderSize = 0
         Me.NextButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.NextButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.NextButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.NextButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.NextButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.NextButton.ForeColor = System.Drawing.Color.White
         Me.NextButton.Location = New System.Drawing.Point(258, 33)
         Me.NextButton.Name = "cmdPAngle3"
-        Me.NextButton.c = 0
+        Me.NextButton.CornerRadius = 0
         Me.NextButton.Size = New System.Drawing.Size(32, 28)
         Me.NextButton.TabIndex = 15
         Me.NextButton.Tag = "2"
@@ -1081,16 +1081,16 @@ Partial Friend Class ReplayControl
         'cmdPAngle4
         '
         Me.PreviousButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.PreviousButton.f = Nothing
+        Me.PreviousButton.ActiveImage = Nothing
         Me.PreviousButton.FlatAppearance.BorderSize = 0
         Me.PreviousButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.PreviousButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.PreviousButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PreviousButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PreviousButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PreviousButton.ForeColor = System.Drawing.Color.White
         Me.PreviousButton.Location = New System.Drawing.Point(293, 33)
         Me.PreviousButton.Name = "cmdPAngle4"
-        Me.PreviousButton.c = 0
+        Me.PreviousButton.CornerRadius = 0
         Me.PreviousButton.Size = New System.Drawing.Size(32, 28)
         Me.PreviousButton.TabIndex = 16
         Me.PreviousButton.Tag = "3"
@@ -1100,16 +1100,16 @@ Partial Friend Class ReplayControl
         'cmdSwap
         '
         Me.ResizeButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ResizeButton.f = Nothing
+        Me.ResizeButton.ActiveImage = Nothing
         Me.ResizeButton.FlatAppearance.BorderSize = 0
         Me.ResizeButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ResizeButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ResizeButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ResizeButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ResizeButton.ForeColor = System.Drawing.Color.White
         Me.ResizeButton.Image = My.Resources.Resources.zzzo
         Me.ResizeButton.Location = New System.Drawing.Point(471, 14)
         Me.ResizeButton.Name = "cmdSwap"
-        Me.ResizeButton.c = 0
+        Me.ResizeButton.CornerRadius = 0
         Me.ResizeButton.Size = New System.Drawing.Size(34, 32)
         Me.ResizeButton.TabIndex = 17
         Me.ResizeButton.Tag = "3"
@@ -1118,16 +1118,16 @@ Partial Friend Class ReplayControl
         'cmdRMark20
         '
         Me.RefreshButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.RefreshButton.f = Nothing
+        Me.RefreshButton.ActiveImage = Nothing
         Me.RefreshButton.FlatAppearance.BorderSize = 0
         Me.RefreshButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.RefreshButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.RefreshButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.RefreshButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.RefreshButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RefreshButton.ForeColor = System.Drawing.Color.White
         Me.RefreshButton.Location = New System.Drawing.Point(233, 16)
         Me.RefreshButton.Name = "cmdRMark20"
-        Me.RefreshButton.c = 0
+        Me.RefreshButton.CornerRadius = 0
         Me.RefreshButton.Size = New System.Drawing.Size(40, 30)
         Me.RefreshButton.TabIndex = 7
         Me.RefreshButton.Text = "- 20"
@@ -1137,16 +1137,16 @@ Partial Friend Class ReplayControl
         '
         Me.ExportButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ExportButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ExportButton.f = Nothing
+        Me.ExportButton.ActiveImage = Nothing
         Me.ExportButton.FlatAppearance.BorderSize = 0
         Me.ExportButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ExportButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ExportButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ExportButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ExportButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ExportButton.ForeColor = System.Drawing.Color.White
         Me.ExportButton.Location = New System.Drawing.Point(1065, 18)
         Me.ExportButton.Name = "cmdExport"
-        Me.ExportButton.c = 0
+        Me.ExportButton.CornerRadius = 0
         Me.ExportButton.Size = New System.Drawing.Size(81, 30)
         Me.ExportButton.TabIndex = 8
         Me.ExportButton.Text = "Export Clips"
@@ -1155,16 +1155,16 @@ Partial Friend Class ReplayControl
         'cmdRMarkIn
         '
         Me.DeleteButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.DeleteButton.f = Nothing
+        Me.DeleteButton.ActiveImage = Nothing
         Me.DeleteButton.FlatAppearance.BorderSize = 0
         Me.DeleteButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.DeleteButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.DeleteButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.DeleteButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.DeleteButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DeleteButton.ForeColor = System.Drawing.Color.White
         Me.DeleteButton.Location = New System.Drawing.Point(49, 16)
         Me.DeleteButton.Name = "cmdRMarkIn"
-        Me.DeleteButton.c = 0
+        Me.DeleteButton.CornerRadius = 0
         Me.DeleteButton.Size = New System.Drawing.Size(40, 30)
         Me.DeleteButton.TabIndex = 3
         Me.DeleteButton.Text = "In"
@@ -1173,16 +1173,16 @@ Partial Friend Class ReplayControl
         'cmdRMarkOut
         '
         Me.MoveButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.MoveButton.f = Nothing
+        Me.MoveButton.ActiveImage = Nothing
         Me.MoveButton.FlatAppearance.BorderSize = 0
         Me.MoveButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.MoveButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.MoveButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.MoveButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.MoveButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.MoveButton.ForeColor = System.Drawing.Color.White
         Me.MoveButton.Location = New System.Drawing.Point(95, 16)
         Me.MoveButton.Name = "cmdRMarkOut"
-        Me.MoveButton.c = 0
+        Me.MoveButton.CornerRadius = 0
         Me.MoveButton.Size = New System.Drawing.Size(40, 30)
         Me.MoveButton.TabIndex = 4
         Me.MoveButton.Text = "Out"
@@ -1191,16 +1191,16 @@ Partial Friend Class ReplayControl
         'cmdRMark5
         '
         Me.CopyButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.CopyButton.f = Nothing
+        Me.CopyButton.ActiveImage = Nothing
         Me.CopyButton.FlatAppearance.BorderSize = 0
         Me.CopyButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.CopyButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.CopyButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.CopyButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.CopyButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CopyButton.ForeColor = System.Drawing.Color.White
         Me.CopyButton.Location = New System.Drawing.Point(141, 16)
         Me.CopyButton.Name = "cmdRMark5"
-        Me.CopyButton.c = 0
+        Me.CopyButton.CornerRadius = 0
         Me.CopyButton.Size = New System.Drawing.Size(40, 30)
         Me.CopyButton.TabIndex = 5
         Me.CopyButton.Text = "- 5"
@@ -1209,16 +1209,16 @@ Partial Friend Class ReplayControl
         'cmdRMark10
         '
         Me.HelpButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.HelpButton.f = Nothing
+        Me.HelpButton.ActiveImage = Nothing
         Me.HelpButton.FlatAppearance.BorderSize = 0
         Me.HelpButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.HelpButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.HelpButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.HelpButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.HelpButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.HelpButton.ForeColor = System.Drawing.Color.White
         Me.HelpButton.Location = New System.Drawing.Point(187, 16)
         Me.HelpButton.Name = "cmdRMark10"
-        Me.HelpButton.c = 0
+        Me.HelpButton.CornerRadius = 0
         Me.HelpButton.Size = New System.Drawing.Size(40, 30)
         Me.HelpButton.TabIndex = 6
         Me.HelpButton.Text = "- 10"
@@ -1383,16 +1383,16 @@ Partial Friend Class ReplayControl
         'cmdSpeed75
         '
         Me.PauseButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.PauseButton.f = Nothing
+        Me.PauseButton.ActiveImage = Nothing
         Me.PauseButton.FlatAppearance.BorderSize = 0
         Me.PauseButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.PauseButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.PauseButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PauseButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PauseButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PauseButton.ForeColor = System.Drawing.Color.White
         Me.PauseButton.Location = New System.Drawing.Point(116, 6)
         Me.PauseButton.Name = "cmdSpeed75"
-        Me.PauseButton.c = 0
+        Me.PauseButton.CornerRadius = 0
         Me.PauseButton.Size = New System.Drawing.Size(36, 30)
         Me.PauseButton.TabIndex = 18
         Me.PauseButton.Tag = "75"
@@ -1402,16 +1402,16 @@ Partial Friend Class ReplayControl
         'cmdSpeed33
         '
         Me.ExitButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ExitButton.f = Nothing
+        Me.ExitButton.ActiveImage = Nothing
         Me.ExitButton.FlatAppearance.BorderSize = 0
         Me.ExitButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ExitButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ExitButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ExitButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ExitButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ExitButton.ForeColor = System.Drawing.Color.White
         Me.ExitButton.Location = New System.Drawing.Point(44, 6)
         Me.ExitButton.Name = "cmdSpeed33"
-        Me.ExitButton.c = 0
+        Me.ExitButton.CornerRadius = 0
         Me.ExitButton.Size = New System.Drawing.Size(36, 30)
         Me.ExitButton.TabIndex = 19
         Me.ExitButton.Tag = "33"
@@ -1421,16 +1421,16 @@ Partial Friend Class ReplayControl
         'cmdSpeed50
         '
         Me.MinimizeButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.MinimizeButton.f = Nothing
+        Me.MinimizeButton.ActiveImage = Nothing
         Me.MinimizeButton.FlatAppearance.BorderSize = 0
         Me.MinimizeButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.MinimizeButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.MinimizeButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.MinimizeButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.MinimizeButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.MinimizeButton.ForeColor = System.Drawing.Color.White
         Me.MinimizeButton.Location = New System.Drawing.Point(80, 6)
         Me.MinimizeButton.Name = "cmdSpeed50"
-        Me.MinimizeButton.c = 0
+        Me.MinimizeButton.CornerRadius = 0
         Me.MinimizeButton.Size = New System.Drawing.Size(36, 30)
         Me.MinimizeButton.TabIndex = 12
         Me.MinimizeButton.Tag = "50"
@@ -1440,16 +1440,16 @@ Partial Friend Class ReplayControl
         'cmdSpeed100
         '
         Me.CloseButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.CloseButton.f = Nothing
+        Me.CloseButton.ActiveImage = Nothing
         Me.CloseButton.FlatAppearance.BorderSize = 0
         Me.CloseButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.CloseButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.CloseButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.CloseButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.CloseButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CloseButton.ForeColor = System.Drawing.Color.White
         Me.CloseButton.Location = New System.Drawing.Point(152, 6)
         Me.CloseButton.Name = "cmdSpeed100"
-        Me.CloseButton.c = 0
+        Me.CloseButton.CornerRadius = 0
         Me.CloseButton.Size = New System.Drawing.Size(36, 30)
         Me.CloseButton.TabIndex = 13
         Me.CloseButton.Tag = "100"
@@ -1459,16 +1459,16 @@ Partial Friend Class ReplayControl
         'cmdSpeed25
         '
         Me.MaximizeButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.MaximizeButton.f = Nothing
+        Me.MaximizeButton.ActiveImage = Nothing
         Me.MaximizeButton.FlatAppearance.BorderSize = 0
         Me.MaximizeButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.MaximizeButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.MaximizeButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.MaximizeButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.MaximizeButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.MaximizeButton.ForeColor = System.Drawing.Color.White
         Me.MaximizeButton.Location = New System.Drawing.Point(8, 6)
         Me.MaximizeButton.Name = "cmdSpeed25"
-        Me.MaximizeButton.c = 0
+        Me.MaximizeButton.CornerRadius = 0
         Me.MaximizeButton.Size = New System.Drawing.Size(36, 30)
         Me.MaximizeButton.TabIndex = 11
         Me.MaximizeButton.Tag = "25"
@@ -1493,17 +1493,17 @@ Partial Friend Class ReplayControl
         'cmdSwitch
         '
         Me.NoteLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.NoteLabel.f = Nothing
+        Me.NoteLabel.ActiveImage = Nothing
         Me.NoteLabel.FlatAppearance.BorderSize = 0
         Me.NoteLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.NoteLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.NoteLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.NoteLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.NoteLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.NoteLabel.ForeColor = System.Drawing.Color.White
         Me.NoteLabel.Image = My.Resources.Resources.zzv
         Me.NoteLabel.Location = New System.Drawing.Point(59, 7)
         Me.NoteLabel.Name = "cmdSwitch"
-        Me.NoteLabel.c = 0
+        Me.NoteLabel.CornerRadius = 0
         Me.NoteLabel.Size = New System.Drawing.Size(30, 30)
         Me.NoteLabel.TabIndex = 25
         Me.NoteLabel.UseVisualStyleBackColor = False
@@ -1511,16 +1511,16 @@ Partial Friend Class ReplayControl
         'cmdNext
         '
         Me.SubtitleLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.SubtitleLabel.f = Nothing
+        Me.SubtitleLabel.ActiveImage = Nothing
         Me.SubtitleLabel.FlatAppearance.BorderSize = 0
         Me.SubtitleLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.SubtitleLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.SubtitleLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.SubtitleLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.SubtitleLabel.Font = New System.Drawing.Font("Webdings", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.SubtitleLabel.ForeColor = System.Drawing.Color.White
         Me.SubtitleLabel.Location = New System.Drawing.Point(305, 3)
         Me.SubtitleLabel.Name = "cmdNext"
-        Me.SubtitleLabel.c = 0
+        Me.SubtitleLabel.CornerRadius = 0
         Me.SubtitleLabel.Size = New System.Drawing.Size(45, 40)
         Me.SubtitleLabel.TabIndex = 24
         Me.SubtitleLabel.Text = ":"
@@ -1529,16 +1529,16 @@ Partial Friend Class ReplayControl
         'cmdPrevious
         '
         Me.TitleLabel.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.TitleLabel.f = Nothing
+        Me.TitleLabel.ActiveImage = Nothing
         Me.TitleLabel.FlatAppearance.BorderSize = 0
         Me.TitleLabel.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.TitleLabel.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.TitleLabel.b = System.Windows.Forms.FlatStyle.Flat
+        Me.TitleLabel.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.TitleLabel.Font = New System.Drawing.Font("Webdings", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.TitleLabel.ForeColor = System.Drawing.Color.White
         Me.TitleLabel.Location = New System.Drawing.Point(259, 3)
         Me.TitleLabel.Name = "cmdPrevious"
-        Me.TitleLabel.c = 0
+        Me.TitleLabel.CornerRadius = 0
         Me.TitleLabel.Size = New System.Drawing.Size(45, 40)
         Me.TitleLabel.TabIndex = 23
         Me.TitleLabel.Text = "9"
@@ -1547,17 +1547,17 @@ Partial Friend Class ReplayControl
         'cmdPlayLast
         '
         Me.ShuffleButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ShuffleButton.f = Nothing
+        Me.ShuffleButton.ActiveImage = Nothing
         Me.ShuffleButton.FlatAppearance.BorderSize = 0
         Me.ShuffleButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ShuffleButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ShuffleButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ShuffleButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ShuffleButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ShuffleButton.ForeColor = System.Drawing.Color.White
         Me.ShuffleButton.Image = My.Resources.Resources.zzu
         Me.ShuffleButton.Location = New System.Drawing.Point(100, 3)
         Me.ShuffleButton.Name = "cmdPlayLast"
-        Me.ShuffleButton.c = 0
+        Me.ShuffleButton.CornerRadius = 0
         Me.ShuffleButton.Size = New System.Drawing.Size(45, 40)
         Me.ShuffleButton.TabIndex = 21
         Me.ShuffleButton.UseVisualStyleBackColor = False
@@ -1565,16 +1565,16 @@ Partial Friend Class ReplayControl
         'cmdPlayEventsMenu
         '
         Me.SeekBar.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.SeekBar.f = Nothing
+        Me.SeekBar.ActiveImage = Nothing
         Me.SeekBar.FlatAppearance.BorderSize = 0
         Me.SeekBar.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.SeekBar.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.SeekBar.b = System.Windows.Forms.FlatStyle.Flat
+        Me.SeekBar.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.SeekBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SeekBar.ForeColor = System.Drawing.Color.White
         Me.SeekBar.Location = New System.Drawing.Point(151, 3)
         Me.SeekBar.Name = "cmdPlayEventsMenu"
-        Me.SeekBar.c = 0
+        Me.SeekBar.CornerRadius = 0
         Me.SeekBar.MenuOnClick = False
         Me.SeekBar.Size = New System.Drawing.Size(105, 40)
         Me.SeekBar.TabIndex = 22
@@ -1584,17 +1584,17 @@ Partial Friend Class ReplayControl
         'cmdRPlayPause
         '
         Me.OpenButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.OpenButton.f = Nothing
+        Me.OpenButton.ActiveImage = Nothing
         Me.OpenButton.FlatAppearance.BorderSize = 0
         Me.OpenButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.OpenButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.OpenButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.OpenButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.OpenButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.OpenButton.ForeColor = System.Drawing.Color.White
         Me.OpenButton.Image = My.Resources.Resources.zzn
         Me.OpenButton.Location = New System.Drawing.Point(3, 2)
         Me.OpenButton.Name = "cmdRPlayPause"
-        Me.OpenButton.c = 0
+        Me.OpenButton.CornerRadius = 0
         Me.OpenButton.Size = New System.Drawing.Size(45, 40)
         Me.OpenButton.TabIndex = 8
         Me.OpenButton.UseVisualStyleBackColor = False
@@ -1602,17 +1602,17 @@ Partial Friend Class ReplayControl
         'cmdMusic
         '
         Me.ProgressButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ProgressButton.f = Nothing
+        Me.ProgressButton.ActiveImage = Nothing
         Me.ProgressButton.FlatAppearance.BorderSize = 0
         Me.ProgressButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ProgressButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ProgressButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ProgressButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ProgressButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ProgressButton.ForeColor = System.Drawing.Color.White
         Me.ProgressButton.Image = My.Resources.Resources.zzd
         Me.ProgressButton.Location = New System.Drawing.Point(416, 8)
         Me.ProgressButton.Name = "cmdMusic"
-        Me.ProgressButton.c = 0
+        Me.ProgressButton.CornerRadius = 0
         Me.ProgressButton.Size = New System.Drawing.Size(30, 30)
         Me.ProgressButton.TabIndex = 17
         Me.ProgressButton.UseVisualStyleBackColor = False
@@ -1620,16 +1620,16 @@ Partial Friend Class ReplayControl
         'cmdLoop
         '
         Me.ScrollButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ScrollButton.f = Nothing
+        Me.ScrollButton.ActiveImage = Nothing
         Me.ScrollButton.FlatAppearance.BorderSize = 0
         Me.ScrollButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ScrollButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ScrollButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ScrollButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ScrollButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ScrollButton.ForeColor = System.Drawing.Color.White
         Me.ScrollButton.Location = New System.Drawing.Point(364, 8)
         Me.ScrollButton.Name = "cmdLoop"
-        Me.ScrollButton.c = 0
+        Me.ScrollButton.CornerRadius = 0
         Me.ScrollButton.Size = New System.Drawing.Size(46, 30)
         Me.ScrollButton.TabIndex = 20
         Me.ScrollButton.Text = "Loop"
@@ -1648,17 +1648,17 @@ Partial Friend Class ReplayControl
         'cmdConfig
         '
         Me.ViewButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.ViewButton.f = Nothing
+        Me.ViewButton.ActiveImage = Nothing
         Me.ViewButton.FlatAppearance.BorderSize = 0
         Me.ViewButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.ViewButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.ViewButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.ViewButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.ViewButton.Font = New System.Drawing.Font("Wingdings", 24.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.ViewButton.ForeColor = System.Drawing.Color.White
         Me.ViewButton.Image = My.Resources.Resources.m
         Me.ViewButton.Location = New System.Drawing.Point(6, 9)
         Me.ViewButton.Name = "cmdConfig"
-        Me.ViewButton.c = 0
+        Me.ViewButton.CornerRadius = 0
         Me.ViewButton.Size = New System.Drawing.Size(35, 30)
         Me.ViewButton.TabIndex = 11
         Me.ViewButton.UseVisualStyleBackColor = False
@@ -1666,16 +1666,16 @@ Partial Friend Class ReplayControl
         'cmdRecButton
         '
         Me.SortButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.SortButton.f = Nothing
+        Me.SortButton.ActiveImage = Nothing
         Me.SortButton.FlatAppearance.BorderSize = 0
         Me.SortButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.SortButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.SortButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.SortButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.SortButton.Font = New System.Drawing.Font("Wingdings", 24.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.SortButton.ForeColor = System.Drawing.Color.White
         Me.SortButton.Location = New System.Drawing.Point(47, 4)
         Me.SortButton.Name = "cmdRecButton"
-        Me.SortButton.c = 0
+        Me.SortButton.CornerRadius = 0
         Me.SortButton.Size = New System.Drawing.Size(45, 40)
         Me.SortButton.TabIndex = 10
         Me.SortButton.Text = "l"
@@ -1696,17 +1696,17 @@ Partial Friend Class ReplayControl
         'cmdPositionZoom
         '
         Me.PositionZoomButton.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.PositionZoomButton.f = Nothing
+        Me.PositionZoomButton.ActiveImage = Nothing
         Me.PositionZoomButton.FlatAppearance.BorderSize = 0
         Me.PositionZoomButton.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.PositionZoomButton.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.PositionZoomButton.b = System.Windows.Forms.FlatStyle.Flat
+        Me.PositionZoomButton.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.PositionZoomButton.Font = New System.Drawing.Font("Webdings", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.PositionZoomButton.ForeColor = System.Drawing.Color.White
         Me.PositionZoomButton.Image = My.Resources.Resources.zzza
         Me.PositionZoomButton.Location = New System.Drawing.Point(3, 2)
         Me.PositionZoomButton.Name = "cmdPositionZoom"
-        Me.PositionZoomButton.c = 0
+        Me.PositionZoomButton.CornerRadius = 0
         Me.PositionZoomButton.Size = New System.Drawing.Size(26, 26)
         Me.PositionZoomButton.TabIndex = 26
         Me.PositionZoomButton.UseVisualStyleBackColor = False
@@ -1715,16 +1715,16 @@ Partial Friend Class ReplayControl
         '
         Me.HintLabel2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.HintLabel2.BackColor = System.Drawing.Color.FromArgb(CType(CType(26, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(117, Byte), Integer))
-        Me.HintLabel2.f = Nothing
+        Me.HintLabel2.ActiveImage = Nothing
         Me.HintLabel2.FlatAppearance.BorderSize = 0
         Me.HintLabel2.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
         Me.HintLabel2.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(39, Byte), Integer), CType(CType(90, Byte), Integer), CType(CType(176, Byte), Integer))
-        Me.HintLabel2.b = System.Windows.Forms.FlatStyle.Flat
+        Me.HintLabel2.ButtonFlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.HintLabel2.Font = New System.Drawing.Font("Webdings", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
         Me.HintLabel2.ForeColor = System.Drawing.Color.White
         Me.HintLabel2.Location = New System.Drawing.Point(1123, 2)
         Me.HintLabel2.Name = "cmdJumpNow"
-        Me.HintLabel2.c = 0
+        Me.HintLabel2.CornerRadius = 0
         Me.HintLabel2.Size = New System.Drawing.Size(34, 26)
         Me.HintLabel2.TabIndex = 25
         Me.HintLabel2.Text = ":"

@@ -41,36 +41,9 @@ Public Class StyledButton
     End Property
 
     ''' <summary>
-    ''' The replay designers' names of the same three: f the image, b the flat style, c the corner
-    ''' radius; ButtonStyle, and StateCount and ButtonPadding (the radius), under further names.
+    ''' The replay designers' names of the flat style and the corner radius: ButtonStyle, and
+    ''' StateCount and ButtonPadding (the radius).
     ''' </summary>
-    Public Property f As Image
-        Get
-            Return ActiveImage
-        End Get
-        Set(value As Image)
-            ActiveImage = value
-        End Set
-    End Property
-
-    Public Property b As FlatStyle
-        Get
-            Return ButtonFlatStyle
-        End Get
-        Set(value As FlatStyle)
-            ButtonFlatStyle = value
-        End Set
-    End Property
-
-    Public Property c As Integer
-        Get
-            Return CornerRadius
-        End Get
-        Set(value As Integer)
-            CornerRadius = value
-        End Set
-    End Property
-
     Public Property ButtonStyle As FlatStyle
         Get
             Return ButtonFlatStyle
