@@ -32,10 +32,6 @@ Public NotInheritable Class ListViewStyler
         Return CInt(value * _scaleY)
     End Function
 
-    Public Shared Function px(ByVal value As Integer) As Integer
-        Return Scale(value)
-    End Function
-
     Public Shared Function DPIRestore(ByVal value As Integer) As Integer
         Return Scale(value)
     End Function
@@ -53,14 +49,6 @@ Public NotInheritable Class ListViewStyler
         lv.HideSelection = False
         lv.BackColor = Color.White
         lv.ForeColor = Color.Black
-    End Sub
-
-    Public Shared Sub h(ByVal lv As ListView)
-        ApplyStyle(lv)
-    End Sub
-
-    Public Shared Sub i(ByVal lv As ListView)
-        ApplyStyle(lv)
     End Sub
 
 End Class

@@ -254,8 +254,8 @@ Partial Public Class frmInputSettings
         InitializeComponent()
         ' These calls take InputList and MultiViewList as they stand after InitializeComponent, so
         ' they must stay after that call. Moving them earlier would pass Nothing.
-        ListViewStyler.h(InputList)
-        ListViewStyler.i(MultiViewList)
+        ListViewStyler.ApplyStyle(InputList)
+        ListViewStyler.ApplyStyle(MultiViewList)
     End Sub
 
     'Form overrides dispose to clean up the component list.

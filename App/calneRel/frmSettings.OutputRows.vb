@@ -53,7 +53,7 @@ Partial Public Class frmSettings
         ' Each new row starts 5 scaled pixels below the previous label. For example, if px(5)
         ' gives 5, SizeLabel.Bottom is 100 and labels are 20 high, rows 3 and 4 start at 105 and
         ' 130.
-        Dim iTop As Integer = SizeLabel.Bottom + ListViewStyler.px(5)
+        Dim iTop As Integer = SizeLabel.Bottom + ListViewStyler.Scale(5)
 
         ' Rows 0 to 2 reuse the controls placed on the form. Rows 3 to 8 copy their font, size and
         ' column positions from row 2, so all rows line up.
@@ -87,7 +87,7 @@ Partial Public Class frmSettings
             _rightCombos(i) = cbLabel
 
 
-            iTop = lblLabel.Bottom + ListViewStyler.px(5)
+            iTop = lblLabel.Bottom + ListViewStyler.Scale(5)
         Next
 
     End Sub
