@@ -1,4 +1,4 @@
-' AudioFormat's block size: the size of a 10 ms block, and the names the mixer reads.
+' AudioFormat's block size: the size of a 10 ms block.
 Partial Friend Class AudioFormat
 
     ''' <summary>
@@ -7,21 +7,6 @@ Partial Friend Class AudioFormat
     Public ReadOnly Property BlockSize As Integer
         Get
             Return SampleRate \ 100 * BlockAlign
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Bits per sample and sample type under the mixer's names.
-    ''' </summary>
-    Public ReadOnly Property b As Integer
-        Get
-            Return BitsPerSample
-        End Get
-    End Property
-
-    Public ReadOnly Property d As calneRel.AudioStreamSampleType
-        Get
-            Return SampleType
         End Get
     End Property
 

@@ -94,15 +94,15 @@ Friend Class AudioMixer
 
         ' Only Float with b = 32, or a non-float type with b = 16, is accepted. Any other format
         ' throws.
-        If format.d = calneRel.AudioStreamSampleType.Float Then
-            If format.b = 32 Then
+        If format.SampleType = calneRel.AudioStreamSampleType.Float Then
+            If format.BitsPerSample = 32 Then
                 GoTo ValidFormat
             End If
-        ElseIf format.b = 16 Then
+        ElseIf format.BitsPerSample = 16 Then
             GoTo ValidFormat
         End If
 
-        Throw New calneRel.Replay.ReplayException("Invalid audio format for Mixer: " & format.d.ToString & " " & format.b)
+        Throw New calneRel.Replay.ReplayException("Invalid audio format for Mixer: " & format.SampleType.ToString & " " & format.BitsPerSample)
 ValidFormat:
         _format = format
 
@@ -218,7 +218,7 @@ ValidFormat:
 
         ' Any format other than b = 16 is handled as 32-bit float, which the constructor
         ' guarantees.
-        If _format.b = 16 Then
+        If _format.BitsPerSample = 16 Then
 
             Dim count As Integer = CInt(sourceLength / 2)
             Dim targetSamples As Short() = New Short(count - 1) {}
@@ -261,7 +261,7 @@ ValidFormat:
 
     Private Sub ApplyGain(data As Byte(), length As Integer, gain As Single)
 
-        If _format.b = 16 Then
+        If _format.BitsPerSample = 16 Then
 
             Dim count As Integer = CInt(length / 2)
             Dim samples As Short() = New Short(count - 1) {}
