@@ -7,17 +7,17 @@ Partial Friend MustInherit Class CallPanelBase
     ''' <summary>
     ''' The input's picture aspect ratio; a render-target copy takes it from its source.
     ''' </summary>
-    Public zh As calneRel.InputAspectRatioType
+    Public PictureAspectRatio As calneRel.InputAspectRatioType
 
     ''' <summary>
     ''' The interlaced field order of the input's picture; a render-target copy takes its source's.
     ''' </summary>
-    Public zg As calneRel.FieldOrder
+    Public PictureFieldOrder As calneRel.FieldOrder
 
     ''' <summary>
     ''' True while the input's picture is chroma keyed.
     ''' </summary>
-    Public j As Boolean
+    Public IsChromaKeyed As Boolean
 
     Private m_VideoShader As VideoShader2
     Private m_OwnTarget As Boolean

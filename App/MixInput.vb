@@ -429,10 +429,10 @@ Friend Class MixInput
             If v IsNot Nothing AndAlso t IsNot Nothing Then
                 AppState.Host.DrawInput(calneRel.OutputType.RenderTarget, Nothing, v.Target, topGraphicsInfo, Nothing, renderViewport)
                 AppState.Host.DrawInput(calneRel.OutputType.RenderTarget, Nothing, t.Target, bottomGraphicsInfo, Nothing, renderViewport)
-                ' The copies take the source's zg, so code reading them sees the same value as the
+                ' The copies take the source's PictureFieldOrder, so code reading them sees the same value as the
                 ' source.
-                v.zg = topGraphicsInfo.zg
-                t.zg = bottomGraphicsInfo.zg
+                v.PictureFieldOrder = topGraphicsInfo.PictureFieldOrder
+                t.PictureFieldOrder = bottomGraphicsInfo.PictureFieldOrder
                 ' Merge draws straight from the sources. Every other effect draws from the two
                 ' render-target copies filled just above.
                 If Me.m_transitionEffect <> calneRel.TransitionEffect.Merge Then
@@ -443,12 +443,12 @@ Friend Class MixInput
                 Dim tex As calneRel.calneRelTexture = topGraphicsInfo.Texture
                 Dim mat As SlimDX.Matrix = topGraphicsInfo.PrimaryMatrix
                 Dim shader As VideoShader2 = topGraphicsInfo.VideoShader
-                Dim hasChromaKey As Boolean = topGraphicsInfo.j
+                Dim hasChromaKey As Boolean = topGraphicsInfo.IsChromaKeyed
                 Dim tex2 As calneRel.calneRelTexture = bottomGraphicsInfo.Texture
                 Dim mat2 As SlimDX.Matrix = bottomGraphicsInfo.PrimaryMatrix
                 Dim shader2 As VideoShader2 = bottomGraphicsInfo.VideoShader
-                Dim hasChromaKey2 As Boolean = bottomGraphicsInfo.j
-                Dim _AspectRatio As calneRel.InputAspectRatioType = Me.zh
+                Dim hasChromaKey2 As Boolean = bottomGraphicsInfo.IsChromaKeyed
+                Dim _AspectRatio As calneRel.InputAspectRatioType = Me.PictureAspectRatio
 
                 If tex IsNot Nothing AndAlso shader IsNot Nothing AndAlso tex2 IsNot Nothing AndAlso shader2 IsNot Nothing Then
                     Try
@@ -471,7 +471,7 @@ Friend Class MixInput
                                         ' Attach and Detach bracket the draw so the shader is left
                                         ' as it was found.
                                         transitionFx.Attach(shader2)
-                                        AppState.Host.DrawTexture(tex2, AppState.Host.DrawLevelsFor(bottomGraphicsInfo.zh, _AspectRatio)(leftTexture), shader2, transitionFx.GetTransform(), hasChromaKey2)
+                                        AppState.Host.DrawTexture(tex2, AppState.Host.DrawLevelsFor(bottomGraphicsInfo.PictureAspectRatio, _AspectRatio)(leftTexture), shader2, transitionFx.GetTransform(), hasChromaKey2)
                                         transitionFx.Detach(shader2)
                                     End If
 
@@ -484,7 +484,7 @@ Friend Class MixInput
                                         ' Bind and Unbind bracket the draw in the same way for the
                                         ' preview's shader.
                                         transitionFx.Bind(shader)
-                                        AppState.Host.DrawTexture(tex, AppState.Host.DrawLevelsFor(topGraphicsInfo.zh, _AspectRatio)(rightTexture), shader, transitionFx.GetProjection(), hasChromaKey)
+                                        AppState.Host.DrawTexture(tex, AppState.Host.DrawLevelsFor(topGraphicsInfo.PictureAspectRatio, _AspectRatio)(rightTexture), shader, transitionFx.GetProjection(), hasChromaKey)
                                         transitionFx.Unbind(shader)
                                     End If
 
@@ -492,7 +492,7 @@ Friend Class MixInput
                                 End If
                             End If
                         Else
-                            AppState.Host.DrawTexture(tex2, AppState.Host.DrawLevelsFor(bottomGraphicsInfo.zh, _AspectRatio)(255), shader2, mat2, hasChromaKey2)
+                            AppState.Host.DrawTexture(tex2, AppState.Host.DrawLevelsFor(bottomGraphicsInfo.PictureAspectRatio, _AspectRatio)(255), shader2, mat2, hasChromaKey2)
                             InputFilter.GetDrawMatrix(bottomGraphicsInfo, updatedMatrix, _AspectRatio, Nothing, 255, False)
                         End If
 

@@ -39,7 +39,7 @@ Partial Friend Class RenderHost
             m_Device.ColorFill(target.PrimarySurface, New SlimDX.Color4(Color.Black))
             Dim saved As Viewport = m_Device.Viewport
             m_Device.Viewport = viewport
-            If input.Texture IsNot Nothing Then Me.DrawTexture(input.Texture, m_Levels(255), input.VideoShader, input.PrimaryMatrix, input.j)
+            If input.Texture IsNot Nothing Then Me.DrawTexture(input.Texture, m_Levels(255), input.VideoShader, input.PrimaryMatrix, input.IsChromaKeyed)
             m_Device.Viewport = saved
         Finally
             Me.CloseTarget()

@@ -137,8 +137,8 @@ Friend Class [if]
     ''' </summary>
     Public Sub c(ByVal aspect As calneRel.InputAspectRatioType)
         If m_Source Is Nothing OrElse m_Target Is Nothing Then Return
-        Dim levels As Single() = AppState.Host.DrawLevelsFor(m_Source.zh, aspect)
-        AppState.Host.DrawTexture(m_Source.Texture, levels(255 - CInt(m_Opacity)), m_Source.VideoShader, m_SourceTransform, m_Source.j)
-        AppState.Host.DrawTexture(m_Target.Texture, levels(CInt(m_Opacity)), m_Target.VideoShader, m_TargetTransform, m_Target.j)
+        Dim levels As Single() = AppState.Host.DrawLevelsFor(m_Source.PictureAspectRatio, aspect)
+        AppState.Host.DrawTexture(m_Source.Texture, levels(255 - CInt(m_Opacity)), m_Source.VideoShader, m_SourceTransform, m_Source.IsChromaKeyed)
+        AppState.Host.DrawTexture(m_Target.Texture, levels(CInt(m_Opacity)), m_Target.VideoShader, m_TargetTransform, m_Target.IsChromaKeyed)
     End Sub
 End Class
