@@ -2,7 +2,7 @@ Imports SlimDX.Direct3D9
 
 ''' <summary>
 ''' A picture shown on a window (the replay multiview): GetSurface gives the back buffer of the
-''' window's size (a), ReturnSurface gives it back, Present shows it on the window; Resize follows
+''' window's size (Size), ReturnSurface gives it back, Present shows it on the window; Resize follows
 ''' the window's size. Over the memory renderer the window shows the buffer as its background.
 ''' </summary>
 Friend Class RenderTarget
@@ -20,7 +20,7 @@ Friend Class RenderTarget
         m_Surface = Surface.CreateRenderTarget(device, size.Width, size.Height, Format.X8R8G8B8, MultisampleType.None, 0, False)
     End Sub
 
-    Public ReadOnly Property a As Size
+    Public ReadOnly Property Size As Size
         Get
             Return m_Size
         End Get

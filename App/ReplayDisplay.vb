@@ -55,7 +55,7 @@ Class ReplayDisplay
         Get
             ' Reads _target once, so the check and the call use the same object.
             Dim target As RenderTarget = _target
-            If target IsNot Nothing Then Return target.a
+            If target IsNot Nothing Then Return target.Size
             ' After disposal this falls back to the requested size.
             Return _size
         End Get
