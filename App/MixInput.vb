@@ -458,9 +458,9 @@ Friend Class MixInput
                         ' Otherwise only the output is drawn, at full strength 255.
                         If Me.m_fade And transitionFx IsNot Nothing Then
                             transitionFx.Draw(Me.m_topImageOpacity, bottomGraphicsInfo, mat2, topGraphicsInfo, mat)
-                            If TypeOf transitionFx Is [if] Then
-                                Dim transitionFxMerge As [if] = CType(transitionFx, [if])
-                                transitionFxMerge.c(_AspectRatio)
+                            If TypeOf transitionFx Is MergeTransition Then
+                                Dim transitionFxMerge As MergeTransition = CType(transitionFx, MergeTransition)
+                                transitionFxMerge.DrawMerge(_AspectRatio)
                             Else
                                 If transitionFx.IsEnabled() Then
 

@@ -17,7 +17,7 @@ Friend Class TransitionStore
     ''' </summary>
     Public Function CreateEffect(ByVal effect As calneRel.TransitionEffect) As IDrawable
         If effect = calneRel.TransitionEffect.Cut Then Return Nothing
-        If effect = calneRel.TransitionEffect.Merge Then Return New [if]
+        If effect = calneRel.TransitionEffect.Merge Then Return New MergeTransition
         Return New TransitionDrawable(effect)
     End Function
 

@@ -107,10 +107,10 @@ Friend Class TransitionDrawable
 End Class
 
 ''' <summary>
-''' The merge transition: it draws the two pictures itself (c), the outgoing one fading out as
+''' The merge transition: it draws the two pictures itself (DrawMerge), the outgoing one fading out as
 ''' the incoming one fades in, each placed by its own matrix.
 ''' </summary>
-Friend Class [if]
+Friend Class MergeTransition
     Inherits TransitionDrawable
 
     Private m_Source As CallPanelBase
@@ -135,7 +135,7 @@ Friend Class [if]
     ''' <summary>
     ''' Draws the merge into the open target for an output of the given aspect ratio.
     ''' </summary>
-    Public Sub c(ByVal aspect As calneRel.InputAspectRatioType)
+    Public Sub DrawMerge(ByVal aspect As calneRel.InputAspectRatioType)
         If m_Source Is Nothing OrElse m_Target Is Nothing Then Return
         Dim levels As Single() = AppState.Host.DrawLevelsFor(m_Source.PictureAspectRatio, aspect)
         AppState.Host.DrawTexture(m_Source.Texture, levels(255 - CInt(m_Opacity)), m_Source.VideoShader, m_SourceTransform, m_Source.IsChromaKeyed)
