@@ -131,12 +131,12 @@ Friend Class WPFFontConverter
                 Dim fm As System.Drawing.FontFamily = Nothing
                 For Each fd In fa
                     Dim name As String = fd.Name
-                    ' fm ends as the matching family or the last prefix match seen. For
-                    ' example, "Segoe UI" with weight SemiBold matches "Segoe UI Semibold",
+                    ' fm ends as the base family if installed, else the first face of it seen.
+                    ' For example, "Segoe UI" with weight SemiBold matches "Segoe UI Semibold",
                     ' whose suffix "ui semibold" contains "semibold".
-                    If name.StartsWith(src.Source) Then
+                    If name.StartsWith(src.Source) AndAlso IsFaceSuffix(name.Substring(src.Source.Length)) Then
                         ' this is the basic font family face, no weight or style
-                        fm = fd
+                        If fm Is Nothing OrElse name = src.Source Then fm = fd
 
                         Dim wt = FindNearestFontWeight(fd)
                         Dim st = FindNearestFontStyle(fd)
@@ -183,6 +183,20 @@ Friend Class WPFFontConverter
         End If
 
         Return System.Windows.FontWeights.Regular
+    End Function
+
+    Private Shared Function IsFaceSuffix(ByVal suffix As String) As Boolean
+        If suffix.Length > 0 AndAlso Not suffix.StartsWith(" ") Then Return False
+        For Each word In suffix.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim known As Boolean = String.Equals(word, "italic", StringComparison.OrdinalIgnoreCase)
+            For Each key In m_WeightMappings.Keys
+                For Each part In key.Split(" "c)
+                    If String.Equals(part, word, StringComparison.OrdinalIgnoreCase) Then known = True
+                Next
+            Next
+            If Not known Then Return False
+        Next
+        Return True
     End Function
 
     Private Shared Function GetProperties(ByVal src As System.Drawing.FontFamily) As String
