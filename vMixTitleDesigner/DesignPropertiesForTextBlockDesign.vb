@@ -104,6 +104,7 @@ Class DesignPropertiesForTextBlockDesign
                 Dim dropShadow As System.Windows.Media.Effects.DropShadowEffect = _GetDropShadow(True)
                 dropShadow.Direction = value
             End If
+            m_Canvas.RefreshGrid()
         End Set
     End Property
 
