@@ -50,6 +50,7 @@ Class DesignText
         ' element leaves the editor state unchanged.
         If TypeOf f.Tag Is TextBlock Or TypeOf f.Tag Is valdaTix.TextBlockDesign Then
             Dim t As TextBox = Me.m_TextBox
+            Me.m_Control = Nothing
             If TypeOf f.Tag Is TextBlock Then
                 Dim textBlock As TextBlock = CType(f.Tag, TextBlock)
                 t.FontFamily = textBlock.FontFamily
