@@ -11,8 +11,8 @@ Public Class FontSizeEditor
 
     ''' <summary>
     ''' The current size is preselected by matching its text against the list. A value of 12 gives
-    ''' "12" and selects 12, while 12.5 matches nothing. The selected item is returned, or Nothing
-    ''' when none was picked.
+    ''' "12" and selects 12, while 12.5 matches nothing. The selected item is returned, or the
+    ''' original value when none was picked.
     ''' </summary>
     Public Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, _
    ByVal provider As System.IServiceProvider, _
@@ -34,6 +34,7 @@ Public Class FontSizeEditor
                     edSvc.DropDownControl(fontFamilyDropdown)
 
                     ' Return the value 
+                    If fontFamilyDropdown.SelectedItem Is Nothing Then Return value
                     Return fontFamilyDropdown.SelectedItem
                 End Using
             End If
