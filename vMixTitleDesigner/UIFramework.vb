@@ -15,12 +15,12 @@ Friend Class UIFramework
     End Function
 
     ''' <summary>
-    ''' A negative amount that takes any channel below 0 makes Color.FromArgb throw.
+    ''' Each channel is kept within 0 to 255 after the amount is added.
     ''' </summary>
     Public Shared Function Add(ByVal c As Color, ByVal amount As Integer) As Color
-        Dim r As Integer = c.R + amount
-        Dim g As Integer = c.G + amount
-        Dim b As Integer = c.B + amount
+        Dim r As Integer = Math.Max(0, c.R + amount)
+        Dim g As Integer = Math.Max(0, c.G + amount)
+        Dim b As Integer = Math.Max(0, c.B + amount)
         If r > 255 Then r = 255
         If g > 255 Then g = 255
         If b > 255 Then b = 255
