@@ -22,6 +22,7 @@ Public Class frmDesigner
                 m_DesignCanvas = New DesignCanvas(xHost, pGrid, dlgOpen.FileName)
                 _UpdateBackgroundImage()
                 _UpdateTitle()
+                _Resize()
                 m_DesignCanvas.FillObjects(cboObject)
             End If
 
