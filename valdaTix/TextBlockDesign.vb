@@ -86,7 +86,7 @@ Public Class TextBlockDesign
     End Sub
 
     Public Sub CreateText()
-        Dim txt = Text
+        Dim txt = If(Text, "")
         ' Only placeholders with a format spec start the refresh timer; any other text stops it,
         ' so static titles cost nothing per second.
         If txt.Contains("{0:") Then
@@ -240,6 +240,15 @@ Public Class TextBlockDesign
             SetValue(TextProperty, value)
         End Set
     End Property
+
+    Private Sub TextBlockDesign_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        _timer.IsEnabled = False
+    End Sub
+
+    Private Sub TextBlockDesign_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        CreateText()
+        InvalidateVisual()
+    End Sub
 
     ''' <summary>
     ''' CreateText only replaces private fields and no property changes, so the repaint has to be
