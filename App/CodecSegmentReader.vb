@@ -368,7 +368,7 @@ Partial Class CodecSegmentReader
             _frame.Pointer = IntPtr.Zero
         End If
 
-        If _previewFrame IsNot Nothing AndAlso _previewFrame.Width <> IntPtr.Zero Then
+        If _previewFrame IsNot Nothing AndAlso _previewFrame.Pointer <> IntPtr.Zero Then
             Marshal.FreeHGlobal(_previewFrame.Pointer)
             _previewFrame.Pointer = IntPtr.Zero
         End If
