@@ -24,7 +24,7 @@ Friend Interface IMediaTransform
     <PreserveSig()>
     Function SetProperty(<[In](), MarshalAs(UnmanagedType.LPStruct)> ByVal key As Guid, <[In]()> ByVal value As PropVariant) As Integer
     <PreserveSig()>
-    Function ProcessOutput(ByVal flags As Integer, ByVal streamIndex As Integer, ByRef status As Integer, ByRef outputFlags As Integer, ByRef timestamp As Long, ByRef sample As IMFSample) As Integer
+    Function ProcessOutput(ByVal streamIndex As Integer, ByVal flags As Integer, ByRef status As Integer, ByRef outputFlags As Integer, ByRef timestamp As Long, ByRef sample As IMFSample) As Integer
     ''' <summary>
     ''' Flush takes a stream index, so streams can be flushed one at a time.
     ''' </summary>
