@@ -85,8 +85,10 @@ Class NdiRecorder
                 If Not proc.WaitForExit(5000) Then
                     Logger.WriteLine("NDIRecord.ForceKill", Me.sourceName)
                     proc.Kill()
-                    proc.Close()
                 End If
+            End If
+            If proc IsNot Nothing Then
+                proc.Close()
             End If
         Catch ex As Exception
             Logger.WriteLine("NDIRecord.CloseProcess", ex.ToString)
@@ -107,6 +109,9 @@ Class NdiRecorder
     Public Overrides Sub StartRecording()
         ' Does nothing while a helper is already running.
         If Me.m_Process Is Nothing Then
+            Me.firstTimecode = NoTimecode
+            Me.elapsedTimecode = 0
+            Me.lastError = Nothing
             Me.fileName = RecordingPaths.s(Me.sourceName, Now, FileExtension, 0, 0, calneRel.ExtendedInputType.Recording, 0)
             Dim arch As String = "x86"
             ' Picks the helper build that matches this process's bitness.
