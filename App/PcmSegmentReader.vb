@@ -15,7 +15,7 @@ Class PcmSegmentReader
     Private _buffer(10 * 1024 * 1024) As Byte
     Private _decoder As Decoder
     Private _sampleBuffer As SampleBuffer
-    Private _lastPosition As Int64 = 0
+    Private _lastPosition As Int64 = -1
     Private _decodedPosition As Int64 = 0
     Private _bitsPerPixel As Int32
 
@@ -170,12 +170,12 @@ Class PcmSegmentReader
                     Dim cat As Int64 = sc.Timestamp
                     While sc.Timestamp = cat
                         rw -= 1
-                        ' Reaching index 0 stops the walk there, even if index 0 is part of the
+                        ' Stepping past index 0 stops the walk, so index 0 then starts the
                         ' group.
-                        If rw = 0 Then Exit While
+                        If rw < 0 Then Exit While
                         sc = entries(rw)
                     End While
-                    If rw > 0 Then rw += 1
+                    rw += 1
                 End If
             End If
 
