@@ -29,7 +29,18 @@ Friend Class ProgressLabel
     End Property
 
     Private Sub UpdateBrush()
+        If _fillBrush IsNot Nothing Then
+            _fillBrush.Dispose()
+        End If
         _fillBrush = New SolidBrush(ColorScaler.RelativeAdd(BackColor, 1.5))
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso _fillBrush IsNot Nothing Then
+            _fillBrush.Dispose()
+            _fillBrush = Nothing
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     Public Overrides Property BackColor() As Color
