@@ -39,6 +39,8 @@ Friend Class SrtInput
     Private _keyLength As Integer
     Private _streamId As String
     Private _lastError As VCExceptionEventArgs
+    Private ReadOnly _receiverLock As New Object()
+    Private _disposed As Boolean
 
 #End Region
 
@@ -182,17 +184,27 @@ Friend Class SrtInput
         If hardwareEncoder Then device = AppState.Channel.GetDevice()
         ' The stream ID is passed only for caller connections.
         If connectionType <> SRTConnectionType.Caller Then streamIdText = ""
-        Receiver = SRT.CreateInstance(connectionType, localEP, remoteEP, latencyMS, passPhraseText, keyLengthBytes, streamIdText, True, bandwidthBps, device)
-        Receiver.SetDataEnabled(True)
+        Dim created As SRTSendReceive = SRT.CreateInstance(connectionType, localEP, remoteEP, latencyMS, passPhraseText, keyLengthBytes, streamIdText, True, bandwidthBps, device)
+        SyncLock _receiverLock
+            If _disposed Then
+                created.Dispose()
+                Return
+            End If
+            Receiver = created
+            Receiver.SetDataEnabled(True)
+        End SyncLock
     End Sub
 
     Protected Overrides Sub DisposeEnd()
         ' Receiver is disposed before base cleanup and set to Nothing, so later handlers see it as
         ' gone.
-        If Receiver IsNot Nothing Then
-            Receiver.Dispose()
-            Receiver = Nothing
-        End If
+        SyncLock _receiverLock
+            _disposed = True
+            If Receiver IsNot Nothing Then
+                Receiver.Dispose()
+                Receiver = Nothing
+            End If
+        End SyncLock
         MyBase.DisposeEnd()
     End Sub
 
@@ -271,7 +283,7 @@ Friend Class SrtInput
                 End If
 
                 Alloc = _textureBuffer
-                MyBase._TextureHasChanged(_textureBuffer.Texture.GPUTexture, mediaFormat.SlimDXFormat)
+                Me._TextureHasChanged(_textureBuffer.Texture.GPUTexture, mediaFormat.SlimDXFormat)
 
                 ' The old buffer and texture are released only after the new ones are installed
                 ' and announced, so the renderer never points at freed objects.
