@@ -121,6 +121,7 @@ Friend MustInherit Class SegmentReader
     ''' </summary>
     Protected Overridable Sub CloseSegmentInternal()
 
+        If Not _activeSegment Is Nothing Then _owner.TempFiles.Release(_activeSegment)
         _activeSegment = Nothing
 
         _activeFileName = ""
