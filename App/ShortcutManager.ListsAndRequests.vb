@@ -50,21 +50,21 @@ Partial Friend Class ShortcutManager
         If ptz Then
             ptzInput = New ShortcutInput(-7)
             cbo.Items.Insert(1, ptzInput)
-            If def = -7 Then cbo.SelectedIndex = 1
+            If def = -7 AndAlso cbo.SelectedIndex = -1 Then cbo.SelectedIndex = 1
             ptzInput = New ShortcutInput(-6)
             cbo.Items.Insert(1, ptzInput)
-            If def = -6 Then cbo.SelectedIndex = 1
+            If def = -6 AndAlso cbo.SelectedIndex = -1 Then cbo.SelectedIndex = 1
             ptzInput = New ShortcutInput(-5)
             cbo.Items.Insert(1, ptzInput)
-            If def = -5 Then cbo.SelectedIndex = 1
+            If def = -5 AndAlso cbo.SelectedIndex = -1 Then cbo.SelectedIndex = 1
             ptzInput = New ShortcutInput(-4)
             cbo.Items.Insert(1, ptzInput)
-            If def = -4 Then cbo.SelectedIndex = 1
+            If def = -4 AndAlso cbo.SelectedIndex = -1 Then cbo.SelectedIndex = 1
         End If
         If exp Then
             Dim tmp As Object = New ShortcutInput(-3)
             cbo.Items.Insert(1, tmp)
-            If def = -3 Then cbo.SelectedIndex = 1
+            If def = -3 AndAlso cbo.SelectedIndex = -1 Then cbo.SelectedIndex = 1
         End If
 
     End Sub
