@@ -453,7 +453,14 @@ Partial Friend Class ShortcutManager
 
     Public Sub LayoutButtons(ByVal mixerButtonsContainer As FlowLayoutPanel)
 
+        Dim oldButtons As List(Of ActionButton) = mixerButtonsContainer.Controls.OfType(Of ActionButton)().Where(Function(b) TypeOf b.Tag Is Shortcut).ToList()
         mixerButtonsContainer.Controls.Clear()
+        For Each oldButton As ActionButton In oldButtons
+            RemoveHandler oldButton.MouseClick, AddressOf Me.OnButtonClick
+            Dim oldFont As IDisposable = oldButton.Font
+            oldButton.Dispose()
+            If oldFont IsNot Nothing Then oldFont.Dispose()
+        Next
         _buttonPanel = mixerButtonsContainer
 
         Dim usedKeys As List(Of vMixKeys) = New List(Of vMixKeys)
