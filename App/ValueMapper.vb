@@ -68,6 +68,7 @@ Class ValueMapper
         target.TableName = Me.TableName
         target.ColumnName = Me.ColumnName
         target.FormatString = Me.FormatString
+        target.RowIndex = Me.RowIndex
         target.Refresh()
     End Sub
 
