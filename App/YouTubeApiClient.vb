@@ -85,7 +85,15 @@ Friend Class YouTubeApiClient
     ''' </summary>
     Private Shared Function JsonEscape(value As String) As String
         If value Is Nothing Then Return ""
-        Return value.Replace("\", "\\").Replace("""", "\""")
+        Dim sb As New StringBuilder
+        For Each c As Char In value.Replace("\", "\\").Replace("""", "\""")
+            If AscW(c) < 32 Then
+                sb.Append("\u" & AscW(c).ToString("x4"))
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
     End Function
     Private Function CreateBroadcast(title As String, startTime As Date, privacyStatus As YTPrivacyStatus) As XmlDocument
         Dim url As String = "https://www.googleapis.com/youtube/v3/liveBroadcasts?part=snippet%2CcontentDetails%2Cstatus"
@@ -94,7 +102,7 @@ Friend Class YouTubeApiClient
         ' The "s" pattern writes yyyy-MM-ddTHH:mm:ss with no zone offset, so the value must be in
         ' UTC before it is formatted.
         t = startTime.ToUniversalTime()
-        Dim ts As String = t.ToString("s", System.Globalization.CultureInfo.InvariantCulture)
+        Dim ts As String = t.ToString("s", System.Globalization.CultureInfo.InvariantCulture) + "Z"
         sb.AppendLine("{")
         sb.AppendLine("""snippet"": {")
         sb.AppendLine(" ""title"": """ + JsonEscape(title) + """,")
