@@ -105,8 +105,8 @@ Public Class AudioLatency
                     sample.SetActualDataLength(presize)
                     m_resampled += 1
                 Else
-                    ' Other sample sizes drop the whole window instead of fading it.
-                    sample.SetActualDataLength(cond * m_format.nBlockAlign)
+                    ' Other sample sizes drop the second half of the window instead of fading it.
+                    sample.SetActualDataLength((cond + samples \ 2) * m_format.nBlockAlign)
                     m_dropped += 1
                 End If
 
