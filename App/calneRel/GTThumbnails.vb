@@ -33,7 +33,9 @@ Namespace calneRel
                         Dim data() As Byte = GraphicsEngine.GraphicsDocumentZip.GetThumbnail(szFilename)
                         If data IsNot Nothing Then
                             Using ms As MemoryStream = New MemoryStream(data)
-                                bmp = CType(Image.FromStream(ms), Bitmap)
+                                Using img As Image = Image.FromStream(ms)
+                                    bmp = New Bitmap(img)
+                                End Using
                             End Using
                         End If
                     Catch
