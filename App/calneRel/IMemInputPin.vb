@@ -71,7 +71,7 @@ Namespace calneRel
         ''' If the method is successful, nSamplesProcessed will equal nSamples.
         ''' </param>
         <PreserveSig()>
-        Function ReceiveMultiple(ByRef pSamples As IMediaSample(), nSamples As Integer, ByRef nSamplesProcessed As Integer) As Integer
+        Function ReceiveMultiple(<[In](), MarshalAs(UnmanagedType.LPArray, SizeParamIndex:=1)> pSamples As IMediaSample(), nSamples As Integer, ByRef nSamplesProcessed As Integer) As Integer
 
         ''' <summary>
         ''' Query a receiving pin whether its Receive method can block.
