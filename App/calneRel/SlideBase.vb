@@ -57,7 +57,7 @@ Public MustInherit Class SlideBase
         Try
             Dim preview As Boolean = False
 
-            Using fs As New FileStream(src, FileMode.Open)
+            Using fs As New FileStream(src, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 Using img As Image = Image.FromStream(fs, True, False)
                     For Each i As Integer In img.PropertyIdList
                         ' A matching property's bytes become the preview directly, kept at their
@@ -67,7 +67,9 @@ Public MustInherit Class SlideBase
                             If Not pi Is Nothing Then
                                 If Not pi.Value Is Nothing Then
                                     Using ms As New MemoryStream(pi.Value)
-                                        _preview = Image.FromStream(ms)
+                                        Using embedded As Image = Image.FromStream(ms)
+                                            _preview = New Bitmap(embedded)
+                                        End Using
                                         preview = True
                                     End Using
                                 End If
