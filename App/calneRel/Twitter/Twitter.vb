@@ -182,10 +182,11 @@ Public Class TwitterAPI
                 If found Then
                     sb.Append(ch)
                 Else
-                    ' HttpUtility gives lowercase hex, and ToUpper turns it into the uppercase
-                    ' form used in signatures. For example "+" gives "%2b", which becomes "%2B",
-                    ' and "é" gives "%c3%a9", which becomes "%C3%A9".
-                    sb.Append(HttpUtility.UrlEncode(ch).ToUpper)
+                    ' Each UTF-8 byte is written as uppercase hex, the form used in signatures.
+                    ' For example "+" gives "%2B", and "é" gives "%C3%A9".
+                    For Each b As Byte In Encoding.UTF8.GetBytes(ch.ToString())
+                        sb.Append("%" & b.ToString("X2"))
+                    Next
                 End If
             End If
 
@@ -336,7 +337,11 @@ Public Class TwitterAPI
 
         Catch wex As System.Net.WebException
             Dim response As HttpWebResponse = DirectCast(wex.Response, HttpWebResponse)
-            If response Is Nothing Then Throw New TwitterException(wex.Message)
+            If response Is Nothing Then
+                OnErrorLog("Request: " & url)
+                OnErrorLog("Error: " & wex.Message)
+                Throw New TwitterException(wex.Message)
+            End If
             Using sr As New StreamReader(response.GetResponseStream())
                 Dim cleanResponse As String = sr.ReadToEnd()
 
