@@ -474,7 +474,7 @@ Partial Public Class frmmain
         Me.tMultiCorder.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.tMultiCorder.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 42.0!))
         Me.tMultiCorder.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 105.0!))
-        Me.tMultiCorder.Controls.Add(Me.cmdMultiCorderStartStop, 1, 0)
+        Me.tMultiCorder.Controls.Add(Me.cmdMultiCorderStartStop, 2, 0)
         Me.tMultiCorder.Controls.Add(Me.cmdMultiCorderSetup, 1, 0)
         Me.tMultiCorder.Dock = System.Windows.Forms.DockStyle.Left
         Me.tMultiCorder.Location = New System.Drawing.Point(683, 0)
@@ -530,7 +530,7 @@ Partial Public Class frmmain
         Me.tStreaming.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.tStreaming.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 42.0!))
         Me.tStreaming.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 75.0!))
-        Me.tStreaming.Controls.Add(Me.cmdStreaming, 1, 0)
+        Me.tStreaming.Controls.Add(Me.cmdStreaming, 2, 0)
         Me.tStreaming.Controls.Add(Me.cmdStreamingSetup, 1, 0)
         Me.tStreaming.Dock = System.Windows.Forms.DockStyle.Left
         Me.tStreaming.Location = New System.Drawing.Point(546, 0)
@@ -793,7 +793,7 @@ Partial Public Class frmmain
         Me.tBottomRight.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 29.0!))
         Me.tBottomRight.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 29.0!))
         Me.tBottomRight.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 35.0!))
-        Me.tBottomRight.Controls.Add(Me.cmdDataSources, 0, 0)
+        Me.tBottomRight.Controls.Add(Me.cmdDataSources, 1, 0)
         Me.tBottomRight.Controls.Add(Me.Button34, 5, 0)
         Me.tBottomRight.Controls.Add(Me.Button36, 4, 0)
         Me.tBottomRight.Controls.Add(Me.cmdStatistics, 2, 0)
