@@ -272,6 +272,7 @@ Namespace calneRel.vMixCloud
         Public Sub BeginLogin() Implements IOAuthClient.BeginLogin
             If (_thread IsNot Nothing) Then Throw New Exception("Login already in progress")
             ' Clears a leftover signal so an earlier callback cannot finish this login at once.
+            If _eh Is Nothing Then _eh = New Threading.AutoResetEvent(False)
             _eh.Reset()
             ' Set before the browser opens so a quick callback finds this instance.
             _inst = Me
@@ -300,6 +301,7 @@ Namespace calneRel.vMixCloud
                         Else
                             OnFailed()
                         End If
+                        Exit Do
                     End If
                 Catch
                     Thread.Sleep(1000)
@@ -317,7 +319,7 @@ Namespace calneRel.vMixCloud
 
         Public Sub CancelLogin() Implements IOAuthClient.CancelLogin
             ' Cleared first so callbacks stop reaching this instance while it shuts down.
-            _inst = Nothing
+            Interlocked.CompareExchange(Of OAuthClientLoopback)(_inst, Nothing, Me)
             If _thread IsNot Nothing Then
                 _cancel = True
                 If Not _thread.Join(6000) Then _thread.Abort()
