@@ -107,7 +107,9 @@ Public Class calneRelTexture
                 _surface.Device.StretchRectangle(_surface, tempSurface, TextureFilter.Linear)
                 _surface.Device.GetRenderTargetData(tempSurface, offScreenSurface)
                 Using stream As SlimDX.DataStream = Surface.ToStream(offScreenSurface, ImageFileFormat.Bmp)
-                    Return DirectCast(Image.FromStream(stream), Bitmap)
+                    Using img As Image = Image.FromStream(stream)
+                        Return New Bitmap(img)
+                    End Using
                 End Using
             End Using
         End Using
