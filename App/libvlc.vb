@@ -19,7 +19,11 @@ Friend Class libvlc
     ''' Reports the last error raised on the calling thread.
     ''' </summary>
     <Runtime.InteropServices.DllImport(LibraryName, EntryPoint:="libvlc_errmsg", CharSet:=Runtime.InteropServices.CharSet.Ansi, CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
+    Private Shared Function libvlc_errmsg_native() As IntPtr
+    End Function
+
     Public Shared Function libvlc_errmsg() As String
+        Return Runtime.InteropServices.Marshal.PtrToStringAnsi(libvlc_errmsg_native())
     End Function
 
     <Runtime.InteropServices.DllImport(LibraryName, EntryPoint:="libvlc_clock", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
@@ -116,10 +120,15 @@ Friend Class libvlc
     ''' The setters below take IntPtr, so callers turn these delegates into function pointers and
     ''' must keep each delegate referenced for as long as libVLC can call it.
     ''' </summary>
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Function LockCallback(opaque As IntPtr, planes As IntPtr) As IntPtr
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub UnlockCallback(opaque As IntPtr, picture As IntPtr, planes As IntPtr)
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub DisplayCallback(opaque As IntPtr, picture As IntPtr)
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Function FormatCallback(opaque As IntPtr, chroma As IntPtr, width As IntPtr, height As IntPtr, pitches As IntPtr, lines As IntPtr) As UInteger
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub CleanupCallback(opaque As IntPtr)
 
     <Runtime.InteropServices.DllImport(LibraryName, EntryPoint:="libvlc_video_set_format_callbacks", CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
@@ -130,9 +139,13 @@ Friend Class libvlc
     Public Shared Sub libvlc_video_set_callbacks(player As IntPtr, lock As IntPtr, unlock As IntPtr, display As IntPtr, opaque As IntPtr)
     End Sub
 
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub AudioPlayCallback(data As IntPtr, samples As IntPtr, count As UInteger, pts As Long)
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub AudioPauseCallback(data As IntPtr, pts As Long)
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub AudioResumeCallback(data As IntPtr, pts As Long)
+    <Runtime.InteropServices.UnmanagedFunctionPointer(Runtime.InteropServices.CallingConvention.Cdecl)>
     Public Delegate Sub AudioFlushCallback(data As IntPtr, pts As Long)
 
     <Runtime.InteropServices.DllImport(LibraryName, EntryPoint:="libvlc_audio_set_format", CharSet:=Runtime.InteropServices.CharSet.Ansi, CallingConvention:=Runtime.InteropServices.CallingConvention.Cdecl)>
@@ -168,11 +181,11 @@ Friend Class libvlc
     End Enum
 
     ''' <summary>
-    ''' Trusted is 1 by implicit numbering, and the values combine as bit flags.
+    ''' Trusted is 2 to match the native flag, and the values combine as bit flags.
     ''' </summary>
     Public Enum MediaOptionFlag As Integer
         None
-        Trusted
+        Trusted = 2
         Unique = &H100
     End Enum
 
