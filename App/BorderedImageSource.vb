@@ -124,7 +124,9 @@ Friend Class BorderedImageSource
 
     Public Function ToBitmap() As Bitmap
         Using oMemoryStream As MemoryStream = Me.GetMemoryStream
-            Return System.Drawing.Image.FromStream(oMemoryStream)
+            Using img As Image = System.Drawing.Image.FromStream(oMemoryStream)
+                Return New Bitmap(img)
+            End Using
         End Using
     End Function
 
