@@ -200,7 +200,10 @@ Public Class TwitterAPI
         value = value.Replace("\", "\\")
         value = value.Replace(vbLf, "\n")
         value = value.Replace(vbCr, "\r")
-        ' Other control characters, such as tab, are passed through unchanged.
+        ' Other control characters, such as tab, are written as \u escapes.
+        For c As Integer = 0 To 31
+            value = value.Replace(ChrW(c), "\u" & c.ToString("x4"))
+        Next
         value = value.Replace(ControlChars.Quote, "\" & ControlChars.Quote)
         Return value
     End Function
