@@ -525,7 +525,7 @@ Public Class ReplayTests
     ''' </summary>
     Private Shared Function Shown(ByVal replay As CallPanelBase) As String
         Dim pixel As Color
-        Using frame As Bitmap = replay.Texture.ToBitmap()
+        Using frame As Bitmap = replay.GetPicture()
             pixel = frame.GetPixel(frame.Width \ 2, frame.Height \ 2)
         End Using
         For Each colour As Color In {Color.Red, Color.Blue}
@@ -536,14 +536,21 @@ Public Class ReplayTests
 
     ''' <summary>
     ''' The colours the input shows from now until stopAt has shown or seconds have passed, each
-    ''' once in the order they came.
+    ''' once in the order they came. They are read on a thread of their own, as the window's
+    ''' thread can be busy drawing its previews for longer than a colour shows.
     ''' </summary>
     Private Shared Function ColoursShown(ByVal replay As CallPanelBase, ByVal stopAt As String, ByVal seconds As Integer) As List(Of String)
         Dim seen As New List(Of String)
         Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
-        While DateTime.Now < until AndAlso Not seen.Contains(stopAt)
-            Dim colour As String = Shown(replay)
-            If seen.Count = 0 OrElse seen(seen.Count - 1) <> colour Then seen.Add(colour)
+        Dim reader As New Thread(Sub()
+                                     While DateTime.Now < until AndAlso Not seen.Contains(stopAt)
+                                         Dim colour As String = Shown(replay)
+                                         If seen.Count = 0 OrElse seen(seen.Count - 1) <> colour Then seen.Add(colour)
+                                         Thread.Sleep(10)
+                                     End While
+                                 End Sub)
+        reader.Start()
+        While reader.IsAlive
             Application.DoEvents()
             Thread.Sleep(10)
         End While
