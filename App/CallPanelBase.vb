@@ -23,7 +23,7 @@ Partial Friend MustInherit Class CallPanelBase
     Private m_Colour As Color = Color.Black
     Private m_Size As Size
     Private m_FrameReady As Boolean
-    Private m_Disposed As Boolean
+    Protected m_Disposed As Boolean
     Private m_TitleLabel As Label
     Private m_Rate As Double = 1
     Private m_RangeStart As Long

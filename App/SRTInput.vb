@@ -40,7 +40,6 @@ Friend Class SrtInput
     Private _streamId As String
     Private _lastError As VCExceptionEventArgs
     Private ReadOnly _receiverLock As New Object()
-    Private _disposed As Boolean
 
 #End Region
 
@@ -186,7 +185,7 @@ Friend Class SrtInput
         If connectionType <> SRTConnectionType.Caller Then streamIdText = ""
         Dim created As SRTSendReceive = SRT.CreateInstance(connectionType, localEP, remoteEP, latencyMS, passPhraseText, keyLengthBytes, streamIdText, True, bandwidthBps, device)
         SyncLock _receiverLock
-            If _disposed Then
+            If m_Disposed Then
                 created.Dispose()
                 Return
             End If
@@ -199,7 +198,6 @@ Friend Class SrtInput
         ' Receiver is disposed before base cleanup and set to Nothing, so later handlers see it as
         ' gone.
         SyncLock _receiverLock
-            _disposed = True
             If Receiver IsNot Nothing Then
                 Receiver.Dispose()
                 Receiver = Nothing
