@@ -16,7 +16,7 @@ Friend Interface IAudioStream
     <PreserveSig()>
     Function GetBufferSize(<Out()> ByRef bufferSize As UInteger) As Integer
     <PreserveSig()>
-    Function GetStreamLatency() As <MarshalAs(UnmanagedType.I8)> Long
+    Function GetStreamLatency(<Out()> ByRef streamLatency As Long) As Integer
     <PreserveSig()>
     Function GetCurrentPadding(<Out()> ByRef currentPadding As Integer) As Integer
     <PreserveSig()>
@@ -26,11 +26,11 @@ Friend Interface IAudioStream
     <PreserveSig()>
     Function GetDevicePeriod(<Out()> ByRef defaultDevicePeriod As Long, <Out()> ByRef minimumDevicePeriod As Long) As Integer
     <PreserveSig()>
-    Function Reset() As Integer
+    Function Start() As Integer
     <PreserveSig()>
     Function [Stop]() As Integer
     <PreserveSig()>
-    Function Start() As Integer
+    Function Reset() As Integer
     <PreserveSig()>
     Function SetEventHandle(ByVal eventHandle As IntPtr) As Integer
     ''' <summary>
