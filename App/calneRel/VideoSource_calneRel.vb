@@ -93,7 +93,8 @@ Namespace calneRel
 
     <Guid("D616F393-D622-11CE-AAC5-0020AF0B99B9"), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)>
     Public Interface IvMixAudio
-        Default ReadOnly Property DroppedSamples(ByVal pSamples As Integer) As Integer
+        <PreserveSig()>
+        Function get_DroppedSamples(ByRef pSamples As Integer) As Integer
         <PreserveSig()>
         Function get_MissedSamples(ByRef pSamples As Integer) As Integer
         <PreserveSig()>
