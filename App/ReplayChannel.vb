@@ -351,9 +351,9 @@ Friend Class ReplayChannel
 
     Public Sub LinkChannel(channel As ReplayChannel)
         Dim previous As ReplayChannel = Nothing
-        ' Any existing link is broken on both sides first. This channel then follows channel, and
-        ' channel's _linkedFrom points back here.
-        If _linkedTo IsNot Nothing Then
+        ' Any other existing link is broken on both sides first. This channel then follows channel,
+        ' and channel's _linkedFrom points back here. Linking to the same channel again keeps both.
+        If _linkedTo IsNot Nothing AndAlso Not Object.ReferenceEquals(_linkedTo, channel) Then
             _linkedTo._linkedFrom = Nothing
             _linkedTo._linkedTo = Nothing
             previous = _linkedTo

@@ -636,4 +636,39 @@ Public Class ReplayTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' In mode AB channel B follows channel A's event and shows its own camera, also after AB is
+    ''' chosen again.
+    ''' </summary>
+    <Fact>
+    Public Sub InModeABChannelBShowsItsOwnCameraAlsoAfterABIsChosenAgain()
+        Dim f As New frmmain()
+        f.Show()
+        Try
+            Dim first As CallPanelBase = AddBlank(Color.Red)
+            Dim second As CallPanelBase = AddBlank(Color.Blue)
+            Dim folder As String = NewSession(first)
+            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
+            session(1).SourceName = second.DisplayTitle
+            session(1).SourceId = second.ID.ToString()
+            session.Save()
+            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            replay.StartRecording()
+            Thread.Sleep(500)
+            replay.MarkIn(True)
+            Thread.Sleep(1500)
+            replay.MarkOut()
+            replay.StopRecording()
+
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplaySelectChannelAB, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayBCamera2, "", ReplayChannelType.Current)
+            replay.ExecuteShortcutAction(ShortcutFunction.ReplayPlayLastEvent, "", ReplayChannelType.Current)
+            Dim seen As List(Of String) = ColoursShown(ReplayPreviewInput.GetCurrent(), "Blue", 5)
+            Assert.Contains("Blue", seen)
+            Assert.Equal("Red", Shown(replay))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
