@@ -14,15 +14,19 @@ Public Class ReplayTests
     End Sub
 
     ''' <summary>
-    ''' A new session folder at 720x480, 25 frames a second, recording the input as camera 1; out of
-    ''' live mode, so the channels show recorded frames only.
+    ''' A new session folder at 720x480, 25 frames a second, recording the input as camera 1 (and
+    ''' second, when given, as camera 2); out of live mode, so the channels show recorded frames only.
     ''' </summary>
-    Private Shared Function NewSession(ByVal camera As CallPanelBase) As String
+    Private Shared Function NewSession(ByVal camera As CallPanelBase, Optional ByVal second As CallPanelBase = Nothing) As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "replay-" & Guid.NewGuid().ToString("N"))
         Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), New Size(720, 480), calneRel.FieldOrder.Progressive, 400000, 100, ReplayFileFormat.VMXAVI)
         If camera IsNot Nothing Then
             session(0).SourceName = camera.DisplayTitle
             session(0).SourceId = camera.ID.ToString()
+        End If
+        If second IsNot Nothing Then
+            session(1).SourceName = second.DisplayTitle
+            session(1).SourceId = second.ID.ToString()
         End If
         session.LiveMode = False
         session.Save()
@@ -460,14 +464,7 @@ Public Class ReplayTests
                                                              End Sub
         AddHandler ChangeDispatcher.Changed, record
         Try
-            Dim first As CallPanelBase = AddBlank(Color.Red)
-            Dim second As CallPanelBase = AddBlank(Color.Green)
-            Dim folder As String = NewSession(first)
-            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
-            session(1).SourceName = second.DisplayTitle
-            session(1).SourceId = second.ID.ToString()
-            session.Save()
-            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(AddBlank(Color.Red), AddBlank(Color.Green)))
             replay.StartRecording()
             Assert.True(tallies("Recording"))
 
@@ -645,14 +642,7 @@ Public Class ReplayTests
         Dim f As New frmmain()
         f.Show()
         Try
-            Dim first As CallPanelBase = AddBlank(Color.Red)
-            Dim second As CallPanelBase = AddBlank(Color.Blue)
-            Dim folder As String = NewSession(first)
-            Dim session As New RecordingSession(RecordingSession.GetSettingsPath(folder), False)
-            session(1).SourceName = second.DisplayTitle
-            session(1).SourceId = second.ID.ToString()
-            session.Save()
-            Dim replay As ReplayInput = AppHost.OpenReplay(folder)
+            Dim replay As ReplayInput = AppHost.OpenReplay(NewSession(AddBlank(Color.Red), AddBlank(Color.Blue)))
             replay.StartRecording()
             Thread.Sleep(500)
             replay.MarkIn(True)
